@@ -1,0 +1,237 @@
+Imports System.Drawing.Drawing2D
+
+Module RunLengthScaler
+    Friend Sub BuildSegmentLengths(ByVal programIndex As Integer, ByVal lineIndex As Integer, ByVal markMode As Integer)
+        Dim i As Integer
+        Dim stepCount As Integer
+        Dim blockCount As Integer
+        ' Entries use indices 1 to 1999, and index 0 is never written. More than 1999 entries
+        ' throws IndexOutOfRangeException.
+        Dim lengths(1999) As Integer
+        i = 0
+        blockCount = UBound(ClipRegionHelpers.Sequence.BlockType, 1)
+        Dim stepIndex As Integer 'step position
+        Dim lastStep As Integer 'program end position
+        Dim firstStep As Integer 'program start position
+        Dim originalTotal As Integer
+        Dim blockIndex As Integer 'module loop
+        Dim isRoutine As Boolean
+        Dim target As Integer
+        Dim lengthCount As Integer
+        Dim total As Integer
+        Dim segmentLength As Single
+        Dim segmentStart As Integer
+
+        For blockIndex = 1 To blockCount
+            firstStep = ClipRegionHelpers.Sequence.BlockStart(blockIndex)
+            lastStep = ClipRegionHelpers.Sequence.BlockEnd(blockIndex)
+            stepCount = lastStep - firstStep + 1
+
+            '@@@@@　ルーチンパターン
+            isRoutine = (ClipRegionHelpers.Sequence.BlockType(blockIndex) = 2) And (stepCount >= 3)
+
+            segmentStart = firstStep
+            ' With mark mode 1, a single-step block whose step has flag bit 8 gets only the marker
+            ' entries below.
+            If Not (markMode = 1 AndAlso stepCount = 1 AndAlso (ClipRegionHelpers.Sequence.StepFlags(firstStep) And 8) <> 0) Then
+                ' Only interior steps can split a segment. The last step is handled separately
+                ' below.
+                For stepIndex = firstStep + 1 To lastStep - 1
+                    If ClipRegionHelpers.Sequence.StepKind(stepIndex) = 2 OrElse ClipRegionHelpers.Sequence.StepKind(stepIndex) = 3 Then
+                        SegmentMeter.MeasureSegment(segmentStart, stepIndex, segmentLength)
+                        i += 1
+                        ' This rounds to the nearest integer and adds 1, so every entry is at
+                        ' least 1. For example, 2.4 becomes 3 and 0 becomes 1.
+                        lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
+                        segmentStart = stepIndex
+                    End If
+                Next stepIndex
+
+                stepIndex = lastStep
+                If Not isRoutine Then
+                    SegmentMeter.MeasureSegment(segmentStart, stepIndex, segmentLength)
+                    i += 1
+                    lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
+                End If
+
+                If isRoutine Then
+                    If ClipRegionHelpers.Sequence.StepKind(stepIndex) = 1 Then
+                        '      small-hit
+                        SegmentMeter.MeasureSegment(segmentStart, stepIndex, segmentLength)
+                        ReturnMeter.AddReturnLength(blockIndex, segmentLength)
+                        i += 1
+                        lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
+                    End If
+                End If
+
+                If isRoutine Then
+                    If ClipRegionHelpers.Sequence.StepKind(stepIndex) = 2 OrElse ClipRegionHelpers.Sequence.StepKind(stepIndex) = 3 Then
+                        SegmentMeter.MeasureSegment(segmentStart, stepIndex, segmentLength)
+                        i += 1
+                        lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
+
+                        ' The closing return is recorded with zero length, so its entry is 1.
+                        segmentLength = 0
+                        ReturnMeter.AddReturnLength(blockIndex, segmentLength)
+                        i += 1
+                        lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
+                    End If
+                End If
+
+            End If
+
+            If markMode = 1 Then
+                For stepIndex = firstStep To lastStep
+                    ' Each flagged step adds two entries of length 1.
+                    If (ClipRegionHelpers.Sequence.StepFlags(stepIndex) And 8) <> 0 Then
+                        i += 1
+                        lengths(i) = 1
+
+                        i += 1
+                        lengths(i) = 1
+                    End If
+                Next stepIndex
+            End If
+        Next blockIndex
+
+        lengthCount = i
+
+        For i = 1 To lengthCount
+            SegmentTable.Lengths(i) = lengths(i)
+        Next i
+
+        total = 0
+        For i = 1 To lengthCount
+            total += SegmentTable.Lengths(i)
+        Next i
+
+        originalTotal = total
+        target = 80000
+        While total > 80000
+            For i = 1 To lengthCount
+                ' Each pass rescales from the unscaled lengths, using Long so the product cannot
+                ' overflow. For example, lengths 30000, 30000 and 40000 (total 100000) with target
+                ' 80000 become 24000, 24000 and 32000.
+                SegmentTable.Lengths(i) = CInt(CLng(lengths(i)) * CLng(target) \ total)
+                If SegmentTable.Lengths(i) < 1 Then
+                    SegmentTable.Lengths(i) = 1
+                End If
+            Next i
+
+            total = 0
+            For i = 1 To lengthCount
+                total += SegmentTable.Lengths(i)
+            Next i
+            ' The clamp to 1 and the integer division can leave the total above 80000, so each
+            ' later pass aims one lower until it fits.
+            target -= 1
+        End While
+        ' This is 1 when no scaling happened. With no entries both totals are 0, and 0/0 gives
+        ' NaN.
+        ClipRegionHelpers.ScaleFactor = CSng(total / originalTotal)
+    End Sub
+End Module
+
+Module RegionRenderer
+    Friend Sub RenderRegion(ByVal regionIndex As Integer, ByVal clipRegion As Region)
+        Dim cellBounds As Rectangle, cellRect As Rectangle
+        Dim drawBackground As Boolean
+        Dim visible As Boolean
+
+        ClipRegionHelpers.Graphics2.SetClip(clipRegion, CombineMode.Replace)
+        Dim itemIndex As Integer = ClipRegionHelpers.ItemMap(regionIndex)
+        visible = TableDefaults.Columns(itemIndex).Visible
+        If visible Then
+            If Not ClipRegionHelpers.clipEnabled Then
+                drawBackground = True
+            End If
+            If ClipRegionHelpers.clipEnabled Then
+                ClipTester.CheckBackground(drawBackground)
+            End If
+        End If
+        If visible Then
+            If drawBackground Then
+                CellGeometry.GetBounds(2, itemIndex, cellBounds)
+            End If
+        End If
+        CellLayout.GetCellRect(2, itemIndex, cellRect)
+        If visible Then
+            If drawBackground Then
+                RectAdjuster.Adjust(1, cellRect)
+                ' The background is drawn only outside the adjusted cell rectangle.
+                ClipRegionHelpers.Graphics2.SetClip(cellRect, CombineMode.Exclude)
+                RectAdjuster.Adjust(2, cellRect)
+                If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
+                    ItemPainter.DrawColoredRect(itemIndex, cellBounds, cellRect)
+                    If ClipRegionHelpers.clipEnabled Then
+                        NameUtils.ApplyMatches(2, itemIndex, 1)
+                    End If
+                End If
+                ' The full region clip is restored before intersecting with the cell.
+                ClipRegionHelpers.Graphics2.SetClip(clipRegion, CombineMode.Replace)
+            End If
+        End If
+        If visible Then
+            ClipRegionHelpers.Graphics2.SetClip(cellRect, CombineMode.Intersect)
+            ' When the cell is not visible in the region, filling and queueing are skipped. Hidden
+            ' columns still fill using only the region clip.
+            If ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
+                Exit Sub
+            End If
+        End If
+        CellFiller.FillCell(itemIndex, cellRect)
+        RenderUtilities.DrawBorderStyled(itemIndex, cellRect)
+        ' The clone is disposed right after queueing, so the queue must not hold on to it after
+        ' the call.
+        Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip.Clone()
+        ThreadHelper.QueueRegion(regionIndex, clipCopy)
+        clipCopy.Dispose()
+        clipCopy = Nothing
+    End Sub
+
+    Friend Sub OnItemClicked(ByVal item As ItemControl, ByVal e As EventArgs)
+        ' Names need at least 3 characters. The first character is ignored, the next two are the
+        ' group, and the rest is the item number. Non-numeric parts make CInt throw.
+        Dim group As Integer = CInt(item.Name.Substring(1, 2))
+        Dim itemNumber As Integer = CInt(item.Name.Substring(3))
+        Select Case group
+            Case 1
+            Case 2
+            Case 3
+            Case 4
+            Case 5
+            Case 6
+            Case 7
+            Case 8
+            Case 9
+            Case 10
+        End Select
+    End Sub
+
+    Friend Sub InitColorPalette(ByVal selectedIndex As Integer)
+        Dim foreColor As Color, backColor As Color
+        Dim count As Integer = ClipRegionHelpers.ItemCount
+        ' Both arrays are 1-based, and index 0 is left unset.
+        BackPalette.Colors = New Color(count) {}
+        ForePalette.Colors = New Color(count) {}
+        For i As Integer = 1 To count
+            ' A selected item takes the selected colors even if it is checked.
+            If i = selectedIndex Then
+                backColor = SelectedBackStyle.Value
+                foreColor = SelectedForeStyle.Value
+            End If
+            If i <> selectedIndex Then
+                If Not ClipRegionHelpers.ItemChecked(i) Then
+                    backColor = NormalBackStyle.Value
+                    foreColor = NormalForeStyle.Value
+                End If
+                If ClipRegionHelpers.ItemChecked(i) Then
+                    backColor = DrawTileImage.CheckedBack
+                    foreColor = TimerState.CheckedFore
+                End If
+            End If
+            BackPalette.Colors(i) = backColor
+            ForePalette.Colors(i) = foreColor
+        Next i
+    End Sub
+End Module

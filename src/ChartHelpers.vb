@@ -1,0 +1,151 @@
+Friend Module ChartHelpers
+    Friend Sub AllocateStyleArrays(ByRef styles As ChartStyles.SeriesStyleArrays, ByVal groupCount As Integer, ByVal itemCount As Integer)
+        ReDim styles.GroupStart(groupCount)
+        ReDim styles.GroupEnd(groupCount)
+        ReDim styles.GroupKind(groupCount)
+        ReDim styles.LineWidth(itemCount)
+        ReDim styles.MarkerSize(itemCount)
+        ReDim styles.MarkerStyle(itemCount)
+        ReDim styles.LineStyle(itemCount)
+        ReDim styles.LineColor(itemCount)
+        ReDim styles.Dashes(itemCount)
+        ReDim styles.FillStyle(itemCount)
+        ReDim styles.HatchStyle(itemCount)
+        ReDim styles.StartCaps(itemCount)
+        ReDim styles.DashCaps(itemCount)
+        ReDim styles.EndCaps(itemCount)
+        ReDim styles.Alpha(itemCount)
+        ReDim styles.Offset(itemCount)
+        ReDim styles.Order(itemCount)
+        ReDim styles.Visible(itemCount)
+        ReDim styles.FillColor(itemCount)
+        ReDim styles.ColorIndex(itemCount)
+        ReDim styles.Filled(itemCount)
+        ReDim styles.MarkerColor(itemCount)
+    End Sub
+
+    Friend Sub ComputeSectionSize(ByVal index As Integer, ByVal length As Integer, ByRef size As Integer, ByVal minimum As Integer)
+        Dim fontIndex As Integer, sizeMode As Integer
+
+        With ListCache.Entries(index)
+            sizeMode = .SizeMode
+            fontIndex = .FontIndex
+        End With
+
+        If sizeMode = 1 Then
+            size = CInt(length * FontCatalog.Fonts(fontIndex).CharWidth / ClipRegionHelpers.ZoomFactor)
+        End If
+        If sizeMode = 2 Then
+            size = CInt(length / ClipRegionHelpers.ZoomFactor)
+        End If
+
+        If size < minimum Then
+            size = minimum
+        End If
+    End Sub
+
+    Friend Sub ScaleCounts()
+        Dim values() As Integer = LayoutSizes.BaseSizes
+
+        GridLayout.ColumnWidth = CInt(Fix(values(0) / ClipRegionHelpers.ZoomFactor))
+        TimingSettings.ScaledSize = CInt(Fix(values(1) / ClipRegionHelpers.ZoomFactor))
+        ItemSizing.ItemHeight = CInt(Fix(values(2) / ClipRegionHelpers.ZoomFactor))
+        MapDocumentSettings.LoadedCount = CInt(Fix(values(3) / ClipRegionHelpers.ZoomFactor))
+    End Sub
+
+    Friend Sub ApplyTransparency(ByVal code As Integer, ByVal kind As Integer, ByRef itemColor As Color)
+        Dim found As Boolean
+        Dim transparent As Color
+        Dim i As Integer
+
+        found = False
+        For i = 1 To ClipRegionHelpers.PixelCount
+            If ClipRegionHelpers.ItemKinds(i) = kind AndAlso ClipRegionHelpers.ItemCodes(i) = code Then
+                found = True
+                Exit For
+            End If
+        Next i
+
+        If found AndAlso ClipRegionHelpers.ItemAlphas(i + VolumeControls.Main.GetIndex()) > 0 Then
+            transparent = Color.FromArgb(0, itemColor.R, itemColor.G, itemColor.B)
+            itemColor = transparent
+        End If
+    End Sub
+
+    Friend Sub ResetSelections()
+
+        Dim mode As Integer
+        Dim i As Integer
+
+        If FileTypeExtensions.FileExtensions Then
+            For i = 1 To ClipRegionHelpers.PixelCount
+                ClipRegionHelpers.Checked(i) = False
+            Next i
+        End If
+
+        If LineOptions.Enabled Then
+            For i = 1 To ClipRegionHelpers.PixelCount
+                ClipRegionHelpers.Marked(i) = False
+            Next i
+        End If
+
+        If BitmapCache.Active Then
+            For i = 1 To ClipRegionHelpers.PixelCount
+                ClipRegionHelpers.Highlighted(i) = False
+
+                ClipRegionHelpers.Pressed(i) = False
+            Next i
+        End If
+
+        If SectionTable.Active Then
+
+            For i = 1 To ClipRegionHelpers.PixelCount
+                ClipRegionHelpers.Locked(i) = False
+            Next i
+        End If
+
+        If BitmapCache.Active Then
+            PatternCache.Reset()
+        End If
+
+        CellGeometry.ResetCells()
+
+
+        ClipRegionHelpers.HasSelection = False
+        ClipRegionHelpers.IsDragging = False
+        ToolbarState.SetButton(11, 3)
+
+
+        WindowState2.Dialog.PositionBar.Value = WindowState2.Dialog.PositionBar.Minimum
+
+        WindowState2.Dialog.SetPosition(False, 0, False, True)
+
+        If FileTypeExtensions.FileExtensions Then
+            Call Rules.Apply(1, 0, 1)
+            mode = 1
+        End If
+
+        If LineOptions.Enabled Then
+            Call Rules.Apply(1, 9, 2)
+            mode = 1
+        End If
+
+        If BitmapCache.Active Then
+            Call Rules.Apply(1, 0, 3)
+            mode = 2
+        End If
+
+        If SectionTable.Active Then
+            Call Rules.Apply(1, 9, 4)
+            mode = 1
+        End If
+        ViewMode.SwitchTo(mode)
+
+
+        If FileTypeExtensions.FileExtensions Then WindowState2.Dialog.ShowLines = False
+        If LineOptions.Enabled Then WindowState2.Dialog.ShowMarkers = False
+        If BitmapCache.Active Then WindowState2.Dialog.ShowImages = False
+        If SectionTable.Active Then WindowState2.Dialog.ShowSections = False
+
+    End Sub
+End Module

@@ -1,0 +1,210 @@
+Imports System.IO
+
+Module ConfigurationHelper
+
+    'apply the chosen option and bring library and playlist up to date
+    Friend Sub ApplyOptions(ByVal optionValue As Integer, ByVal optionFlag As Boolean)
+
+        Dim playlistChanged As Boolean
+        Dim libraryChanged As Boolean
+        Dim libraryValue As Integer
+        Dim listIndex As Integer
+        Dim optionChanged As Boolean = False
+        libraryChanged = False
+        playlistChanged = False
+
+        If optionValue <> CellValue.CellText Then
+
+            'command
+            OptionCommands.Execute(optionValue, optionFlag)
+            optionChanged = True
+
+        End If
+
+        'check the library of the current entry
+        libraryValue = ChartDefaults.Entries(CellValue.CellText).LibraryIndex
+        If libraryValue <> ShapeLibraryPaths.CurrentLibrary Then
+
+            LibraryLoader.SelectLibrary(libraryValue)
+            libraryChanged = True
+
+        End If
+
+        'check the playlist of the current library
+        Dim playlistValue As Integer = LibraryTable.Items(ShapeLibraryPaths.CurrentLibrary).PlaylistIndex
+        If playlistValue <> frameTick.CurrentPlaylist Then
+
+            ViewRenderer.SelectPlaylist(playlistValue)
+            playlistChanged = True
+
+        End If
+
+        If optionChanged AndAlso InfoWindows.InfoWindow.TipsPanel.Visible AndAlso ResizeTracker.ActiveDialog Is Nothing Then
+
+            'add tips into the info window
+            InfoWindows.InfoWindow.ShowTips(True)
+
+        End If
+
+        'make sure listviews are filled
+        If libraryChanged OrElse playlistChanged Then
+
+            listIndex = frameTick.CurrentPlaylist + ListOffsets.TopIndex
+            ListFiller.FillList(1, frameTick.CurrentPlaylist, listIndex)
+
+        End If
+
+        If optionChanged Then
+
+            LibraryWriter.SaveLibrary()
+            UserSettings.Save()
+            PlayLog.Reset()
+            StatusBar.SetState(3, 0)
+
+        End If
+
+        'update tab pages
+        TabDisplay.UpdateTabs()
+
+    End Sub
+
+    'read one record, or all records when the index is -1
+    Friend Sub ReadRecords(ByVal reader As BinaryReader, ByVal recordIndex As Integer)
+
+        If recordIndex = -1 Then
+
+            SlideLayout.RecordCount = reader.ReadInt16
+            If SlideLayout.RecordCount < 0 OrElse SlideLayout.RecordCount > 1000 Then
+
+                'corrupt
+                Err.Raise(4008)
+
+            End If
+            RecordBuffers.Allocate(SlideLayout.RecordCount)
+
+        End If
+
+        Dim lastRecord As Integer
+        Dim firstRecord As Integer
+        If recordIndex = -1 Then
+
+            firstRecord = 1
+            lastRecord = SlideLayout.RecordCount
+
+        End If
+
+        If recordIndex <> -1 Then
+
+            firstRecord = recordIndex
+            lastRecord = recordIndex
+
+        End If
+
+        Dim record As TextRenderModule.CursorState
+        For recordLoop As Integer = firstRecord To lastRecord
+
+            record.X = reader.ReadInt16
+            record.Y = reader.ReadInt16
+            record.Width = reader.ReadInt16
+            record.Height = reader.ReadInt16
+            BinaryText.ReadString(reader, record.Text)
+            record.Start = reader.ReadInt32
+            record.Length = reader.ReadInt32
+            SlideStore.Records(recordLoop) = record
+
+        Next
+
+    End Sub
+
+    'close the reader and the file stream
+    Friend Sub CloseStreams(ByRef fileStream As FileStream, ByRef reader As BinaryReader)
+
+        On Error Resume Next
+        If reader IsNot Nothing Then
+
+            reader = Nothing
+
+        End If
+
+        If fileStream IsNot Nothing Then
+
+            fileStream.Close()
+            fileStream = Nothing
+
+        End If
+
+    End Sub
+
+    'draw the frame border
+    Friend Sub DrawFrame(ByVal graphics As Graphics, ByVal bounds As Rectangle)
+
+        RegionRenderer2.DrawBorder(graphics, bounds, ChartDefaults.FrameColor)
+
+    End Sub
+
+    'resize all clip arrays
+    Friend Sub ResizeClipArrays(ByVal itemCount As Integer, ByVal pageCount As Integer)
+
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipIds, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipLefts, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipTops, itemCount)
+        ShapeArrays.ResizeShapes(ClipRegionHelpers.ClipShapes, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipRights, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipNames, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipCaptions, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipFonts, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipImages, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipSounds, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipBottoms, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipColors, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipBackColors, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipLinks, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipNotes, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipStyles, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipTags, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipTitles, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipPaths, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipKeys, itemCount)
+        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipLabels, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipOrders, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipGroups, itemCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipPageIds, pageCount)
+        FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipPageFlags, pageCount)
+        FileLoader.ExpandFloats(ClipRegionHelpers.ClipAngles, itemCount)
+        FileLoader.ExpandFloats(ClipRegionHelpers.ClipScales, itemCount)
+        FileLoader.ExpandFloats(ClipRegionHelpers.ClipOpacity, itemCount)
+
+    End Sub
+
+    'write the file header
+    Friend Sub WriteHeader(ByVal writer As BinaryWriter, ByVal version As String, ByVal headerParts() As String)
+
+        Dim lastIndex As Integer = headerParts.Length - 1
+        writer.Write(New System.Text.ASCIIEncoding().GetBytes("BrireLor" & version & headerParts(lastIndex)))
+
+    End Sub
+
+    'show the page editor dialog
+    Friend Sub ShowPageDialog(ByVal mode As Integer)
+
+        PageEditor.PrepareEdit(True, True, True)
+
+        If mode = 1 Then
+            ClipRegionHelpers.EditMode = 4
+        End If
+        If mode = 2 Then
+            ClipRegionHelpers.EditMode = 5
+        End If
+
+        ClipRegionHelpers.EditorWindow = New PageEditorForm
+        ClipRegionHelpers.EditorWindow.ShowDialog()
+        ClipRegionHelpers.EditorWindow.Dispose()
+        ClipRegionHelpers.EditorWindow = Nothing
+
+        If EditorState.Changed Then
+            PageRefresh.RedrawPages()
+        End If
+
+    End Sub
+
+End Module

@@ -1,0 +1,17 @@
+Module ExportState
+    Friend ExportName As String
+    Friend Const MaxPages As Integer = 1000
+    Friend Const PageMargin As Integer = 2
+    ''' <summary>
+    ''' WriteSlots and ReadSlots loop to a literal 8, not to this constant, so changing it does not
+    ''' change the file layout.
+    ''' </summary>
+    Friend Const SlotCount As Integer = 8
+    Friend Const ColumnGap As Integer = 3
+    Friend CurrentPage As Integer
+    Friend PageFlags As Boolean()
+    Friend Const PageRows As Integer = 6
+    Friend Const PageBorder As Integer = 2
+    Friend TotalPages As Integer
+    Friend PageTitle As String
+End Module

@@ -1,0 +1,358 @@
+Imports System.Drawing.Printing
+
+Partial Friend Class MainForm2
+    Inherits System.Windows.Forms.Form
+
+#Region "Declarations"
+
+#End Region
+
+#Region "Mode Recognition"
+
+    ''' <summary>
+    ''' Does nothing unless a document exists and IsPrintReady is set.
+    ''' </summary>
+    Friend Sub CopyDocumentSettings()
+        If Document Is Nothing Then Return
+        If IsPrintReady = False Then Return
+
+        With Document
+            ' Choices are stored as text because RestoreDocumentSettings finds them again by
+            ' comparing ToString results.
+            TimingState.PrinterName = .PrinterSettings.PrinterName
+            TimerState.PaperSizeName = .DefaultPageSettings.PaperSize.ToString
+            BannerSettings.CaptionText = .DefaultPageSettings.PaperSource.ToString
+            PreviewSettings2.SourceDirectory = .DefaultPageSettings.PrinterResolution.ToString
+            FlagHolder.UseColor = .DefaultPageSettings.Color
+            FileExtensions.Landscape = .DefaultPageSettings.Landscape
+
+            WidthSettings.MaxWidth = MaxWidth
+
+            ' The layout values below are copied only after UpdateLayout has run, so any change it
+            ' makes to them is saved too.
+            UpdateLayout()
+
+            ScaleSettings.PageScale = PageScale
+            ZoomSettings.ScaleFactor = ScaleFactor
+            GraphemeResources.MarginTop = MarginTop
+            Counter.MarginBottom = MarginBottom
+            MessageTexts.LeftOffset = LeftOffset
+            BufferSizes.WriteBufferSize = RowCount
+            FileTypeExtensions.ColorIndex = ColorIndex
+            ListCache.DefaultZoom = DefaultZoom
+            Counters2.LastPageIndex = LastPageIndex
+            PagingSettings.TotalPages = TotalPages
+            OffsetSettings.OffsetX = OffsetX
+            DrawingSettings.ColumnCount = ColumnCount2
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Restores the printer choices saved by CopyDocumentSettings. Each choice is matched by its
+    ''' ToString text, and the first match wins. If no entry matches, that setting keeps its current
+    ''' value.
+    ''' </summary>
+    Friend Sub RestoreDocumentSettings()
+        Dim paperSize As PaperSize
+        Dim resolution As PrinterResolution
+        Dim source As PaperSource
+
+        With Document
+            .PrinterSettings.PrinterName = TimingState.PrinterName
+
+            ' If the saved printer name is not valid, none of the saved choices or layout values
+            ' are applied, and only UpdateLayout runs.
+            If .PrinterSettings.IsValid Then
+                For Each paperSize In .PrinterSettings.PaperSizes
+                    If paperSize.ToString = TimerState.PaperSizeName Then
+                        .DefaultPageSettings.PaperSize = paperSize
+                        Exit For
+                    End If
+                Next
+
+                For Each source In .PrinterSettings.PaperSources
+                    If source.ToString = BannerSettings.CaptionText Then
+                        .DefaultPageSettings.PaperSource = source
+                        Exit For
+                    End If
+                Next
+
+                For Each resolution In .PrinterSettings.PrinterResolutions
+                    If resolution.ToString = PreviewSettings2.SourceDirectory Then
+                        .DefaultPageSettings.PrinterResolution = resolution
+                        Exit For
+                    End If
+                Next
+
+                ' Color is on only when the printer supports it and the saved choice was color.
+                .DefaultPageSettings.Color = .PrinterSettings.SupportsColor And FlagHolder.UseColor
+                .DefaultPageSettings.Landscape = FileExtensions.Landscape
+
+                ' MaxWidth is restored before UpdateLayout, and the saved layout values are
+                ' assigned after it, so they replace anything UpdateLayout computes.
+                MaxWidth = WidthSettings.MaxWidth
+
+                UpdateLayout()
+
+                PageScale = ScaleSettings.PageScale
+                ScaleFactor = ZoomSettings.ScaleFactor
+                MarginTop = GraphemeResources.MarginTop
+                MarginBottom = Counter.MarginBottom
+                LeftOffset = MessageTexts.LeftOffset
+                RowCount = BufferSizes.WriteBufferSize
+                ColorIndex = FileTypeExtensions.ColorIndex
+                DefaultZoom = ListCache.DefaultZoom
+                LastPageIndex = Counters2.LastPageIndex
+                TotalPages = PagingSettings.TotalPages
+                OffsetX = OffsetSettings.OffsetX
+                ColumnCount2 = DrawingSettings.ColumnCount
+                ' UpdateLayout has already run, so the call at the end is skipped.
+                Exit Sub
+            End If
+        End With
+
+        UpdateLayout()
+    End Sub
+
+    Friend Sub Document_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) _
+        Handles Document.QueryPageSettings
+    End Sub
+
+    ''' <summary>
+    ''' The label stays blank unless printing is active and IsDirty is not set. Update forces the
+    ''' new text to paint immediately.
+    ''' </summary>
+    Friend Sub ShowValue(ByVal value As Single, ByVal targetLabel As Label)
+        Dim text As String
+
+        If IsPrinting And IsDirty = False Then
+            FormatValue(value, text)
+        Else
+            text = ""
+        End If
+
+        targetLabel.Text = text
+        targetLabel.Update()
+    End Sub
+
+    ''' <summary>
+    ''' The bitmap is DisplayWidth by PageOffset and takes its resolution from the overlay panel's
+    ''' graphics. Rendering settings favour speed over quality.
+    ''' </summary>
+    Friend Sub CreatePreviewBuffer()
+        BackgroundImage = New Bitmap(DisplayWidth, PageOffset, OverlayPanel.CreateGraphics)
+        PreviewGraphics = Graphics.FromImage(BackgroundImage)
+
+        With PreviewGraphics
+            .CompositingMode = Drawing2D.CompositingMode.SourceOver
+            .CompositingQuality = Drawing2D.CompositingQuality.HighSpeed
+            .InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+            .PageUnit = GraphicsUnit.Display
+            .PixelOffsetMode = Drawing2D.PixelOffsetMode.None
+            .SmoothingMode = Drawing2D.SmoothingMode.None
+        End With
+
+        ' Areas left undrawn match the panel background.
+        PreviewGraphics.Clear(OverlayPanel.BackColor)
+
+        PreviewRenderer.RenderPreview(BackgroundImage, PreviewGraphics, 3)
+    End Sub
+
+#Region "Buttons"
+
+    Friend Sub Control_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) _
+        Handles PageComboBox.MouseEnter, OptionsControl.MouseEnter, PrintButton.MouseEnter, _
+        ApplyButton.MouseEnter, SizeComboBox.MouseEnter, FontComboBox.MouseEnter, _
+        LeftRadio.MouseEnter, RightRadio.MouseEnter, TopRadio.MouseEnter, _
+        BottomRadio.MouseEnter, ColorComboBox.MouseEnter, StyleComboBox.MouseEnter, _
+        ItemPicker.MouseEnter, ShapePicker.MouseEnter, WidgetPicker.MouseEnter, _
+        LayoutPicker.MouseEnter, FramePicker.MouseEnter, GridPicker.MouseEnter, _
+        EdgePicker.MouseEnter
+        With Me
+            Dim enteredControl As Control = CType(sender, Control)
+            ' LastControl is set first, so Highlight receives the entered control in both its
+            ' second and third positions.
+            LastControl = enteredControl
+
+            ControlHighlighter.Highlight(3, enteredControl, LastControl, CurrentControl)
+
+            DeactivateHelper.UpdateState(False)
+
+            StatusHelper.UpdateStatus()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Offsets are computed from CurrentPage and Priority, not from their previous values. For
+    ''' example, CurrentPage 2 with deltaX -1 gives LastPageIndex 1. They are validated before the
+    ''' bounds and preview are recomputed.
+    ''' </summary>
+    Friend Sub MovePage(ByVal deltaX As Integer, ByVal deltaY As Integer)
+        LastPageIndex = CurrentPage + deltaX
+        TotalPages = Priority + deltaY
+
+        ValidateOffsets()
+        ComputeScaledBounds()
+        UpdatePreview(1)
+    End Sub
+#End Region
+
+#End Region
+
+#Region "Drawing"
+
+    Friend Sub PrintButton_EnabledChanged(ByVal sender As Object, _
+                              ByVal e As EventArgs) Handles PrintButton.EnabledChanged
+        With PrintButton
+            ' When disabled, the button takes the Apply button's colour.
+            If .Enabled Then
+                .BackColor = MeasurementSet.GuideColor
+            Else : .BackColor = ApplyButton.BackColor
+            End If
+        End With
+    End Sub
+
+#End Region
+
+#Region "Controling"
+
+    Friend Sub PageComboBox_SelectedIndexChanged(ByVal sender As Object, _
+                              ByVal e As EventArgs) Handles PageComboBox.SelectedIndexChanged
+        With PageComboBox
+            ' Only in auto-size mode does a selection change MaxWidth. The selected item must
+            ' convert to Integer.
+            If IsAutoSized = True Then
+                MaxWidth = CType(.Items(.SelectedIndex), Integer)
+
+                UpdateLayout()
+            End If
+        End With
+    End Sub
+
+#End Region
+
+#Region "Cleaning"
+
+    ''' <summary>
+    ''' References are set to Nothing after disposal, so a second call does nothing. This clears the
+    ''' same ClipRegionHelpers fields as DisposePageBuffer.
+    ''' </summary>
+    Friend Sub DisposePreviewBuffer()
+        If PreviewGraphics IsNot Nothing Then
+            PreviewGraphics.Dispose()
+            PreviewGraphics = Nothing
+            ClipRegionHelpers.Graphics2 = Nothing
+        End If
+
+        If BackgroundImage IsNot Nothing Then
+            BackgroundImage.Dispose()
+            BackgroundImage = Nothing
+            ClipRegionHelpers.Image2 = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Like DisposePreviewBuffer, this clears ClipRegionHelpers.Graphics2 and Image2 whichever
+    ''' buffer they held.
+    ''' </summary>
+    Friend Sub DisposePageBuffer()
+        If PageGraphics IsNot Nothing Then
+            PageGraphics.Dispose()
+            PageGraphics = Nothing
+            ClipRegionHelpers.Graphics2 = Nothing
+        End If
+
+        If PageImage IsNot Nothing Then
+            PageImage.Dispose()
+            PageImage = Nothing
+            ClipRegionHelpers.Image2 = Nothing
+        End If
+    End Sub
+
+#End Region
+
+#Region "Mouse pointer functions"
+
+    Friend Sub Control_MouseLeave(ByVal sender As Object, _
+                              ByVal e As EventArgs) _
+        Handles PageComboBox.MouseLeave, OptionsControl.MouseLeave, PrintButton.MouseLeave, _
+        ApplyButton.MouseLeave, SizeComboBox.MouseLeave, FontComboBox.MouseLeave, _
+        LeftRadio.MouseLeave, RightRadio.MouseLeave, TopRadio.MouseLeave, _
+        BottomRadio.MouseLeave, ColorComboBox.MouseLeave, StyleComboBox.MouseLeave, _
+        LeftPanel.MouseLeave, RightPanel.MouseLeave, HintLabel2.MouseLeave, _
+        NameLabel.MouseLeave, WidthLabel.MouseLeave, HeightLabel.MouseLeave, _
+        OffsetLabel.MouseLeave, ItemPicker.MouseLeave, ShapePicker.MouseLeave, _
+        WidgetPicker.MouseLeave, LayoutPicker.MouseLeave, FramePicker.MouseLeave, _
+        GridPicker.MouseLeave, OverlayPanel.MouseLeave, EdgePicker.MouseLeave
+        RefreshPreview()
+    End Sub
+
+    Friend Sub SwapValues(ByRef first As Integer, ByRef second As Integer)
+        Dim temp As Integer = first
+        first = second
+        second = temp
+    End Sub
+
+    ''' <summary>
+    ''' The field is cleared before the repaint, so the button redraws without being the toolbar
+    ''' button. The local copy keeps it reachable for that repaint.
+    ''' </summary>
+    Friend Sub ReleaseToolbarButton()
+        With Me
+            DisposeTimer()
+
+            Dim button As Button = ToolbarButton
+            ToolbarButton = Nothing
+
+            If button IsNot Nothing Then
+                ' Invalidate with Update repaints at once instead of waiting for the message loop.
+                button.Invalidate()
+                button.Update()
+            End If
+        End With
+    End Sub
+
+    Friend Sub MainForm2_Deactivate(ByVal sender As Object, _
+                               ByVal e As EventArgs) Handles Me.Deactivate
+        DeactivateHelper.UpdateState(False)
+    End Sub
+
+#End Region
+
+#Region "Dialogs"
+
+    ''' <summary>
+    ''' SetBusyState(2) is reached only when neither settings step sets cancel. On cancel the method
+    ''' returns with busy state 1 still in effect.
+    ''' </summary>
+    Friend Sub InitializeDocument(ByRef cancel As Boolean)
+        ResetDocument()
+
+        ' A new document replaces the old one after ResetDocument. It defaults to landscape.
+        Document = New PrintDocument
+        With Document
+            .DocumentName = IndexTable.TitleTextBox.Text
+
+            With .DefaultPageSettings
+                .Landscape = True
+            End With
+        End With
+
+        MaxWidth = CType(1, Integer)
+
+        OriginalBounds = Rectangle.Empty
+        SetBusyState(1)
+
+        ApplyPrinterSettings(True, True, True, cancel)
+        If cancel = True Then Exit Sub
+
+        LoadPrinterSettings(True, cancel)
+        If cancel = True Then Exit Sub
+
+        SetBusyState(2)
+
+    End Sub
+
+#End Region
+
+End Class

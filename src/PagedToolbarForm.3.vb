@@ -1,0 +1,465 @@
+Partial Friend Class PagedToolbarForm
+    Inherits Form
+
+    Friend Sub UpdatePageScrollBar()
+        Dim xcont As Integer
+        Dim scrHt, horzmax, horzvis As Integer
+        scrHt = pageHost.ClientRectangle.Height
+        If pageCount = 0 Then
+            xcont = 0
+            horzmax = 0
+        End If
+        If pageCount > 0 Then
+            xcont = 0
+            horzmax = pageCount * rowHeight - scrHt \ rowHeight * rowHeight
+            ' When every row fits in the page there is nothing to scroll, so a negative range is
+            ' held at zero.
+            If horzmax < xcont Then horzmax = xcont
+        End If
+        horzvis = pageHost.ClientRectangle.Height \ rowHeight * rowHeight
+        If horzvis < rowHeight Then horzvis = rowHeight
+        ' This runs after the row-height floor and wins over it. With no rows horzmax is 0, so
+        ' horzvis becomes 1 and Maximum 0, leaving the bar with no travel.
+        If horzvis > horzmax - xcont + 1 Then horzvis = horzmax - xcont + 1
+
+        With PrimaryScrollBar
+            .Minimum = xcont
+            ' Maximum is horzmax + horzvis - 1 so the highest value a user can scroll to, Maximum
+            ' - LargeChange + 1, equals horzmax. With horzmax 120 and horzvis 80, Maximum is 199
+            ' and the top reachable value is 120.
+            .Maximum = horzmax + horzvis - 1
+            .SmallChange = rowHeight
+            .LargeChange = horzvis
+        End With
+        With PrimaryScrollBar
+            ' When rows are removed or the page grows taller, the old Value can lie past the new
+            ' reachable top, so it is pulled back to Maximum - LargeChange + 1.
+            If .Value > .Maximum - .LargeChange + 1 Then .Value = .Maximum - .LargeChange + 1
+        End With
+    End Sub
+
+    Friend Sub SecondaryScrollBar_Scroll(ByVal Sender As Object, ByVal e As ScrollEventArgs) Handles SecondaryScrollBar.Scroll
+        DeactivateHelper.SetActive(True)
+        ' Only a real value change scrolls, so repeated events at the same position do nothing.
+        If e.NewValue <> SecondaryScrollBar.Value Then
+            SecondaryScrollBar.Value = e.NewValue
+            ScrollSecondaryTo(SecondaryScrollBar.Value)
+        End If
+    End Sub
+
+    Friend Sub DrawLayerLabel(ByVal lay As Integer, ByVal idx As Color, ByVal bounds As Rectangle)
+        Dim sLayer As String
+        Dim layReg As Integer
+        Dim layPy As Integer
+        ' The row position is mapped through layerOrder before the name lookup, so display order
+        ' can differ from name order.
+        layReg = layerOrder(lay)
+        sLayer = ClipRegionHelpers.LayerNames(layReg)
+        layPy = SizeTable.FontSizes(zoomIndex)
+        TextDrawing.DrawStyledText(pageGraphics, sLayer, 1, layPy, 0, idx, bounds, StringAlignment.Near, StringAlignment.Center, 4096, 3)
+    End Sub
+
+    Friend Sub PrimaryScrollBar_KeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs) Handles PrimaryScrollBar.KeyDown
+        Dim bMod As Boolean
+        Select Case e.KeyCode
+            ' Navigation keys go to MoveSelection only in layer or object move mode. In other
+            ' modes they are not marked handled.
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
+                bMod = True
+        End Select
+        If bMod = True Then
+            If LayerMode.IsActive Then
+                MoveSelection(e.KeyCode)
+                e.Handled = True
+            End If
+            If BitmapCache.ObjectMoveActive Then
+                MoveSelection(e.KeyCode)
+                e.Handled = True
+            End If
+        End If
+
+        If e.KeyCode = Keys.Enter Then
+            If LayerMode.IsActive Then
+                CommitLayerMove()
+                e.Handled = True
+            End If
+            If BitmapCache.ObjectMoveActive Then
+                CommitObjectMove(True)
+                e.Handled = True
+            End If
+        End If
+    End Sub
+
+    Friend Sub ProcessFormKeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs)
+        ShortcutHandler.Current.ProcessKey(e)
+        ' Shortcuts get the key first, and a handled shortcut stops all further processing here.
+        If e.Handled Then Exit Sub
+        Dim KeyCode As Keys = e.KeyCode
+        If focusTracker IsNot Nothing Then
+            If focusedControl.GetType Is GetType(ToolBar) AndAlso KeyCode = Keys.Enter Then
+                Activate()
+                focusedControl.Select()
+            End If
+        End If
+
+        If focusedControl Is closeButton Then
+            If KeyCode = Keys.Enter Then
+                closeButton.PerformClick()
+                e.Handled = True
+            End If
+        End If
+        If focusedControl Is applyButton Then
+            If KeyCode = Keys.Enter Then
+                applyButton.PerformClick()
+                e.Handled = True
+            End If
+        End If
+        ' B toggles a bookmark whichever control has focus.
+        If e.KeyCode = Keys.B Then
+            If BookmarkManager.Current IsNot Nothing Then BookmarkManager.Current.ToggleBookmark()
+        End If
+    End Sub
+
+    Friend Sub ToolBar_KeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs) Handles MainToolBar.KeyDown, SecondaryToolBar.KeyDown
+        DeactivateHelper.SetActive(False)
+        Dim toolb As ToolBar = CType(Sender, ToolBar)
+        If e.KeyCode = Keys.Enter Then
+            If toolb Is SecondaryToolBar Then
+                If SecondaryToolBarButton.Pushed = False Then
+                    SecondaryToolBarButton.Pushed = True
+                    ' The False argument marks the mode being entered. Nothing happens if the
+                    ' button is already pushed, so pressing Enter twice does not re-enter the
+                    ' mode.
+                    SetModeItems(False, True, True, True)
+                    AppWindowActions.ShowMainWindow(True, True)
+                End If
+            End If
+            If toolb Is MainToolBar Then
+                If MainToolBarButton.Pushed = False Then
+                    MainToolBarButton.Pushed = True
+                    SetModeItems(True, False, True, True)
+                    LayerMoveActions.SetMode(True, True)
+                End If
+            End If
+            If toolb Is thirdToolBar Then
+                If ThirdToolBarButton.Pushed = False Then
+                    ThirdToolBarButton.Pushed = True
+                    SetModeItems(True, True, False, True)
+                    ObjectMoveActions.SetMode(True, True)
+                End If
+            End If
+            If toolb Is fourthToolBar Then
+                If FourthToolBarButton.Pushed = False Then
+                    FourthToolBarButton.Pushed = True
+                    SetModeItems(True, True, True, False)
+                    HandToolActions.SetMode(True, True)
+                End If
+            End If
+            e.Handled = True
+        End If
+    End Sub
+
+    Friend Sub ShowRowInfo(ByVal rowIndex As Integer, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+        If HoverState.Suppressed Then
+            ' Ticks count 100 ns units, so dividing by 10000 gives milliseconds. Within 100 ms of
+            ' the last click the hover stays suppressed; 500000 ticks is 50 ms and exits here.
+            If (Now.Ticks - ClickTimer.LastTicks) \ 10000 < 100 Then Exit Sub
+            HoverState.Suppressed = False
+        End If
+        rowText = ClipRegionHelpers.RowTexts(rowIndex)
+        rowLink = ClipRegionHelpers.RowLinks(rowIndex)
+        ' An empty row text shows no tip. The hand cursor depends only on the link and layer mode.
+        If rowText.Length > 0 Then
+            ShowRowText()
+            PositionRowTip()
+        End If
+        If LayerMode.IsActive Then
+            If rowLink.Length > 0 Then Cursor = Cursors.Hand
+        End If
+    End Sub
+
+    Friend Sub ResetIndex(ByRef index As Integer)
+        index = -1
+    End Sub
+
+    Friend Sub DrawPage()
+        pageGraphics.Clear(PageColors.Background)
+        ' In this state the page is cleared to the background and no rows are drawn.
+        If FileTypeExtensions.FileExtensions Then Exit Sub
+        Dim ixTop, ixBtm As Integer
+        Dim crText As Color
+        Dim crLyr As Color
+        Dim RctLyr As Rectangle
+        Dim tops, ixTmp As Integer
+        Dim ixStartSelObjMove As Integer
+        tops = PrimaryScrollBar.Value
+        ixBtm = PrimaryScrollBar.Value + pageHost.ClientRectangle.Height - 1
+        ' Rows are 1-based. With Value 45, rowHeight 20 and a page 100 high, rows 3 to 8 are
+        ' drawn, and the first starts at (3 - 1) * 20 - 45 = -5, partly above the page.
+        ixTop = tops \ rowHeight + 1
+        ixBtm = ixBtm \ rowHeight + 1
+        ' The last partly visible row can lie past the real rows, so it is capped at pageCount.
+        If ixBtm > pageCount Then ixBtm = pageCount
+        ' The selection start stays 0 unless layer or object move mode sets it to -1. In hand tool
+        ' mode AdjustIndex then receives it by reference and may change it again.
+        If LayerMode.IsActive Then
+            ixStartSelObjMove = -1
+        End If
+        If BitmapCache.ObjectMoveActive Then
+            ixStartSelObjMove = -1
+        End If
+        If HandToolMode.IsActive Then
+            TimingState.Current.AdjustIndex(ixStartSelObjMove)
+        End If
+        ixTmp = (ixTop - 1) * rowHeight - PrimaryScrollBar.Value
+        RctLyr = New Rectangle(0, 0, keyStepFloor, rowHeight)
+        RctLyr.Offset(0, ixTmp)
+        Dim j As Integer
+        For j = ixTop To ixBtm
+            GetRowColors(j, ixStartSelObjMove, crLyr, crText)
+            FillRow(crLyr, RctLyr)
+            DrawLayerLabel(j, crText, RctLyr)
+            DrawRowBorder(RctLyr)
+            If BitmapCache.ObjectMoveActive AndAlso ClipRegionHelpers.ShowMarker Then
+                DrawMarker()
+            End If
+            RctLyr.Offset(0, rowHeight)
+        Next j
+    End Sub
+
+    Friend Sub RefreshModeLabels()
+        Dim bMode As Boolean = FileTypeExtensions.FileExtensions
+        Dim ix As Integer
+
+        LookupImageIndex(ClipRegionHelpers.PointerImageName, ix)
+        SetCaptionImage(ix, bMode, firstCaption)
+        bMode = LayerMode.IsActive
+        LookupImageIndex(ClipRegionHelpers.LayerImageName, ix)
+        SetCaptionImage(ix, bMode, secondCaption)
+        PaintLabelB.Invalidate()
+        bMode = BitmapCache.ObjectMoveActive
+        LookupImageIndex(ClipRegionHelpers.ObjectImageName, ix)
+        SetCaptionImage(ix, bMode, mouseLeftCount)
+        PaintLabelC.Invalidate()
+        bMode = HandToolMode.IsActive
+        LookupImageIndex(ClipRegionHelpers.HandImageName, ix)
+        SetCaptionImage(ix, bMode, fourthCaption)
+        PaintLabelD.Invalidate()
+        PaintLabelA.Invalidate()
+        PaintLabelB.Invalidate()
+        PaintLabelC.Invalidate()
+        PaintLabelD.Invalidate()
+    End Sub
+
+    Friend Sub DisposeGraphics()
+        ' Setting each field to Nothing makes repeated calls skip objects already released.
+        If pageGraphics IsNot Nothing Then pageGraphics.Dispose() : pageGraphics = Nothing
+        If previewImage IsNot Nothing Then previewImage.Dispose() : previewImage = Nothing
+    End Sub
+
+    Friend Sub ReplacePrimaryButton()
+        Dim RefPoint As Point
+        replacementControl = New ActionControl
+        replacementControl.Visible = False
+        replacementControl.Parent = Me
+        With applyButton
+            RefPoint.X = .Bounds.Left + .Bounds.Width \ 2
+            RefPoint.Y = .Bounds.Top + .Bounds.Height \ 2
+        End With
+        replacementControl.Bounds = New Rectangle(RefPoint, New Size(1, 1))
+        replacementControl.Anchor = PrimaryButton.Anchor
+        ' The new control takes the old button's Anchor and TabIndex, so resizing and tab order
+        ' behave as before.
+        replacementControl.TabIndex = PrimaryButton.TabIndex
+        replacementControl.SendToBack()
+        replacementControl.Visible = True
+        ' PrimaryButton is Nothing from here on, and no later code may use it.
+        PrimaryButton.Dispose()
+        PrimaryButton = Nothing
+    End Sub
+
+    Friend Sub ClearPendingState()
+    End Sub
+
+    Friend Sub Control_GotFocus(ByVal Sender As Object, ByVal e As EventArgs) Handles MainToolBar.GotFocus, SecondaryToolBar.GotFocus, PrimaryScrollBar.GotFocus, SecondaryScrollBar.GotFocus, StatusLabel.GotFocus
+        If isClosing = True Then Exit Sub
+        ' Focus changes made during closing or a layer move or copy do not replace the tracked
+        ' control.
+        If bInLyrMoveOrCopy = True Then Exit Sub
+        Dim contrl As Control
+        contrl = CType(Sender, Control)
+        ' A focused page scroll bar is recorded as the page host, so the page itself counts as
+        ' focused.
+        If contrl Is PrimaryScrollBar Then
+            contrl = pageHost
+        End If
+        focusedControl = contrl
+        FocusHelpers.TrackFocus(1, contrl, focusTracker, focusedControl)
+        DeactivateHelper.SetActive(True)
+        ' The status context is the form name and the control name joined by a hyphen.
+        StatusHelpers.ShowContext(Me.Name & "-" & contrl.Name)
+    End Sub
+
+    Friend Sub UpdateRowHeight()
+        Dim textHeight As Integer
+        DglViewerHelpers.MeasureTextHeight(1, SizeTable.FontSizes(zoomIndex), 0, textHeight)
+        ' Three pixels above and four below the text. A text height of 13 gives rows 20 high.
+        rowHeight = 3 + textHeight + 4
+    End Sub
+
+    Friend Sub PrepareForm(ByVal Sender As Object, ByVal e As EventArgs)
+        Enabled = False
+        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        bDoZoomSizeToolBar = True
+        ' HostForm is set only for the duration of RunStep(5) and cleared right after.
+        SecureStreamState.HostForm = Me
+        ThreadHelper.RunStep(5)
+        SecureStreamState.HostForm = Nothing
+        LoadLayers()
+        BuildPages()
+        InitGraphics()
+        ReplacePrimaryButton()
+        ApplyFonts()
+        ConfigureControls()
+        UpdateModeControls()
+        savedCursor = Cursor
+        ' HandleResize does nothing until isLoaded is True. It is set before the final layout call
+        ' so that call can resize the header.
+        isLoaded = True
+        ' Control_GotFocus ignores focus changes until this flag is cleared.
+        bInLyrMoveOrCopy = False
+        HandleLayoutChanged(Nothing, New EventArgs())
+    End Sub
+
+    Friend Sub DrawMarker()
+        Dim newx As Integer
+        newx = CInt(ClipRegionHelpers.MarkerScale * SizeTable.FontSizes(zoomIndex) - 32.0F)
+        ' The left edge is clamped first and the right edge second. If keyStepFloor is smaller
+        ' than markerSize, the right clamp wins and newx goes negative.
+        If newx < 0 Then newx = 0
+        If newx + markerSize > keyStepFloor Then newx = keyStepFloor - markerSize
+        ' MarkerRow is 1-based and is shifted by the scroll position, like the rows in DrawPage.
+        Dim newy As Integer = (ClipRegionHelpers.MarkerRow - 1) * rowHeight - PrimaryScrollBar.Value
+        newy = CInt(newy + ClipRegionHelpers.MarkerOffset * rowHeight - 16.0F)
+        Dim RctBD As New Rectangle(newx, newy, markerSize, markerSize)
+        Dim Img As Image = Nothing
+        ' Each marker set reads its image index from a different source.
+        If ClipRegionHelpers.UseFirstMarkerSet Then Img = ColorBuffers.Icons.PrimaryMarkers.Images(IndexTable.MarkerIndex)
+        If Not ClipRegionHelpers.UseFirstMarkerSet Then Img = ColorBuffers.Icons.SecondaryMarkers.Images(ExportState.MarkerIndex)
+        pageGraphics.DrawImage(Img, RctBD)
+    End Sub
+
+    Friend Sub Control_MouseEnter(ByVal Sender As Object, ByVal e As EventArgs) Handles MainToolBar.MouseEnter, SecondaryToolBar.MouseEnter, PrimaryScrollBar.MouseEnter, SecondaryScrollBar.MouseEnter, StatusLabel.MouseEnter
+        ObjectMoveActions.UpdateStatus(True, True, True)
+        ShowControlTip(CType(Sender, Control))
+    End Sub
+
+    Friend Sub UpdateModeControls()
+        Dim bModals As Boolean
+        ' Mode settings 41 to 44 control the secondary, main, third and fourth buttons, their
+        ' captions and toolbars, in that order.
+        bModals = ModeSettings.ModeEnabled(41)
+        SecondaryToolBarButton.Enabled = bModals
+        firstCaption.Enabled = bModals
+        bModals = ModeSettings.ModeEnabled(42)
+        MainToolBarButton.Enabled = bModals
+        secondCaption.Enabled = bModals
+        bModals = ModeSettings.ModeEnabled(43)
+        ThirdToolBarButton.Enabled = bModals
+        mouseLeftCount.Enabled = bModals
+        bModals = ModeSettings.ModeEnabled(44)
+        FourthToolBarButton.Enabled = bModals
+        fourthCaption.Enabled = bModals
+        pageHost.Enabled = True
+        PrimaryScrollBar.Enabled = True
+        SecondaryScrollBar.Enabled = True
+        StatusLabel.Enabled = True
+        UpdateButtonImage(SecondaryToolBarButton, 0)
+        UpdateButtonImage(MainToolBarButton, 3)
+        UpdateButtonImage(ThirdToolBarButton, 6)
+        UpdateButtonImage(FourthToolBarButton, 9)
+        SecondaryToolBar.Enabled = ModeSettings.ModeEnabled(41)
+        MainToolBar.Enabled = ModeSettings.ModeEnabled(42)
+        thirdToolBar.Enabled = ModeSettings.ModeEnabled(43)
+        fourthToolBar.Enabled = ModeSettings.ModeEnabled(44)
+    End Sub
+
+    Friend Sub HandleResize(ByVal Sender As Object, ByVal e As EventArgs)
+        If isLoaded = True Then
+            ClipRegionHelpers.pageHeader.Size = DesktopBounds.Size
+            LayoutHelpers.ArrangeControls(11, 5)
+        End If
+    End Sub
+
+    Friend Sub ToolBar_MouseDown(ByVal Sender As Object, ByVal e As MouseEventArgs) Handles MainToolBar.MouseDown, SecondaryToolBar.MouseDown
+        ' Selecting on mouse down gives the toolbar focus, which Control_GotFocus then tracks.
+        CType(Sender, ToolBar).Select()
+    End Sub
+
+    Friend Sub StartRefreshTimer()
+        If ClipRegionHelpers.RefreshDisabled Then Exit Sub
+        ' At most one timer is created, and none while refresh is disabled.
+        If RefreshTimer IsNot Nothing Then Exit Sub
+
+        RefreshTimer = New System.Windows.Forms.Timer
+        RefreshTimer.Interval = 300
+        RefreshTimer.Enabled = True
+    End Sub
+
+    Friend Sub ToolBar_ButtonClick(ByVal Sender As Object, ByVal e As ToolBarButtonClickEventArgs) Handles MainToolBar.ButtonClick, SecondaryToolBar.ButtonClick
+        DeactivateHelper.SetActive(False)
+        CloseMenus()
+        ' The hover image is restored before the mode changes, so the button does not keep its
+        ' hover look.
+        If hoveredButton IsNot Nothing Then
+            UpdateButtonImage(hoveredButton, hoveredImageIndex) : hoveredButton = Nothing
+        End If
+
+        If e.Button Is SecondaryToolBarButton Then
+            ' If the click leaves the button raised, it is pushed back and nothing else runs.
+            ' Clicking the active mode's button therefore keeps that mode on instead of turning it
+            ' off.
+            If SecondaryToolBarButton.Pushed Then
+                SetModeItems(False, True, True, True)
+                AppWindowActions.ShowMainWindow(False, True)
+            End If
+            If SecondaryToolBarButton.Pushed = False Then
+                SecondaryToolBarButton.Pushed = True
+                Exit Sub
+            End If
+        End If
+
+        If e.Button Is MainToolBarButton Then
+            If MainToolBarButton.Pushed Then
+                SetModeItems(True, False, True, True)
+                LayerMoveActions.SetMode(False, True)
+            End If
+            If MainToolBarButton.Pushed = False Then
+                MainToolBarButton.Pushed = True
+                Exit Sub
+            End If
+        End If
+
+        If e.Button Is ThirdToolBarButton Then
+            If ThirdToolBarButton.Pushed Then
+                SetModeItems(True, True, False, True)
+                ObjectMoveActions.SetMode(False, True)
+            End If
+            If ThirdToolBarButton.Pushed = False Then
+                ThirdToolBarButton.Pushed = True
+                Exit Sub
+            End If
+        End If
+
+        If e.Button Is FourthToolBarButton Then
+            If FourthToolBarButton.Pushed Then
+                SetModeItems(True, True, True, False)
+                HandToolActions.SetMode(False, True)
+            End If
+            If FourthToolBarButton.Pushed = False Then
+                FourthToolBarButton.Pushed = True
+                Exit Sub
+            End If
+        End If
+    End Sub
+End Class

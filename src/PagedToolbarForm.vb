@@ -1,0 +1,34 @@
+Partial Friend Class PagedToolbarForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Each field is WithEvents, so Handles clauses follow the control it holds: assigning a new
+    ''' control moves those handlers to it, and assigning Nothing detaches them.
+    ''' </summary>
+    Friend WithEvents MainToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents MainToolBarButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents SecondaryToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents SecondaryToolBarButton As System.Windows.Forms.ToolBarButton
+    ''' <summary>
+    ''' User scrolling only moves Value up to Maximum minus LargeChange plus one, so paging should
+    ''' use that bound, not Maximum.
+    ''' </summary>
+    Friend WithEvents PrimaryScrollBar As System.Windows.Forms.VScrollBar
+    Friend WithEvents SecondaryScrollBar As System.Windows.Forms.VScrollBar
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents PrimaryButton As System.Windows.Forms.Button
+    Friend WithEvents SecondaryButton As System.Windows.Forms.Button
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents ThirdButton As System.Windows.Forms.Button
+    Friend WithEvents InfoLabel As System.Windows.Forms.Label
+    Friend WithEvents FourthButton As System.Windows.Forms.Button
+    Friend WithEvents PaintLabelA As System.Windows.Forms.Label
+    Friend WithEvents PaintLabelB As System.Windows.Forms.Label
+    Friend WithEvents PaintLabelC As System.Windows.Forms.Label
+    Friend WithEvents PaintLabelD As System.Windows.Forms.Label
+    Friend WithEvents PlainLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondPanel As System.Windows.Forms.Panel
+    Friend WithEvents HoverLabelA As System.Windows.Forms.Label
+    Friend WithEvents HoverLabelB As System.Windows.Forms.Label
+    Friend WithEvents HoverLabelC As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,577 @@
+Imports System.Drawing.Drawing2D
+Imports System.IO
+
+Module PictureLoader
+
+    ''' <summary>
+    ''' Reads shape and line records in the field order of the given file version, so every read
+    ''' here must match what that version wrote. With itemIndex -1 it reads a count and then the
+    ''' whole table from slot 1. Otherwise it reads one record into slot itemIndex.
+    ''' </summary>
+    Friend Sub ReadPenRecords(ByVal reader As BinaryReader, ByVal fileVersion As Integer, ByVal itemIndex As Integer, ByVal isPasted As Boolean, ByVal pasteLink As Integer)
+        Dim lineWidth As Single
+        Dim lastIndex As Integer
+        Dim legacyAction As String = Nothing
+        Dim linked As TextRenderModule.PenStyle
+        Dim pen As TextRenderModule.PenStyle
+        Dim firstIndex As Integer
+        Dim dash As DashStyle
+        Dim linkedCount As Integer
+        Dim fillMode As Integer
+        Dim pointCount As Integer
+        Dim actionKind As Integer
+        Dim shapeType As Integer
+        Dim sourceIndex As Integer
+        Dim anchor As Integer
+        Dim i As Integer
+        Dim p As Integer
+        Dim mode As Integer
+
+        If itemIndex = -1 Then
+            PreviewSettings2.PreviewRevision = reader.ReadInt16()
+            ' The count must be between 0 and 7100, or error 4008 is raised. A count of 0 makes
+            ' the loop below run no times.
+            If PreviewSettings2.PreviewRevision < 0 OrElse PreviewSettings2.PreviewRevision > 7100 Then
+                Err.Raise(4008)
+            End If
+            PenArrays.ResizePens(PreviewSettings2.PreviewRevision)
+        End If
+        If itemIndex = -1 Then
+            firstIndex = 1
+            lastIndex = PreviewSettings2.PreviewRevision
+        End If
+        If itemIndex <> -1 Then
+            firstIndex = itemIndex
+            lastIndex = itemIndex
+        End If
+
+        linkedCount = 0
+        For i = firstIndex To lastIndex
+            shapeType = reader.ReadByte()
+            ' One pen structure is reused for every record, so each field is reset here. Otherwise
+            ' a field that this version or shape type skips would keep the previous record's
+            ' value.
+            pen.PointTypes = New Integer(0) {}
+            pen.PointValues = New Integer(0) {}
+            mode = 0
+            pen.LinkMode = mode
+            pen.LinkedIndex = -1
+            pen.LinkStart = -1
+            pen.LinkEnd = -1
+            pen.FillColor = Color.Black
+            pen.ArrowSize = 0
+            pen.StartCap = LineCap.Flat
+            pen.LineDashCap = DashCap.Flat
+            pen.EndCap = LineCap.Flat
+            pen.FillMode = 0
+            pen.FillIndex = -1
+            pen.FillOption = 0
+            pen.FillName = ""
+            pen.FillPath = ""
+            pen.PointMode = 0
+            pen.ShapeType = shapeType
+            pen.SubType = reader.ReadByte()
+            pen.ShapeId = reader.ReadInt16()
+            anchor = reader.ReadByte()
+            ' Files of version 8 or lower store alignment codes 1 and 2 the other way round, so
+            ' they are swapped to the current meaning.
+            If fileVersion <= 8 Then
+                If anchor = 2 Then
+                    anchor = 1
+                ElseIf anchor = 1 Then
+                    anchor = 2
+                End If
+            End If
+            pen.Alignment = anchor
+
+            If shapeType = 42 Then
+                If fileVersion >= 4 Then
+                    mode = reader.ReadByte()
+                    pen.LinkMode = mode
+                    ' A pasted record holds no linked index in the stream, so none is read and
+                    ' pasteLink is used instead.
+                    If Not isPasted Then
+                        pen.LinkedIndex = reader.ReadInt16()
+                    End If
+                    If isPasted Then
+                        pen.LinkedIndex = pasteLink
+                    End If
+                    If mode = 1 OrElse mode = 2 Then
+                        pen.LinkStart = reader.ReadInt16()
+                        pen.LinkEnd = reader.ReadInt16()
+                    End If
+                End If
+            End If
+            ' Records with link mode 2 carry no bounds, flip, rotation or fill data. The second
+            ' pass below copies those fields from the linked record.
+            If mode = 2 Then
+                linkedCount += 1
+            End If
+            If mode <> 2 Then
+                pen.Left = reader.ReadSingle()
+                pen.Top = reader.ReadSingle()
+                pen.Width = reader.ReadSingle()
+                pen.Height = reader.ReadSingle()
+            End If
+
+            If fileVersion <= 9 Then
+                pen.FlipHorizontal = False
+                pen.FlipVertical = False
+                pen.Locked = False
+                pen.Rotation = 0
+            End If
+            If fileVersion >= 10 AndAlso mode <> 2 Then
+                pen.FlipHorizontal = reader.ReadByte() <> 0
+                pen.FlipVertical = reader.ReadByte() <> 0
+                pen.Locked = reader.ReadByte() <> 0
+                pen.Rotation = reader.ReadInt16()
+            End If
+            If fileVersion <= 12 Then
+                pen.Hidden = False
+            End If
+            If fileVersion >= 13 Then
+                pen.Hidden = reader.ReadByte() <> 0
+            End If
+
+            ' Only shape types 23, 44 and 45 store a fill colour. All others keep the black
+            ' default.
+            ColorIO.ReadColor(reader, pen.LineColor)
+            Select Case shapeType
+                Case 23, 44, 45
+                    ColorIO.ReadColor(reader, pen.FillColor)
+            End Select
+
+            ' Up to version 4 the arrow size comes before the caps. From version 5 it comes after
+            ' them, so the two blocks cannot be merged.
+            If fileVersion <= 4 Then
+                dash = CType(reader.ReadInt32(), DashStyle)
+                pen.LineDash = dash
+                ' A solid line stores no dash or gap lengths, so 48 and 50 are used.
+                If dash = DashStyle.Solid Then
+                    pen.DashLength = 48
+                    pen.GapLength = 50
+                End If
+                If dash <> DashStyle.Solid Then
+                    pen.DashLength = reader.ReadInt16()
+                    pen.GapLength = reader.ReadInt16()
+                End If
+                If shapeType = 41 OrElse shapeType = 42 Then
+                    pen.ArrowSize = reader.ReadInt16()
+                End If
+                If shapeType = 42 Then
+                    pen.StartCap = CType(reader.ReadInt32(), LineCap)
+                    pen.LineDashCap = CType(reader.ReadInt32(), DashCap)
+                    pen.EndCap = CType(reader.ReadInt32(), LineCap)
+                End If
+            End If
+            If fileVersion >= 5 Then
+                dash = CType(reader.ReadInt32(), DashStyle)
+                pen.LineDash = dash
+                If dash = DashStyle.Solid Then
+                    pen.DashLength = 48
+                    pen.GapLength = 50
+                End If
+                If dash <> DashStyle.Solid Then
+                    pen.DashLength = reader.ReadInt16()
+                    pen.GapLength = reader.ReadInt16()
+                End If
+                If shapeType = 42 Then
+                    pen.StartCap = CType(reader.ReadInt32(), LineCap)
+                    pen.LineDashCap = CType(reader.ReadInt32(), DashCap)
+                    pen.EndCap = CType(reader.ReadInt32(), LineCap)
+                End If
+                If shapeType = 41 OrElse shapeType = 42 Then
+                    pen.ArrowSize = reader.ReadInt16()
+                End If
+            End If
+
+            If mode <> 2 Then
+                fillMode = reader.ReadByte()
+                pen.FillMode = fillMode
+                If fillMode = 1 Then
+                    pen.FillIndex = reader.ReadInt16()
+                End If
+                If fillMode = 2 Then
+                    pen.FillOption = reader.ReadByte()
+                    IOHelpers.ReadString(reader, pen.FillName)
+                    IOHelpers.ReadString(reader, pen.FillPath)
+                End If
+            End If
+
+            If fileVersion <= 10 Then
+                lineWidth = 1.0F
+            End If
+            If fileVersion >= 11 Then
+                lineWidth = reader.ReadSingle()
+            End If
+            ' A stored width of 0 is treated as 1.
+            If lineWidth = 0.0F Then
+                lineWidth = 1.0F
+            End If
+            pen.LineWidth = lineWidth
+
+            ' Up to version 14 a single action string was stored. A non-empty string becomes
+            ' action kind 9, with the string in both file fields.
+            If fileVersion <= 14 Then
+                IOHelpers.ReadString(reader, legacyAction)
+                If legacyAction.Length = 0 Then
+                    actionKind = 0
+                Else
+                    actionKind = 9
+                End If
+                pen.ActionKind = actionKind
+                pen.ActionName = ""
+                pen.ActionText = ""
+                pen.ActionFile = legacyAction
+                pen.ActionFileAlt = legacyAction
+            End If
+            If fileVersion >= 15 Then
+                pen.ActionKind = reader.ReadByte()
+                IOHelpers.ReadString(reader, pen.ActionName)
+                IOHelpers.ReadString(reader, pen.ActionText)
+                IOHelpers.ReadString(reader, pen.ActionFile)
+                IOHelpers.ReadString(reader, pen.ActionFileAlt)
+            End If
+
+            IOHelpers.ReadString(reader, pen.Caption)
+            pen.Layer = reader.ReadInt16()
+            pen.GroupId = reader.ReadInt16()
+
+            ' For shape type 46, mode is reused as the point mode. The link mode has already been
+            ' saved in pen.LinkMode. Files before version 3 always use point mode 1.
+            If shapeType = 46 Then
+                If fileVersion <= 2 Then
+                    mode = 1
+                End If
+                If fileVersion >= 3 Then
+                    mode = reader.ReadByte()
+                End If
+                pen.PointMode = mode
+                If mode = 2 Then
+                    pointCount = reader.ReadInt16()
+                    ' A negative count raises error 4008. A count of 0 gives empty arrays.
+                    If pointCount < 0 Then
+                        Err.Raise(4008)
+                    End If
+                    pen.PointTypes = New Integer(pointCount - 1) {}
+                    pen.PointValues = New Integer(pointCount - 1) {}
+                    ' Slot 0 is never read and stays 0, so a count of 5 reads 4 type/value pairs
+                    ' into slots 1 to 4.
+                    For p = 1 To pointCount - 1
+                        pen.PointTypes(p) = reader.ReadByte()
+                        pen.PointValues(p) = reader.ReadInt16()
+                    Next
+                End If
+            End If
+
+            RenderUtilities.CloneIntArrays(FontCatalog.Pens(i), pen)
+        Next
+
+        ' This runs only after every record is stored, because a linked record may point to a slot
+        ' later in the table. The source index is checked against the table bounds before it is
+        ' used.
+        If linkedCount > 0 Then
+            For i = firstIndex To lastIndex
+                If FontCatalog.Pens(i).LinkMode = 2 Then
+                    RenderUtilities.CloneIntArrays(pen, FontCatalog.Pens(i))
+                    sourceIndex = pen.LinkedIndex
+                    If sourceIndex < LBound(FontCatalog.Pens) OrElse sourceIndex > UBound(FontCatalog.Pens) Then
+                        Err.Raise(4008)
+                    End If
+                    RenderUtilities.CloneIntArrays(linked, FontCatalog.Pens(sourceIndex))
+                    pen.Left = linked.Left
+                    pen.Top = linked.Top
+                    pen.Width = linked.Width
+                    pen.Height = linked.Height
+                    pen.FlipHorizontal = linked.FlipHorizontal
+                    pen.FlipVertical = linked.FlipVertical
+                    pen.Locked = linked.Locked
+                    pen.Rotation = linked.Rotation
+                    pen.FillMode = linked.FillMode
+                    pen.FillIndex = linked.FillIndex
+                    pen.FillOption = linked.FillOption
+                    pen.FillName = linked.FillName
+                    pen.FillPath = linked.FillPath
+                    RenderUtilities.CloneIntArrays(FontCatalog.Pens(i), pen)
+                End If
+            Next
+        End If
+    End Sub
+
+    Friend Sub CopyIndexThreeValues(ByRef ticks As Long, ByRef offset As Integer, ByRef value As Integer, ByRef length As Short, ByRef channel As Byte)
+        ticks = AnimationCurves.Ticks(3)
+        offset = TrackOffsets.Offsets(3)
+        value = BeatTable.Values(3)
+        length = NoteTable.Lengths(3)
+        channel = ChannelState.Current
+    End Sub
+
+    ''' <summary>
+    ''' The item's name encodes what to draw. The first character is ignored, the next two digits
+    ''' are the layer code, and the rest is the shape index. For example, a name ending in "0312"
+    ''' draws shape 12 on layer code 3. A name that is too short or not numeric throws an exception.
+    ''' </summary>
+    Friend Sub PaintShapeByName(ByVal item As ItemControl, ByVal e As System.Windows.Forms.PaintEventArgs)
+
+        With item
+            Dim redraws As Integer = WindowState2.RedrawCount
+            Dim frameTime As Single = frameTick.FrameTime
+
+            WindowState2.RedrawCount = redraws + 1
+            frameTick.FrameTime = frameTime + 1
+            FontSettings.LastSize = redraws + CInt(frameTime)
+
+            Dim layer = CInt(.Name.Substring(1, 2))
+            Dim shapeIndex = CInt(.Name.Substring(3))
+            ' Codes 1 to 4 draw the shapes of the four layers and codes 5 to 8 draw their
+            ' outlines. Codes 9 and 10 do the same for the overlay. Any other code draws nothing.
+            Select Case layer
+                Case 1
+                    TimingState.Surface.BackLayer.DrawShape(shapeIndex, e.Graphics)
+                Case 2
+                    TimingState.Surface.MiddleLayer.DrawShape(shapeIndex, e.Graphics)
+                Case 3
+                    TimingState.Surface.FrontLayer.DrawShape(shapeIndex, e.Graphics)
+                Case 4
+                    TimingState.Surface.TextLayer.DrawShape(shapeIndex, e.Graphics)
+                Case 5
+                    TimingState.Surface.BackLayer.DrawOutline(shapeIndex, e.Graphics)
+                Case 6
+                    TimingState.Surface.MiddleLayer.DrawOutline(shapeIndex, e.Graphics)
+                Case 7
+                    TimingState.Surface.FrontLayer.DrawOutline(shapeIndex, e.Graphics)
+                Case 8
+                    TimingState.Surface.TextLayer.DrawOutline(shapeIndex, e.Graphics)
+                Case 9
+                    TimingState.Surface.OverlayLayer.DrawShape(shapeIndex, e.Graphics)
+                Case 10
+                    TimingState.Surface.OverlayLayer.DrawOutline(shapeIndex, e.Graphics)
+            End Select
+
+        End With
+
+    End Sub
+
+    Friend Sub UpdateViewState()
+
+        DepthCounter.Depth += 1
+
+        ' Layout and panels are always refreshed. The heavier recalculation steps are skipped
+        ' while playback or streaming is active.
+        Dim blVideoPlaying = ItemSizing.IsPlaying Or MediaState.IsStreaming
+
+        LayoutManager.RefreshLayout()
+        PanelManager.ArrangePanels()
+
+        If Not blVideoPlaying Then
+            CellGeometry.Recalculate()
+
+            StageTracker.Mark(9, 1)
+
+            OverlayController.AllocateFlags(ClipRegionHelpers.PixelCount)
+
+            StageTracker.Mark(9, 2)
+
+            PanelLayout.Arrange()
+
+            StageTracker.Mark(9, 3)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Loads a rich-text record into the notes box. failed is set to True when any step raises an
+    ''' error, after the user has been shown a message.
+    ''' </summary>
+    Friend Sub LoadRtfDocument(ByVal recordIndex As Integer, ByRef failed As Boolean)
+
+        Dim stream As MemoryStream = Nothing
+
+        PreviewSettings.LoadCount += 1
+
+        ' Any error goes to ErrorHandler, which captures it and resumes at HandleError.
+        ' HandleError cleans up and then falls through to LoadFailed.
+        On Error GoTo ErrorHandler
+
+        ImageRenderer2.WriteRecord(recordIndex, stream)
+
+        Dim box As New System.Windows.Forms.RichTextBox
+
+        ' Rewinding ensures loading starts at the first byte, whatever position WriteRecord left
+        ' the stream in.
+        stream.Position = 0
+        box.LoadFile(stream, RichTextBoxStreamType.RichText)
+        stream.Close()
+        stream = Nothing
+
+        FormHost.Editor.NotesBox.Rtf = box.Rtf
+        If ViewOptions.ShowNotes Then
+            FormHost.Editor.NotesPanel.Visible = True
+            FormHost.Editor.NotesPanel.BringToFront()
+        End If
+        failed = False
+        ' Jumps over LoadFailed so that failed stays False on success.
+        GoTo Finish
+
+LoadFailed:
+        failed = True
+
+Finish:
+        ' box is Nothing if the error came before it was created. It is disposed on both the
+        ' success and failure paths.
+        If box IsNot Nothing Then
+            box.Dispose()
+            box = Nothing
+        End If
+        Return
+
+HandleError:
+        On Error Resume Next
+
+        ErrorState.Reset()
+
+        PageCacheTools.Release()
+
+        Call AudioPlayer.CloseStream(stream)
+
+        Dim message = TextMeasurer.GetText(CellValue.LoadErrorId, MessageSet.DocumentError, True)
+
+        MsgBox(message, MsgBoxStyle.Exclamation)
+
+        GoTo LoadFailed
+
+ErrorHandler:
+        ErrorTrap.Capture()
+        Resume HandleError
+
+    End Sub
+
+    ''' <summary>
+    ''' The stream is passed ByRef, so the caller's variable is cleared. Nothing is a no-op, and
+    ''' errors raised by Close are ignored.
+    ''' </summary>
+    Friend Sub CloseStream(ByRef stream As System.IO.Stream)
+
+        CallCounter.Calls += 1
+
+        On Error Resume Next
+
+        If stream IsNot Nothing Then
+            stream.Close()
+            stream = Nothing
+        End If
+
+    End Sub
+
+    Friend Sub InvalidateCanvas()
+        ' The frame is reset even when the display is hidden.
+        frameTick.CurrentFrame = -1
+        If DisplayState.IsVisible() Then
+            With ProjectInfo.HostForm
+                .Canvas.Invalidate()
+                ' Update paints the canvas right away instead of waiting for the next paint
+                ' message.
+                .Canvas.Update()
+            End With
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Returns an item's action settings from the table that matches its type code. Types 11 and 21
+    ''' share one table, and types 23, 31, 42, 44 and 45 all read from the pen table. Unknown types
+    ''' return kind 0 and empty strings. itemIndex is not range-checked here.
+    ''' </summary>
+    Friend Sub GetItemFields(ByVal itemType As Integer, ByVal itemIndex As Integer, ByRef actionKind As Integer, ByRef actionName As String, ByRef actionText As String, ByRef actionFile As String, ByRef actionFileAlt As String)
+
+        Select Case itemType
+            Case 1
+                With FontCatalog.Qualities(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case 2
+                With TableDefaults.Columns(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case 3
+
+                With ScaleTable.Scales(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case 11, 21
+                With FontStyleTable.FontEntries(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case 22
+                With TextStyleTable.Styles(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case 23, 31, 42, 44, 45
+                With FontCatalog.Pens(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case Is = 43
+                With ListCache.Items(itemIndex)
+                    actionKind = .ActionKind
+                    actionName = .ActionName
+                    actionText = .ActionText
+                    actionFile = .ActionFile
+                    actionFileAlt = .ActionFileAlt
+                End With
+            Case Else
+                actionKind = 0
+                actionName = ""
+                actionText = ""
+                actionFile = ""
+                actionFileAlt = ""
+
+        End Select
+
+    End Sub
+
+    Friend Sub ApplyLayerSettings(ByVal layer As Integer)
+
+        CallCounter.Calls += 1
+
+        IOHelpers.ApplyValue(DisplaySettings.MainLayer, layer)
+        IOHelpers.ApplyValue(GridSettings.GridLayer, layer)
+        IOHelpers.ApplyValue(ExportOptions.ExportLayer, layer)
+
+    End Sub
+
+    Friend Sub AdvanceLayout()
+
+        DeviceSettings.LastElapsed += 1
+        PrintLayout.PageScale += 1
+        ' Offset is recomputed from the current base and delta on each call. It is not
+        ' accumulated.
+        RecordHeader.Offset = ScaleTracker.BaseValue + ScaleTracker.Delta
+
+    End Sub
+
+End Module

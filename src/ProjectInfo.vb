@@ -1,0 +1,11 @@
+Module ProjectInfo
+    Friend ToolBarHost As ToolBarHostForm
+    Friend Const MaxProjectNameLength As Integer = 59
+    Friend ProjectIds As Integer()
+    Friend Const FirstProject As Integer = 1
+    Friend ProjectCode As String = "51829"
+    ''' <summary>
+    ''' SessionFile saves indices 1 to 8. Index 0 is not stored in the session.
+    ''' </summary>
+    Friend ProjectList(8) As String
+End Module

@@ -1,0 +1,117 @@
+Module TalkingBookTools
+    ''' <summary>
+    ''' Preserve keeps the words already stored; the new upper bound is WordCount, so the array
+    ''' holds WordCount + 1 slots.
+    ''' </summary>
+    Friend Sub MakeListOfPhoneticWords(ByRef WordArray() As String, ByVal WordCount As Integer)
+        ReDim Preserve WordArray(WordCount)
+    End Sub
+    Friend Sub CountValidSlots(ByVal FileNumber As Integer, ByRef FileNameCount As Integer)
+        Dim ValidCount As Integer
+        Dim Counter As Integer
+        ' Visits slots 1, 6, 11 … 76, which is 16 slots. A slot counts only when it has a file
+        ' name and a file number other than -1.
+        For Counter = 1 To 80 Step 5 'Check all possible file names for each of the file variables
+            If ToolbarStrings.FileNames(FileNumber).FileName(Counter) <> 0 Then
+                If ToolbarStrings.FileNames(FileNumber).FileNumber(Counter) <> -1 Then
+                    ValidCount += 1
+                End If
+            End If
+        Next
+        FileNameCount = ValidCount
+    End Sub
+    Friend Sub PlayWaveSoundDevice(ByVal device As Integer, ByVal iCommand As Integer, ByRef Result As Integer)
+        ' When FMOD sounds are off, nothing is sent and the result is reported as success (0).
+        If UseFMODSounds = True Then
+        Else
+            Result = 0
+            Exit Sub
+        End If
+        ' For a command other than 1 or 2, dwFrom keeps whatever value an earlier call left in the
+        ' shared parameters.
+        If iCommand = 1 Then
+            mciPlayParams.dwFrom = 0
+        End If
+        If iCommand = 2 Then
+            mciPlayParams.dwFrom = 9
+        End If
+        Result = ColorBuffers.mciSendCommandSet(device, 2061, 1026, mciPlayParams)
+        If Result = 0 Then      'Successfully completed
+            Exit Sub
+        End If
+        If (Result <> 0) Then
+            MediaPlaybackHelpers.ReportMciError(device, ErrorMessageStrings(5), Result)
+        End If
+    End Sub
+    Friend Sub CaptureScreen()
+        Dim ScreenHeight As Integer
+        Dim ScreenWidth As Integer
+        ' The bitmap takes its size from the picture box client area and its resolution from
+        ' MainGraphics.
+        ScreenWidth = TimingState.ScreenGrabForm.MainPictureBox.ClientRectangle.Width
+        ScreenHeight = TimingState.ScreenGrabForm.MainPictureBox.ClientRectangle.Height
+        'Create the bmp correctly within the MainPictureBox
+        ImageSettings.GrabBitmap = New System.Drawing.Bitmap(ScreenWidth, ScreenHeight, TimingState.ScreenGrabForm.MainGraphics)
+        'Create the graphics object from the bitmap to allow 'very' fast sizing of bitmap
+        GrabGraphic = Graphics.FromImage(ImageSettings.GrabBitmap)
+        'Set the faster mode for stretching and compressing the bitmaps as the screen is grabbed
+        GrabGraphic.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceOver
+        GrabGraphic.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighSpeed
+        GrabGraphic.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor
+        GrabGraphic.PageUnit = GraphicsUnit.Display
+        GrabGraphic.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.None
+        GrabGraphic.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.None
+        Show_Mouse_Cursor()    'Screen grab forces it to disappear
+        Grab_Screen(ImageSettings.GrabBitmap, GrabGraphic, 2)
+    End Sub
+    Friend Function Get_Mem_Size() As String
+        Dim memtext As String = ""
+        Dim ArrayInt(5) As Integer
+        ArrayInt(0) = 21
+        ArrayInt(1) = 13
+        ArrayInt(2) = 13
+        ArrayInt(3) = 10
+        ArrayInt(4) = 11
+        ArrayInt(5) = 9
+        Dim HexArray(0) As Integer
+        HexArray(0) = 136
+        Dim ArrayString(2) As Integer
+        ArrayString(0) = 11
+        ArrayString(1) = 30
+        ArrayString(2) = 11
+        Dim Count As Integer
+        For Count = 0 To ArrayInt.Length - 1
+            memtext &= ChrW(ArrayInt(Count) + 90)
+        Next
+        memtext &= ChrW(HexArray(0) - 90)
+        For Count = 0 To ArrayString.Length - 1
+            memtext &= ChrW(ArrayString(Count) + 90)
+        Next
+        Return memtext
+    End Function
+    ''' <summary>
+    ''' Maps calculation_value from the range range_start to space_available onto startpos to
+    ''' endpos. For example, 50 in 0–100 onto 10–210 gives 10 + 50*200/100 = 110.
+    ''' </summary>
+    Friend Function Bar_Fraction(ByVal calculation_value As Integer, ByVal range_start As Integer, ByVal space_available As Integer, ByVal startpos As Integer, ByVal endpos As Integer) As Integer
+        Dim intermediate As Integer
+        ' space_available must differ from range_start, otherwise the division gives NaN or
+        ' Infinity and CInt throws. CInt rounds halves to even.
+        intermediate = startpos + CInt(((calculation_value - range_start) * (endpos - startpos)) / (space_available - range_start))
+        ' Clamps out-of-range input to the ends. This assumes startpos <= endpos.
+        If intermediate < startpos Then intermediate = startpos
+        If intermediate > endpos Then intermediate = endpos
+        Bar_Fraction = intermediate
+    End Function
+    ''' <summary>
+    ''' Converts a percentage to a rate: 150 becomes 1.5. A zero percentage is replaced by
+    ''' control_type.
+    ''' </summary>
+    Friend Sub ConvertPercentToRate(ByVal audio_control_number As Integer, ByVal control_type As Integer, ByRef paracontrol_value As Double)
+        Dim intermediate As Double
+        intermediate = audio_control_number
+        intermediate = intermediate / 100
+        paracontrol_value = intermediate
+        If paracontrol_value = 0 Then paracontrol_value = control_type
+    End Sub
+End Module

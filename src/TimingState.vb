@@ -1,0 +1,26 @@
+Module TimingState
+    Friend Const TimerInterval As Integer = 9
+    Friend LastErrorText As String
+    Friend TickIndex As Integer
+    Friend Const SampleCount As Integer = 16
+    Friend TickValues As Long()
+    Friend Const LeftMargin As Integer = 69
+    Friend Const TopMargin As Integer = 80
+    Friend CurrentLabel As String
+    Friend FrameIndex As Integer
+    Friend ActiveFlags As Boolean()
+    Friend MainWindow As MainForm
+    Friend TimingText As String
+    Friend Const RetryCount As Integer = 6
+
+    ''' <summary>
+    ''' Returns nonzero on success. The counter is in performance-counter ticks, not milliseconds.
+    ''' </summary>
+    Friend Declare Function QueryPerformanceCounter Lib "kernel32" (ByRef counter As Long) As Integer
+
+    Friend FontSize As Single = 22.0F
+    ''' <summary>
+    ''' Holds 2000 elements, indices 0 to 1999.
+    ''' </summary>
+    Friend Timings(1999) As Integer
+End Module
