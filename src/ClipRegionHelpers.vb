@@ -540,6 +540,7 @@ Module ClipRegionHelpers
 	Friend LegendItemIds(40) As Integer
 	Friend LegendItemVisible(40) As Boolean
 	Friend ToolButtonIds(10) As Integer
+	Friend SlotValues(40) As Integer
 	''' <summary>
 	''' There are 19 entries, indices 0 to 18. The sequence is 0.25, then 0.3 through 2.0 in steps
 	''' of 0.1, so 1.0F is at index 8 and 2.0F at index 18.

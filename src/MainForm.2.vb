@@ -132,7 +132,7 @@ Partial Friend Class MainForm
 		End If
 	End Sub
 	
-	Friend Sub OnPlayStateChanged(ByVal Sender As Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles MediaPlayer1.PlayStateChange, MediaPlayer2.PlayStateChange, MediaPlayer3.PlayStateChange, MediaPlayer4.PlayStateChange
+	Friend Sub OnPlayStateChanged(ByVal Sender As Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles PrimaryPlayer.PlayStateChange, SecondaryPlayer.PlayStateChange, PreviewPlayer.PlayStateChange, BackupPlayer.PlayStateChange
 		
 		'find the player that raised the event
 		Dim index As Integer

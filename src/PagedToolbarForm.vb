@@ -31,4 +31,5 @@ Partial Friend Class PagedToolbarForm
     Friend WithEvents HoverLabelA As System.Windows.Forms.Label
     Friend WithEvents HoverLabelB As System.Windows.Forms.Label
     Friend WithEvents HoverLabelC As System.Windows.Forms.Label
+    Friend WithEvents BlinkTimer As System.Windows.Forms.Timer
 End Class

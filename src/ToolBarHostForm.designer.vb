@@ -25,4 +25,7 @@ Partial Friend Class ToolBarHostForm
     Friend WithEvents SaveButton As System.Windows.Forms.ToolBarButton
     Friend WithEvents ActionButton As System.Windows.Forms.Button
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents ContentTree As System.Windows.Forms.TreeView
+    Friend WithEvents LayoutToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents SwitchToolBar As System.Windows.Forms.ToolBar
 End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' The drawing that is open.
+''' </summary>
+Friend Class DrawingProject
+End Class

@@ -1,0 +1,3 @@
+Module FontSettings
+    Friend ChangeCount As Integer
+End Module

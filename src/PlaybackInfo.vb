@@ -1,0 +1,5 @@
+''' <summary>
+''' What is being played now.
+''' </summary>
+Friend Class PlaybackInfo
+End Class

@@ -1,0 +1,3 @@
+Module ScaleTracker
+    Friend Amount As Single
+End Module

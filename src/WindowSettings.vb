@@ -1,0 +1,3 @@
+Module WindowSettings
+    Friend CaptionIndex As Integer
+End Module
