@@ -192,7 +192,7 @@ Partial Friend Class MainForm
 		If TrackData.PrimaryPending Then
 			deviceReady = True
 			If DepthCounter.ActiveDeviceId <> Integer.MinValue Then
-				DeviceStatus.GetState(DepthCounter.ActiveDeviceId, deviceState)
+				MiscUtilities.GetDeviceStatus(DepthCounter.ActiveDeviceId, deviceState)
 				If deviceState = 526 Then
 					deviceReady = False
 				End If
@@ -329,7 +329,7 @@ Partial Friend Class MainForm
 			Dim slot As Integer
 			For slot = 1 To 5
 				If DeviceSlots.DeviceIds(slot) <> Integer.MinValue Then
-					DeviceStatus.GetState(DeviceSlots.DeviceIds(slot), deviceState)
+					MiscUtilities.GetDeviceStatus(DeviceSlots.DeviceIds(slot), deviceState)
 					If deviceState = 526 Then
 						canAdvance = False
 						Exit For
@@ -440,7 +440,7 @@ Partial Friend Class MainForm
 		
 		Dim deviceState As Integer
 		If SignalBuffers.SampleCount <> Integer.MinValue Then
-			DeviceStatus.GetState(SignalBuffers.SampleCount, deviceState)
+			MiscUtilities.GetDeviceStatus(SignalBuffers.SampleCount, deviceState)
 			If deviceState = 526 Then
 				isValid = False
 			End If

@@ -379,7 +379,7 @@ Partial Friend Class MainForm
         ' that point skips EndLoop.
         Do
             SeekTrack(slot, part)
-            NativeTimer.QueryCounter(startTicks)
+            HighResTimer.QueryCounter(startTicks)
             Do
                 Application.DoEvents()
                 If Not PlayingLoop Then Exit Sub
@@ -391,7 +391,7 @@ Partial Friend Class MainForm
                 If speed = 1.0 Then extraDelay = 100
                 If speed = 2.0 Then extraDelay = 50
 
-                NativeTimer.QueryCounter(currentTicks)
+                HighResTimer.QueryCounter(currentTicks)
             Loop While currentTicks - startTicks < initialDelay + extraDelay
 
             ' Only the first pass waits the extra 100 ticks. After that, each pass waits only the

@@ -264,7 +264,7 @@ Module MediaPlaybackHelpers
 		End If
 
 
-		If deviceId <> Integer.MinValue Then result = MciCommands.mciSendCommandGeneric(deviceId, 2056, 2, SelectionBounds.GenericParams)
+		If deviceId <> Integer.MinValue Then result = MciNative.mciSendCommandGeneric(deviceId, 2056, 2, SelectionBounds.GenericParams)
 	End Sub
 
 	Sub BuildLengthTables(ByVal startAtSecondBreak As Boolean, ByVal excludeLastBreak As Boolean, ByVal firstNumber As Integer)
