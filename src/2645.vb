@@ -140,7 +140,7 @@ Module RegionRenderer
 
         ClipRegionHelpers.Graphics2.SetClip(clipRegion, CombineMode.Replace)
         Dim itemIndex As Integer = ClipRegionHelpers.ItemMap(regionIndex)
-        visible = TableDefaults.Columns(itemIndex).Visible
+        visible = TableDefaults.Columns(itemIndex).ShowAxes
         If visible Then
             If Not ClipRegionHelpers.clipEnabled Then
                 drawBackground = True

@@ -1,6 +1,11 @@
 Imports System.IO
 
 Module AppWindowActions
+    Friend BlockKeys As Integer()
+    Friend BlockVersions As Short()
+    Friend BlockFlags As Short()
+    Friend CurrentPageHandle As Integer
+    Friend StartTime As Long
     Friend Sub ShowMessageDialog()
         Dim Selected As Integer = ClipRegionHelpers.SelectedCount
         Dim MessageNumber As Integer
@@ -82,11 +87,11 @@ Module AppWindowActions
     End Sub
 
     Friend Sub ResetCryptoState()
-        CryptoState.ActiveSession = Nothing
+        CryptoState.CipherStream = Nothing
     End Sub
 
     Friend Sub ApplyRateSetting()
-        TimingState.ScreenGrabForm.WindowsMediaPlayer1.settings.rate = PlaybackRate
+        TimingState.ScreenGrabForm.WindowsMediaPlayer1.settings.rate = PlaybackSettings.Rate
     End Sub
 
     Friend Sub ReadTableOfContents(ByRef EntryCount As Integer, ByRef EntryTitles() As String, ByRef EntryFiles() As String, ByRef MarkCounts() As Short, ByRef EntryOffsets() As Integer, ByRef FirstValues() As Short, ByRef SecondValues() As Short, ByRef ThirdValues() As Short, ByRef FourthValues() As Short, ByRef TotalValues() As Short, ByRef HasTable As Boolean, ByRef Success As Boolean)

@@ -11,7 +11,7 @@ Friend Module AudioPlayback
         SelectionState.HasSelection = False
         ZoomState.IsZoomed = False
         LayoutSizes.IsCustom = False
-        ExportState.IsExporting = False
+        ExportOptions.IsExporting = False
         ImageFormatSettings.IsMultiPage = False
         ButtonDefaults.IsPressed = False
     End Sub
@@ -71,7 +71,7 @@ Friend Module AudioPlayback
         SampleDecoder.SetMode(decodeMode)
         StreamDecryptor.Open(buffer)
 
-        reader = New BinaryReader(SecureStreamState.CipherStream)
+        reader = New BinaryReader(CryptoState.CipherStream)
         buffer.Position = startPosition
 
         If isKind1 Then
@@ -233,7 +233,7 @@ MatchFound:
     Friend Sub RefreshStatus()
         ScoreUpdater.SetFlagForCode(StatusCodes.Current)
         StatusLine.Update(2, TitleInfo.Caption, PositionInfo.Text, LengthInfo.Text, ClosingCounter.Summary, RateInfo.Text)
-        If AutoPlay.Enabled Then
+        If AutoPlay.IsEnabled Then
             PlayerCommands.Send(3)
             MenuState.SetChecked(MenuCommands.Play, True)
         End If

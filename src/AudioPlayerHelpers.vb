@@ -50,7 +50,7 @@ Module AudioPlayerHelpers
         length = ImageFormatSettings.StripOffsets(last)
         skipped = 0
         For i = last To count - 1
-            skipped = skipped + HeaderTable.Sizes(i) + PaddingTable.Sizes(i) + ShapeLibraryPaths.Sizes(i)
+            skipped = skipped + HeaderTable.Sizes(i) + PaddingTable.Sizes(i) + ShapeLibraryPaths.ShapeSizes(i)
         Next
     End Sub
 
@@ -83,14 +83,14 @@ Module AudioPlayerHelpers
         caption = IndexTable.StatusLabel.Text
 
         If CaptionOptions.ShowFileName Then
-            caption = caption & " / " & Path.GetFileNameWithoutExtension(ScaleTracker.FilePath)
+            caption = caption & " / " & Path.GetFileNameWithoutExtension(ScaleTracker.CurrentFile)
         End If
 
         If TitleOptions.ShowVersion Then
             caption = caption & " / " & VersionInfo.Text.TrimEnd(New Char(-1) {})
         End If
         ScreenHelper.TitleLabel.Text = caption
-        TimingState.MainForm.Text = caption
+        TimingState.MainWindow.Text = caption
     End Sub
 
     Friend Sub AssignItemSlots()
@@ -148,10 +148,10 @@ Module AudioPlayerHelpers
 
         playPath = PlaybackState.CurrentFile
         If Path.GetFileNameWithoutExtension(soundPath).Length > 8 OrElse Path.GetExtension(soundPath) <> ".wav" Then
-            playPath = TempAudio.CopyToTempWav(soundPath)
+            playPath = Writer.CopyToTempWav(soundPath)
         End If
 
-        TimingState.MainForm.Player.URL = PlaybackState.CurrentFile
+        TimingState.MainWindow.Player.URL = PlaybackState.CurrentFile
         SplashState.IsVisible = True
 
         ImageEffects.ApplyTransition(1, AudioChannels.Effects)

@@ -55,72 +55,72 @@ Friend Module AudioUtilities
             ' The fields must be read in exactly this order and with these widths. Each version
             ' gate below changes which bytes follow, so reordering any read shifts every later
             ' field.
-            style.Delta = reader.ReadInt16 'delta
-            style.Kind = reader.ReadInt16 'type
-            style.Count = reader.ReadInt16 'count
-            style.Flags = reader.ReadInt16 'flags
+            style.X = reader.ReadInt16 'delta
+            style.Y = reader.ReadInt16 'type
+            style.Width = reader.ReadInt16 'count
+            style.Height = reader.ReadInt16 'flags
 
             If fileVersion <= 9 Then
-                style.Flag1 = False
-                style.Flag2 = False
-                style.Flag3 = False
-                style.Padding = 0
+                style.Bold = False
+                style.MultiLine = False
+                style.Wrap = False
+                style.Mode = 0
             End If
 
             ' Version 10 and later add three one-byte flags and an Int16, 5 bytes in all.
             If fileVersion >= 10 Then
-                style.Flag1 = (reader.ReadByte <> 0)
-                style.Flag2 = (reader.ReadByte <> 0)
-                style.Flag3 = (reader.ReadByte <> 0)
+                style.Bold = (reader.ReadByte <> 0)
+                style.MultiLine = (reader.ReadByte <> 0)
+                style.Wrap = (reader.ReadByte <> 0)
                 'padding
-                style.Padding = reader.ReadInt16
+                style.Mode = reader.ReadInt16
             End If
 
-            If fileVersion <= 7 Then style.Visible = True
-            If fileVersion >= 8 Then style.Visible = (reader.ReadByte <> 0)
+            If fileVersion <= 7 Then style.ShowAxes = True
+            If fileVersion >= 8 Then style.ShowAxes = (reader.ReadByte <> 0)
 
-            If fileVersion <= 13 Then style.Color1 = DefaultColors.Fill
-            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.Color1)
+            If fileVersion <= 13 Then style.AxisColor = DefaultColors.Fill
+            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.AxisColor)
 
-            ' Before version 14, Color2 and Color3 come back to back ahead of Style. From version
-            ' 14, Color1 and Color2 come first and Color3 follows Height.
+            ' Before version 14, GridColor and DrawColor come back to back ahead of LabelSpacing. From
+            ' version 14, AxisColor and GridColor come first and DrawColor follows Started.
             If fileVersion <= 13 Then
-                ColorIO.ReadColor(reader, style.Color2)
-                ColorIO.ReadColor(reader, style.Color3)
+                ColorIO.ReadColor(reader, style.GridColor)
+                ColorIO.ReadColor(reader, style.DrawColor)
             End If
 
-            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.Color2)
+            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.GridColor)
 
-            style.Style = reader.ReadByte
-            style.Width = reader.ReadInt16
-            style.Height = reader.ReadInt16
+            style.LabelSpacing = reader.ReadByte
+            style.Multiplier = reader.ReadInt16
+            style.Started = reader.ReadInt16
 
-            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.Color3)
+            If fileVersion >= 14 Then ColorIO.ReadColor(reader, style.DrawColor)
 
-            ' Before version 15 there is one string. A non-empty string sets Mode 9, an empty one
-            ' sets Mode 0, and the text fills Text3 and Text4.
+            ' Before version 15 there is one string. A non-empty string sets Status 9, an empty one
+            ' sets Status 0, and the text fills Text and Arguments.
             If fileVersion <= 14 Then
                 Dim text As String
                 StringIO.ReadString(reader, text)
-                style.Mode = If(text.Length = 0, 0, 9)
-                style.Text1 = ""
-                style.Text2 = ""
-                style.Text3 = text
-                style.Text4 = text
+                style.Status = If(text.Length = 0, 0, 9)
+                style.Name = ""
+                style.Caption = ""
+                style.Text = text
+                style.Arguments = text
             End If
 
             If fileVersion >= 15 Then
-                style.Mode = reader.ReadByte
-                StringIO.ReadString(reader, style.Text1)
-                StringIO.ReadString(reader, style.Text2)
-                StringIO.ReadString(reader, style.Text3)
-                StringIO.ReadString(reader, style.Text4)
+                style.Status = reader.ReadByte
+                StringIO.ReadString(reader, style.Name)
+                StringIO.ReadString(reader, style.Caption)
+                StringIO.ReadString(reader, style.Text)
+                StringIO.ReadString(reader, style.Arguments)
             End If
 
-            StringIO.ReadString(reader, style.Title)
+            StringIO.ReadString(reader, style.ClassName)
 
-            style.OffsetX = reader.ReadInt16
-            style.OffsetY = reader.ReadInt16
+            style.Option1 = reader.ReadInt16
+            style.Option2 = reader.ReadInt16
 
             TableDefaults.Columns(index) = style
 
@@ -344,7 +344,7 @@ Err1:
         On Error Resume Next
         'Cleanup
         TextDrawing.CloseStream(encodedStream)
-        StreamTools.CloseStreams(wavStream, writer)
+        MenuModule.CloseStreams(wavStream, writer)
         ExportStatus.Reset()
         PageCacheTools.Release()
         FileTools.SafeDelete(wavPath)
@@ -370,7 +370,7 @@ Err0:
         ItemTree.ExpandAll()
 
         'Scroll to the preview
-        With ProjectInfo.ToolBarForm
+        With ProjectInfo.ToolBarHost
 
             ' AutoScrollPosition reads back negative offsets but is set with positive ones.
             ' Subtracting Y adds the current scroll to Preview.Top, which gives the preview's

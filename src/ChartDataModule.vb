@@ -67,7 +67,7 @@ Module ChartDataModule
         On Error GoTo MANAGE_ERROR
 
         ResourceLoader.OpenResourceStream(stream, reader)
-        StreamHelpers.ReadResourceSections(stream, reader)
+        TextLayout.ReadResourceSections(stream, reader)
 
         succeeded = True
         Exit Sub
@@ -189,24 +189,24 @@ MANAGE_ERROR:
         For i = firstIndex To lastIndex
             ' These fields must be read in exactly the order they were written. A mismatch shifts
             ' every later field.
-            style.Left = reader.ReadInt16()
-            style.Top = reader.ReadInt16()
+            style.X = reader.ReadInt16()
+            style.Y = reader.ReadInt16()
             style.Width = reader.ReadInt16()
             style.Height = reader.ReadInt16()
-            TextIO.ReadText(reader, style.Caption)
-            TextIO.ReadText(reader, style.FontName)
-            style.Bold = reader.ReadByte() <> 0
-            style.Italic = reader.ReadByte() <> 0
-            style.FontSize = reader.ReadInt16()
-            ColorIO.ReadColor(reader, style.ForeColor)
-            ColorIO.ReadColor(reader, style.BackColor)
-            style.Alignment = reader.ReadByte()
-            TextIO.ReadText(reader, style.Tag)
-            style.AnchorX = reader.ReadInt16()
-            style.AnchorY = reader.ReadInt16()
-            TextIO.ReadText(reader, style.Format)
-            style.BorderStyle = reader.ReadInt16()
+            TextIO.ReadText(reader, style.Title)
+            TextIO.ReadText(reader, style.SubTitle)
+            style.ShowTitle = reader.ReadByte() <> 0
+            style.ShowSubTitle = reader.ReadByte() <> 0
             style.BorderWidth = reader.ReadInt16()
+            ColorIO.ReadColor(reader, style.BorderColor)
+            ColorIO.ReadColor(reader, style.FillColor)
+            style.Style = reader.ReadByte()
+            TextIO.ReadText(reader, style.Format)
+            style.Decimals = reader.ReadInt16()
+            style.TextAlign = reader.ReadInt16()
+            TextIO.ReadText(reader, style.Suffix)
+            style.MinValue = reader.ReadInt16()
+            style.MaxValue = reader.ReadInt16()
             MeasurementSet.Labels(i) = style
         Next i
 
@@ -290,7 +290,7 @@ MANAGE_ERROR:
 
         End If
 
-        StreamHelpers.ApplyDashPattern(dashStyle, lineWidth, lineColor, linePen)
+        TextLayout.ApplyDashPattern(dashStyle, lineWidth, lineColor, linePen)
 
     End Sub
     Friend Sub WriteText(ByVal writer As System.IO.BinaryWriter, ByVal text As String)

@@ -1,27 +1,27 @@
 Friend Module ChartHelpers
     Friend Sub AllocateStyleArrays(ByRef styles As ChartStyles.SeriesStyleArrays, ByVal groupCount As Integer, ByVal itemCount As Integer)
-        ReDim styles.GroupStart(groupCount)
-        ReDim styles.GroupEnd(groupCount)
-        ReDim styles.GroupKind(groupCount)
-        ReDim styles.LineWidth(itemCount)
-        ReDim styles.MarkerSize(itemCount)
-        ReDim styles.MarkerStyle(itemCount)
-        ReDim styles.LineStyle(itemCount)
-        ReDim styles.LineColor(itemCount)
-        ReDim styles.Dashes(itemCount)
-        ReDim styles.FillStyle(itemCount)
-        ReDim styles.HatchStyle(itemCount)
+        ReDim styles.Values(groupCount)
+        ReDim styles.Offsets(groupCount)
+        ReDim styles.Steps(groupCount)
+        ReDim styles.ScalesX(itemCount)
+        ReDim styles.ScalesY(itemCount)
+        ReDim styles.Kinds(itemCount)
+        ReDim styles.Orders(itemCount)
+        ReDim styles.LineColors(itemCount)
+        ReDim styles.DashStyles(itemCount)
+        ReDim styles.LineWidths(itemCount)
+        ReDim styles.Alphas(itemCount)
         ReDim styles.StartCaps(itemCount)
         ReDim styles.DashCaps(itemCount)
         ReDim styles.EndCaps(itemCount)
-        ReDim styles.Alpha(itemCount)
-        ReDim styles.Offset(itemCount)
-        ReDim styles.Order(itemCount)
-        ReDim styles.Visible(itemCount)
-        ReDim styles.FillColor(itemCount)
-        ReDim styles.ColorIndex(itemCount)
+        ReDim styles.MarkerSizes(itemCount)
+        ReDim styles.MarkerKinds(itemCount)
+        ReDim styles.FillAlphas(itemCount)
+        ReDim styles.ShowMarkers(itemCount)
+        ReDim styles.MarkerColors(itemCount)
+        ReDim styles.FillKinds(itemCount)
         ReDim styles.Filled(itemCount)
-        ReDim styles.MarkerColor(itemCount)
+        ReDim styles.FillColors(itemCount)
     End Sub
 
     Friend Sub ComputeSectionSize(ByVal index As Integer, ByVal length As Integer, ByRef size As Integer, ByVal minimum As Integer)
@@ -33,10 +33,10 @@ Friend Module ChartHelpers
         End With
 
         If sizeMode = 1 Then
-            size = CInt(length * FontCatalog.Fonts(fontIndex).CharWidth / ClipRegionHelpers.ZoomFactor)
+            size = CInt(length * FontCatalog.Fonts(fontIndex).CharWidth / DisplaySettings.ZoomFactor)
         End If
         If sizeMode = 2 Then
-            size = CInt(length / ClipRegionHelpers.ZoomFactor)
+            size = CInt(length / DisplaySettings.ZoomFactor)
         End If
 
         If size < minimum Then
@@ -47,10 +47,10 @@ Friend Module ChartHelpers
     Friend Sub ScaleCounts()
         Dim values() As Integer = LayoutSizes.BaseSizes
 
-        GridLayout.ColumnWidth = CInt(Fix(values(0) / ClipRegionHelpers.ZoomFactor))
-        TimingSettings.ScaledSize = CInt(Fix(values(1) / ClipRegionHelpers.ZoomFactor))
-        ItemSizing.ItemHeight = CInt(Fix(values(2) / ClipRegionHelpers.ZoomFactor))
-        MapDocumentSettings.LoadedCount = CInt(Fix(values(3) / ClipRegionHelpers.ZoomFactor))
+        GridLayout.ColumnWidth = CInt(Fix(values(0) / DisplaySettings.ZoomFactor))
+        TimingSettings.ScaledSize = CInt(Fix(values(1) / DisplaySettings.ZoomFactor))
+        ItemSizing.ItemHeight = CInt(Fix(values(2) / DisplaySettings.ZoomFactor))
+        MapDocumentSettings.LoadedCount = CInt(Fix(values(3) / DisplaySettings.ZoomFactor))
     End Sub
 
     Friend Sub ApplyTransparency(ByVal code As Integer, ByVal kind As Integer, ByRef itemColor As Color)

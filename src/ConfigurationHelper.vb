@@ -107,9 +107,9 @@ Module ConfigurationHelper
             record.Y = reader.ReadInt16
             record.Width = reader.ReadInt16
             record.Height = reader.ReadInt16
-            BinaryText.ReadString(reader, record.Text)
-            record.Start = reader.ReadInt32
-            record.Length = reader.ReadInt32
+            BinaryText.ReadString(reader, record.Content)
+            record.Delay = reader.ReadInt32
+            record.Limit = reader.ReadInt32
             SlideStore.Records(recordLoop) = record
 
         Next

@@ -5,5 +5,7 @@ Module Counters2
     ''' </summary>
     Friend Current As Integer
     Friend Total As Integer
+    Friend LastPageIndex As Integer
+    Friend Pending As Integer
 
 End Module

@@ -12,4 +12,5 @@ Module CryptoState
     Friend Const OverlayOpacity As Single = 0.5F
     Friend BlockIndex As Integer
     Friend PanelColor As Color = Color.FromArgb(255, 216, 216, 216)
+    Friend KeyIndex As Integer
 End Module

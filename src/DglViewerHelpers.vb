@@ -28,7 +28,7 @@ Module DglViewerHelpers
                         End With
                     Case 2
                         With TableDefaults.Columns(objectIndex)
-                            isVisible = (.ForeColor.A = 255) And (.BackColor.A = 255) And (.PageColor.A = 255)
+                            isVisible = (.GridColor.A = 255) And (.AxisColor.A = 255) And (.DrawColor.A = 255)
                         End With
                     Case 3, 5, 6, 7
                         isVisible = True
@@ -271,11 +271,11 @@ Module DglViewerHelpers
             isHeaderRead = True
             ' These are read from module tables after both chunk reads, and only sections 1 and 3
             ' are returned.
-            firstOffset = ShapeBuffers.Offsets(1)
+            firstOffset = ShapeBuffers.ShapeOffsets(1)
             firstLength = SectionLengths.Values(1)
             firstPaletteIndex = ThemeColors.PaletteIndices(1)
             firstKind = SectionKinds.Values(1)
-            thirdOffset = ShapeBuffers.Offsets(3)
+            thirdOffset = ShapeBuffers.ShapeOffsets(3)
             thirdLength = SectionLengths.Values(3)
             thirdPaletteIndex = ThemeColors.PaletteIndices(3)
             thirdKind = SectionKinds.Values(3)
@@ -288,7 +288,7 @@ Module DglViewerHelpers
                 Else
                     GoTo CloseFile
                 End If
-                Call MiscUtilities.ExtractVerifiedBlock(fileStream, 1, 0, 0, 2, -1, ShapeBuffers.Offsets(2), PackedSizes.Values(2), 0, 0, SectionChecksums.Values(2), 0, pageStream)
+                Call MiscUtilities.ExtractVerifiedBlock(fileStream, 1, 0, 0, 2, -1, ShapeBuffers.ShapeOffsets(2), PackedSizes.Values(2), 0, 0, SectionChecksums.Values(2), 0, pageStream)
                 pageStream.Position = 0
                 pageReader = New System.IO.BinaryReader(pageStream)
                 Call BinaryCodec.ReadLengthPrefixedString(pageReader, 9, signature, signatureVersion)
@@ -393,7 +393,7 @@ ErrorHandler:
                         Call Navigator.GoToPage(targetPage, True)
                         GoTo JumpedToPage
                     End If
-                    If (PauseState.IsPaused = True) Then
+                    If (ClipRegionHelpers.IsPaused = True) Then
                         ' This inner loop has no other exit. Paused playback waits until the
                         ' palette is no longer loaded and then counts as a page jump.
                         Do
@@ -442,7 +442,7 @@ Redraw:
         ' Only one timer is ever created, and later calls leave the running one as it is.
         If (RefreshScheduler.RefreshTimer Is Nothing) = False Then Exit Sub
         RefreshScheduler.RefreshTimer = New System.Windows.Forms.Timer
-        AddHandler RefreshScheduler.RefreshTimer.Tick, AddressOf FormEvents.OnFormActivated
+        AddHandler RefreshScheduler.RefreshTimer.Tick, AddressOf Gui.OnFormActivated
         ' 100 ms gives about ten ticks a second, each calling OnFormActivated.
         RefreshScheduler.RefreshTimer.Interval = 100
         RefreshScheduler.RefreshTimer.Enabled = True
@@ -462,7 +462,7 @@ Redraw:
             numObjectColors = ClipRegionHelpers.COLORONOFF
         End If
         If pageColorsType = 3 Then
-            numObjectColors = ClipRegionHelpers.COLOR2ONOFF
+            numObjectColors = ClipRegionHelpers.Color2OnOffCount
         End If
 
         ' ReDim drops the previous contents, and entries run from 0 to numObjectColors.

@@ -13,4 +13,11 @@ Module DisplaySettings
     Friend Const UnsetValue As Integer = Integer.MinValue
     Friend HighlightColor As Color = Color.FromArgb(255, 255, 255, 225)
     Friend VisibleItems(50) As Boolean
+    Friend CompactFormSize As Size
+    Friend MainLayer As Integer
+    Friend RefreshCount As Integer
+    Friend UpdateCount As Integer
+    Friend ZoomLevel As Single
+    Friend TopPanel As Panel
+    Friend Window As Form
 End Module

@@ -14,4 +14,6 @@ Module DrawingSettings
     ''' This is a Friend array, so any code can change its elements even though the field is shared.
     ''' </summary>
     Friend MarkerCodes As Single() = New Single() {87.0F, 77.0F, 68.0F, 77.0F, 45.0F, 67.0F, 77.0F, 71.0F, 68.0F}
+    Friend ColumnCount As Integer
+    Friend FpsMultiplier As Short
 End Module

@@ -56,7 +56,7 @@ Module EntryHelpers
         holes = Nothing
 
         If Not uncovered.IsEmpty(DrawContext.Target) Then
-            brush = New SolidBrush(TimingState.MainForm.Canvas.BackColor)
+            brush = New SolidBrush(TimingState.MainWindow.Canvas.BackColor)
             DrawContext.Target.FillRectangle(brush, area)
             brush.Dispose()
             brush = Nothing
@@ -112,7 +112,7 @@ Module EntryHelpers
             Case 2
                 position = ClipRegionHelpers.ObjectCount + 1
                 If position <= 6000 Then
-                    PairValidator.IsPairInTable(kind, index, valid)
+                    TextLayout.IsPairInTable(kind, index, valid)
                     If valid Then
                         ClipRegionHelpers.ObjectKinds(position) = kind
                         ClipRegionHelpers.ObjectIndexes(position) = index
@@ -122,7 +122,7 @@ Module EntryHelpers
             Case 3
                 position = ClipRegionHelpers.TileCount + 1
                 If position <= 4115 Then
-                    PairValidator.IsPairInTable(kind, index, valid)
+                    TextLayout.IsPairInTable(kind, index, valid)
                     If valid Then
                         ClipRegionHelpers.TileKinds(position) = kind
                         ClipRegionHelpers.TileIndexes(position) = index
@@ -132,7 +132,7 @@ Module EntryHelpers
             Case 4
                 position = ClipRegionHelpers.MarkerCount + 1
                 If position <= 1001 Then
-                    PairValidator.IsPairInTable(kind, index, valid)
+                    TextLayout.IsPairInTable(kind, index, valid)
                     If valid Then
                         ClipRegionHelpers.MarkerKinds(position) = kind
                         ClipRegionHelpers.MarkerIndexes(position) = index
@@ -141,7 +141,7 @@ Module EntryHelpers
                 End If
             Case 5
                 If ClipRegionHelpers.BackgroundKind = 0 Then
-                    PairValidator.IsPairInTable(kind, index, valid)
+                    TextLayout.IsPairInTable(kind, index, valid)
                     If valid Then
                         ClipRegionHelpers.BackgroundKind = kind
                         ClipRegionHelpers.BackgroundIndex = index
@@ -174,13 +174,13 @@ Module EntryHelpers
     Friend Sub ApplyZoom(ByVal mode As Integer, ByVal index As Integer, ByRef x As Single, ByRef y As Single)
         If mode = 1 Then
             Dim sizeScale As Single = FontCatalog.Sizes(index).Scale
-            x = x * sizeScale / ClipRegionHelpers.ZoomFactor
-            y = y * sizeScale / ClipRegionHelpers.ZoomFactor
+            x = x * sizeScale / DisplaySettings.ZoomFactor
+            y = y * sizeScale / DisplaySettings.ZoomFactor
         End If
 
         If mode = 2 Then
-            x = x / ClipRegionHelpers.ZoomFactor
-            y = y / ClipRegionHelpers.ZoomFactor
+            x = x / DisplaySettings.ZoomFactor
+            y = y / DisplaySettings.ZoomFactor
         End If
     End Sub
 End Module

@@ -19,4 +19,12 @@ Module ExportOptions
     ''' session.
     ''' </summary>
     Friend ItemCodes(50) As String
+    Friend BottomPanel As Panel
+    Friend Host As Form
+    Friend CompactPanelSize As Size
+    Friend ExportLayer As Integer
+    Friend IsDirty As Boolean
+    Friend LastBreak As Integer
+    Friend Checksums As Integer()
+    Friend FileNames(50) As String
 End Module

@@ -14,4 +14,11 @@ Module ExportState
     Friend Const PageBorder As Integer = 2
     Friend TotalPages As Integer
     Friend PageTitle As String
+    Friend CurrentLayer As Integer
+    Friend CurrentIndex As Integer
+    Friend ImageIndex As Integer
+    Friend MarkerIndex As Integer
+    Friend PageIndex As Integer
+    Friend Position As Integer
+    Friend ExportForm As Form
 End Module

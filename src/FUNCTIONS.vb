@@ -59,9 +59,9 @@ Friend Module WindowHelpers
 
     Friend Sub ConfigureCipherKey()
 
-        ShapeLibraryPaths.Algorithm = New Security.Cryptography.DESCryptoServiceProvider
+        ShapeLibraryPaths.Cipher = New Security.Cryptography.DESCryptoServiceProvider
 
-        With ShapeLibraryPaths.Algorithm
+        With ShapeLibraryPaths.Cipher
 
             ' DES works on 64 bit blocks:___
             .BlockSize = 64
@@ -185,7 +185,7 @@ Recover:
         On Error Resume Next
         ErrorState.Clear()
         PageCacheTools.ReleaseCache()
-        AudioPlayer.CloseStream(stmData)
+        PictureLoader.CloseStream(stmData)
         GoTo Fallback
 ErrorHandler:
         ErrorLog.Record()
@@ -254,7 +254,7 @@ ErrorHandler:
             If ClipRegionHelpers.ItemTypes(I) = 7 Then
                 ClipRegionHelpers.ActiveStyleIndex = ClipRegionHelpers.ItemStyleIndexes(I)
                 ClipRegionHelpers.ActiveItemIndex = I
-                ClipRegionHelpers.ActiveMode = RichTextDefaults.Styles(ClipRegionHelpers.ActiveStyleIndex).Mode
+                ClipRegionHelpers.ActiveMode = RichTextDefaults.Styles(ClipRegionHelpers.ActiveStyleIndex).DividerY
                 Exit For
             End If
         Next I
@@ -278,31 +278,31 @@ ErrorHandler:
 
         If ToolWindows.PaletteWindow Is Nothing Then
             ToolWindows.PaletteWindow = New PaletteForm()
-            ToolWindows.PaletteWindow.Owner = TimingState.MainForm
+            ToolWindows.PaletteWindow.Owner = TimingState.MainWindow
             ToolWindows.PaletteWindow.Show()
             If ClipRegionHelpers.ActiveMode <> 3 Then
-                TimingState.MainForm.DefaultFocusControl.Select()
+                TimingState.MainWindow.DefaultFocusControl.Select()
             End If
             If ClipRegionHelpers.ActiveMode = 3 Then
-                TimingState.MainForm.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
+                TimingState.MainWindow.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
             End If
         End If
 
         If ClipRegionHelpers.ActiveMode = 3 Then
             With RichTextDefaults.Styles(intStyle)
                 fstStyle = FontStyle.Regular
-                If .IsBold Then
+                If .Sorted Then
                     fstStyle = fstStyle Or FontStyle.Bold
                 End If
-                If .IsItalic Then
+                If .Reversed Then
                     fstStyle = fstStyle Or FontStyle.Italic
                 End If
-                fntField = New Font(.FontName, ClipRegionHelpers.FieldFontSize, fstStyle)
-                fntButton = New Font(.FontName, ClipRegionHelpers.ButtonFontSize, fstStyle)
+                fntField = New Font(.Separator, ClipRegionHelpers.FieldFontSize, fstStyle)
+                fntButton = New Font(.Separator, ClipRegionHelpers.ButtonFontSize, fstStyle)
             End With
 
             For I = 1 To ClipRegionHelpers.FieldCount
-                With TimingState.MainForm.FieldTextBoxes(I)
+                With TimingState.MainWindow.FieldTextBoxes(I)
                     .Bounds = ClipRegionHelpers.FieldBounds(I)
                     .Font = fntField
                     .BringToFront()
@@ -310,28 +310,28 @@ ErrorHandler:
                     .ReadOnly = ClipRegionHelpers.FieldAccess(I) = 2
                     .Visible = True
                 End With
-                With TimingState.MainForm.FieldButtons(I)
+                With TimingState.MainWindow.FieldButtons(I)
                     .Bounds = ClipRegionHelpers.ButtonBounds(I)
-                    .BackColor = RichTextDefaults.Styles(intStyle).BackColor
-                    .ForeColor = RichTextDefaults.Styles(intStyle).ForeColor
+                    .BackColor = RichTextDefaults.Styles(intStyle).LegendColor
+                    .ForeColor = RichTextDefaults.Styles(intStyle).HighlightColor
                     .Font = fntButton
                     .BringToFront()
                     .Visible = True
                 End With
             Next I
 
-            If TimingState.MainForm.OptionsPanel.Visible Then
-                TimingState.MainForm.ArrangeOptions()
-                TimingState.MainForm.UpdateOptions()
+            If TimingState.MainWindow.OptionsPanel.Visible Then
+                TimingState.MainWindow.ArrangeOptions()
+                TimingState.MainWindow.UpdateOptions()
             End If
 
             If SignatureHost.SignatureWindow Is Nothing Then
                 SignatureHost.SignatureWindow = New SignatureForm()
-                SignatureHost.SignatureWindow.Owner = TimingState.MainForm
+                SignatureHost.SignatureWindow.Owner = TimingState.MainWindow
                 SignatureHost.SignatureWindow.Show()
             End If
 
-            TimingState.MainForm.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
+            TimingState.MainWindow.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
         End If
 
         Rules.Apply()
@@ -340,7 +340,7 @@ ErrorHandler:
             .ScrollPanel.AutoScrollPosition = New Point(0, .ContentAnchor.Top - .ScrollPanel.AutoScrollPosition.Y)
         End With
 
-        TimingState.MainForm.RefreshStatus()
+        TimingState.MainWindow.RefreshStatus()
     End Sub
 
 End Module

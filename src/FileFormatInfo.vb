@@ -10,4 +10,5 @@ Module FileFormatInfo
     Friend Const FormatTag As String = "DGL file/"
     Friend Const FormatDashCap As DashCap = DashCap.Round
     Friend FormatColor As Color = Color.FromArgb(255, 255, 160, 255)
+    Friend PrevButtonColor As Color
 End Module

@@ -4,5 +4,7 @@ Module FlagHolder
     ''' One flag shared by the whole program; it starts False.
     ''' </summary>
     Friend Enabled As Boolean
+    Friend IsActive As Boolean
+    Friend UseColor As Boolean
 
 End Module

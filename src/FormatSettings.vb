@@ -6,4 +6,5 @@ Module FormatSettings
 	Friend Const Separator As String = "-"
 	Friend Const MaxLineLength As Integer = 40
 	Friend UseSeparator As Boolean
+	Friend IsDirty As Boolean
 End Module

@@ -30,7 +30,7 @@ Module Gui
 
         ' The main form is brought forward only when something was refreshed.
         If updateSetlist OrElse updateButtons OrElse updateVisualisation Then
-            TimingState.MainForm.Activate()
+            TimingState.MainWindow.Activate()
         End If
     End Sub
 
@@ -72,7 +72,7 @@ Module Gui
             ' The flag is cleared before the form check, so activating any other form drops the
             ' pending refresh.
             ImageCache.RefreshOnActivate = False
-            If System.Windows.Forms.Form.ActiveForm Is TimingState.MainForm OrElse System.Windows.Forms.Form.ActiveForm Is WindowState2.OwnerForm OrElse System.Windows.Forms.Form.ActiveForm Is EditorWindow.EditorForm Then
+            If System.Windows.Forms.Form.ActiveForm Is TimingState.MainWindow OrElse System.Windows.Forms.Form.ActiveForm Is WindowState2.OwnerForm OrElse System.Windows.Forms.Form.ActiveForm Is ClipRegionHelpers.EditorWindow Then
                 If FileTypeExtensions.FileExtensions Then ItemStateTracker.UpdateItemWeights()
                 If ColorState.IsChanged Then ColorPanel.RefreshColors()
                 If BitmapCache.IsStale Then SearchHelpers.RefreshResults()

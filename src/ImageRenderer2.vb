@@ -41,7 +41,7 @@ Module ImageRenderer2
 				System.Windows.Forms.Application.DoEvents()
 				' While paused the loop keeps pumping messages but skips every other check, so end
 				' detection waits too.
-				If PauseState.IsPaused = True Then Continue Do
+				If ClipRegionHelpers.IsPaused = True Then Continue Do
 				If ArchiveSettings.IsArchiveEnabled Then StateManager.ResetState(stateIndex)
 				If NavigationState.EndRequested Then GoTo outOfRange
 				If ShapeLibraryPaths.PreviousRequested = True OrElse CryptoState.IsCompressed = True Then
@@ -192,12 +192,12 @@ errorHandler:
 		RenderFlags.IsClipping = True
 		' Clones are used so intersecting never alters the shared dirty or layer regions.
 		clip = ClipRegionHelpers.DirtyRegion.Clone()
-		clip.Intersect(ClipRegionHelpers.LayerBounds(ClipRegionHelpers.ActiveLayer))
+		clip.Intersect(ClipRegionHelpers.LayerBounds(DrawingSettings.ActiveLayer))
 		If Not clip.IsEmpty(DrawingSurface.Canvas) Then
-			LayerPainter.PaintLayer(ClipRegionHelpers.ActiveLayer, clip)
+			LayerPainter.PaintLayer(DrawingSettings.ActiveLayer, clip)
 			' Layers above the active one are painted bottom to top and only where they overlap
 			' the clip, so upper layers end up on top.
-			For layer As Integer = ClipRegionHelpers.ActiveLayer + 1 To ClipRegionHelpers.LayerCount
+			For layer As Integer = DrawingSettings.ActiveLayer + 1 To ClipRegionHelpers.LayerCount
 				Dim layerClip As Region
 				RecordHeader.IsPainting = True
 				layerClip = ClipRegionHelpers.LayerRegions(layer).Clone()
@@ -249,9 +249,9 @@ errorHandler:
 			' Fields must be read in exactly the order they were written; version gates add or
 			' drop fields.
 			kind = reader.ReadByte()
-			style.Kind = kind
-			style.SubKind = reader.ReadByte()
-			style.Size = reader.ReadInt16()
+			style.Frame = kind
+			style.Index = reader.ReadByte()
+			style.Count = reader.ReadInt16()
 			style.X = reader.ReadSingle()
 			style.Y = reader.ReadSingle()
 			style.Width = reader.ReadSingle()
@@ -260,36 +260,36 @@ errorHandler:
 				reservedByte = reader.ReadByte()
 			End If
 			If version <= 9 Then
-				style.IsBold = False
-				style.IsItalic = False
-				style.IsUnderline = False
-				style.Rotation = 0
+				style.Bold = False
+				style.MultiLine = False
+				style.Wrap = False
+				style.Mode = 0
 			End If
 			If version >= 10 Then
-				style.IsBold = reader.ReadByte() <> 0
-				style.IsItalic = reader.ReadByte() <> 0
-				style.IsUnderline = reader.ReadByte() <> 0
-				style.Rotation = reader.ReadInt16()
+				style.Bold = reader.ReadByte() <> 0
+				style.MultiLine = reader.ReadByte() <> 0
+				style.Wrap = reader.ReadByte() <> 0
+				style.Mode = reader.ReadInt16()
 			End If
-			StreamIO.ReadString(reader, style.FontName)
-			StreamIO.ReadString(reader, style.Text)
-			style.HasShadow = reader.ReadByte() <> 0
-			style.HasOutline = reader.ReadByte() <> 0
-			style.IsWrapped = reader.ReadByte() <> 0
-			style.IsVisible = reader.ReadByte() <> 0
-			style.LineSpacing = reader.ReadInt16()
-			ColorIO.ReadColor(reader, style.ForeColor)
-			ColorIO.ReadColor(reader, style.BackColor)
+			StreamIO.ReadString(reader, style.Title)
+			StreamIO.ReadString(reader, style.SubTitle)
+			style.ShowTitle = reader.ReadByte() <> 0
+			style.ShowSubTitle = reader.ReadByte() <> 0
+			style.ShowBorder = reader.ReadByte() <> 0
+			style.ShowShadow = reader.ReadByte() <> 0
+			style.BorderWidth = reader.ReadInt16()
+			ColorIO.ReadColor(reader, style.BorderColor)
+			ColorIO.ReadColor(reader, style.FillColor)
 			style.Alignment = CType(reader.ReadInt32(), StringAlignment)
 			style.LineAlignment = CType(reader.ReadInt32(), StringAlignment)
 			If version <= 4 Then
 				unusedByte = reader.ReadByte()
 			End If
 			If version <= 4 Then
-				style.IsEnabled = True
+				style.NoWrap = True
 			End If
 			If version >= 5 Then
-				style.IsEnabled = reader.ReadByte() <> 0
+				style.NoWrap = reader.ReadByte() <> 0
 			End If
 			' Before version 15 a link was one string: it becomes text and tooltip, with type 9
 			' when it is not empty and 0 otherwise.
@@ -300,22 +300,22 @@ errorHandler:
 				Else
 					linkType = 9
 				End If
-				style.LinkType = linkType
-				style.LinkTarget = ""
-				style.LinkArgument = ""
-				style.LinkText = link
-				style.LinkTooltip = link
+				style.Status = linkType
+				style.Name = ""
+				style.Caption = ""
+				style.Text = link
+				style.Arguments = link
 			End If
 			If version >= 15 Then
-				style.LinkType = reader.ReadByte()
-				StreamIO.ReadString(reader, style.LinkTarget)
-				StreamIO.ReadString(reader, style.LinkArgument)
-				StreamIO.ReadString(reader, style.LinkText)
-				StreamIO.ReadString(reader, style.LinkTooltip)
+				style.Status = reader.ReadByte()
+				StreamIO.ReadString(reader, style.Name)
+				StreamIO.ReadString(reader, style.Caption)
+				StreamIO.ReadString(reader, style.Text)
+				StreamIO.ReadString(reader, style.Arguments)
 			End If
-			StreamIO.ReadString(reader, style.Tag)
-			style.GroupId = reader.ReadInt16()
-			style.Order = reader.ReadInt16()
+			StreamIO.ReadString(reader, style.ClassName)
+			style.Option1 = reader.ReadInt16()
+			style.Option2 = reader.ReadInt16()
 			FontStyleTable.FontEntries(i) = style
 		Next
 	End Sub

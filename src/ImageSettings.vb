@@ -12,4 +12,8 @@ Module ImageSettings
     ''' Declaring (50) gives 51 elements, indices 0 to 50.
     ''' </summary>
     Friend LoadedImages(50) As Boolean
+    Friend BaseImage As Image
+    Friend GrabBitmap As Bitmap
+    Friend FileName As String
+    Friend Size As Integer
 End Module

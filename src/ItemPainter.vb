@@ -26,7 +26,7 @@ Module ItemPainter
                     AltLayout.ProcessLayout(code, target)
                 End If
                 ClipRegionHelpers.GlyphTotal += ClipRegionHelpers.GlyphCount
-                GlyphCache.EnsureCacheCapacity(2, ClipRegionHelpers.GlyphTotal)
+                TextLayout.EnsureCacheCapacity(2, ClipRegionHelpers.GlyphTotal)
                 ClipRegionHelpers.GlyphStart(actionIndex) = ClipRegionHelpers.GlyphTotal - ClipRegionHelpers.GlyphCount + 1
                 ClipRegionHelpers.GlyphEnd(actionIndex) = ClipRegionHelpers.GlyphTotal
                 pos = ClipRegionHelpers.GlyphStart(actionIndex)
@@ -40,7 +40,7 @@ Module ItemPainter
     End Sub
 
     Sub DrawColoredRect(ByVal index As Integer, ByVal outerRect As Rectangle, ByVal innerRect As Rectangle)
-        Dim color As Color = TableDefaults.Columns(index).BackColor
+        Dim color As Color = TableDefaults.Columns(index).AxisColor
         RectPainter.FillBetween(color, outerRect, innerRect)
     End Sub
 

@@ -16,7 +16,7 @@ Module LSD_Module1
         CellValue.CellText = newText
 
         If ToolBarState.IsOpen() Then
-            With ProjectInfo.ToolBar
+            With ProjectInfo.ToolBarHost
                 ' Invalidate followed by Update paints the control at once rather than waiting for
                 ' the next paint message.
                 .Preview.Invalidate()
@@ -322,9 +322,9 @@ Module LSD_Module1
         n = 10
 
         version = BR.ReadByte()
-        arr.l_version = version
-        arr.l_sub_ver = 2
-        arr.l_demoratedows = 2
+        arr.DividerY = version
+        arr.FillMode = 2
+        arr.SelectedIndex = 2
 
         For idx = 1 To n
 
@@ -338,44 +338,44 @@ Module LSD_Module1
 
             ' Under Option Strict Off, any nonzero byte converts to True.
             retval = BR.ReadByte()
-            arr.l_prop_avail(p_enum) = retval
+            arr.Selected(p_enum) = retval
 
             If retval Then
                 If version = 1 Or version = 3 Then
 
                     If idx = 1 Then
-                        ReadMyStrng(BR, arr.l_prop_name(p_enum))
-                        ReadMyStrng(BR, arr.l_font_name)
-                        arr.l_bold = BR.ReadByte()
-                        arr.l_italic = BR.ReadByte()
-                        arr.l_font_size = BR.ReadInt16()
-                        ColorIO.ReadColor(BR, arr.l_color)
+                        ReadMyStrng(BR, arr.Keys(p_enum))
+                        ReadMyStrng(BR, arr.Separator)
+                        arr.Sorted = BR.ReadByte()
+                        arr.Reversed = BR.ReadByte()
+                        arr.HighlightIndex = BR.ReadInt16()
+                        ColorIO.ReadColor(BR, arr.HighlightColor)
                     End If
 
                 End If
 
                 If version = 1 And idx > 1 Then
-                    ReadMyStrng(BR, arr.l_prop_name(p_enum))
+                    ReadMyStrng(BR, arr.Keys(p_enum))
                 End If
 
                 If version = 3 And idx = 2 Then
-                    arr.l_prop_name(p_enum) = ""
+                    arr.Keys(p_enum) = ""
                 End If
 
                 If version = 2 Or version = 4 Then
-                    arr.l_prop_type(p_enum) = BR.ReadByte()
-                    arr.l_prop_flags(p_enum) = BR.ReadInt16()
-                    arr.l_prop_scale(p_enum) = BR.ReadSingle()
-                    arr.l_prop_offset(p_enum) = BR.ReadSingle()
+                    arr.ItemX(p_enum) = BR.ReadByte()
+                    arr.ItemY(p_enum) = BR.ReadInt16()
+                    arr.ItemWidths(p_enum) = BR.ReadSingle()
+                    arr.ItemHeights(p_enum) = BR.ReadSingle()
                 End If
 
                 If version = 1 Or version = 2 Then
-                    ReadMyStrng(BR, arr.l_prop_value_text(p_enum))
+                    ReadMyStrng(BR, arr.Captions(p_enum))
                 End If
 
-                ReadMyStrng(BR, arr.l_prop_value(p_enum))
-                arr.l_prop_value_min(p_enum) = BR.ReadInt16()
-                arr.l_prop_value_max(p_enum) = BR.ReadInt16()
+                ReadMyStrng(BR, arr.Tooltips(p_enum))
+                arr.ColorIndexes(p_enum) = BR.ReadInt16()
+                arr.ImageIndexes(p_enum) = BR.ReadInt16()
             End If
 
         Next

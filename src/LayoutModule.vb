@@ -20,6 +20,16 @@ Module LayoutModule
         Friend Current As Integer
         Friend Selected As Integer
         Friend AutoSize As Boolean
+        Friend FirstShape As Integer
+        Friend LastShape As Integer
+        Friend FirstEvent As Integer
+        Friend LastEvent As Integer
+        Friend FirstLink As Integer
+        Friend LastLink As Integer
+        Friend FirstMark As Integer
+        Friend LastMark As Integer
+        Friend FirstCell As Integer
+        Friend LastCell As Integer
     End Structure
 
     Friend Structure Bounds

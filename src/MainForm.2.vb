@@ -8,6 +8,12 @@ Partial Friend Class MainForm
 	Friend SectionEnabled() As Boolean
 	Friend HoldTime As Integer
 	Friend TrackStarted() As Boolean
+	Friend Const MaxSection As Integer = 10
+	Friend PausedFlags() As Boolean
+	Friend PlaybackRates() As Double
+	Friend PlayingLoop As Boolean
+	Friend PaddingSize As Integer
+	Friend BottomMargin As Integer
 	Friend ColumnIndex As Integer
 	Friend HoverControl As System.Windows.Forms.Control 'control found under the mouse
 	Friend SectionTextBoxes() As System.Windows.Forms.TextBox
@@ -308,7 +314,7 @@ Partial Friend Class MainForm
 	Friend Sub OnTimerTick3(ByVal Sender As Object, ByVal e As System.EventArgs) Handles statusTimer.Tick
 		
 		Dim canAdvance As Boolean
-		Dim singleVideo As Boolean = TrackData.PlaybackMode = 0 And RichTextDefaults.Entries(TrackData.VideoPaneStyle).Mode = 1
+		Dim singleVideo As Boolean = TrackData.PlaybackMode = 0 And RichTextDefaults.Styles(TrackData.VideoPaneStyle).DividerY = 1
 		Dim deviceState As Integer
 		Dim playState As WMPLib.WMPPlayState
 		

@@ -174,7 +174,7 @@ Partial Friend Class MainForm
 
         DescriptionBox.Text = ""
         DescriptionBox.BackColor = PreviewSettings2.BackgroundColor
-        DescriptionBox.ForeColor = ThemeSettings.TextColor
+        DescriptionBox.ForeColor = ThemeColors.TextColor
         DescriptionBox.ReadOnly = True
         DescriptionBox.HideSelection = False
 

@@ -29,7 +29,26 @@ Partial Friend Class MainForm
 	Friend SlotTexts() As String
 	Friend Groups() As ControlGroup
 	Friend SlotKinds() As Integer
+	Friend SlotActive() As Boolean
+	Friend SlotFiles() As String
+	Friend SlotReady() As Boolean
+	Friend SlotRates() As Double
+	Friend SlotStarts() As Double
+	Friend SlotEnds() As Double
+	Friend SlotLooping() As Boolean
+	Friend SlotPaused() As Boolean
+	Friend SlotSpeed() As Double
+	Friend SeekScales() As Double
+	Friend TrackStarts() As Double
+	Friend TrackEnds() As Double
+	Friend ShowPending As Boolean
+	Friend WaitStage As Integer
 	Friend RestoreOnActivate As Boolean
+	Friend HalfSpeedDelay As Integer
+	Friend LastActionTime As Long
+	Friend LastFocusControl As Control
+	Friend LayoutReady As Boolean
+	Friend LoopSlot As Integer
 #End Region
 
 	Friend Sub RebuildPanels(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -238,16 +257,16 @@ Partial Friend Class MainForm
 			Dim styleIndex As Integer = ClipRegionHelpers.CurrentStyle
 
 			' Only style kind 2 supplies all five slot texts, and only when no cell is current.
-			If cell = 0 AndAlso styles(styleIndex).Kind = 2 Then
+			If cell = 0 AndAlso styles(styleIndex).DividerY = 2 Then
 				For textIndex = 1 To 5
-					SlotTexts(textIndex) = styles(styleIndex).Texts(textIndex)
+					SlotTexts(textIndex) = styles(styleIndex).Tooltips(textIndex)
 				Next
 			End If
 
 			If cell <> 0 Then
 				If hasLabel Then
 					labelSlot = ClipRegionHelpers.LabelSlots(cell)
-					SlotTexts(1) = styles(styleIndex).Labels(labelSlot)
+					SlotTexts(1) = styles(styleIndex).Values(labelSlot)
 				End If
 			End If
 

@@ -93,7 +93,7 @@ Partial Friend Class MainForm2
         End If
 
         Dim caption As String
-        caption = System.IO.Path.GetFileNameWithoutExtension(ScaleTracker.vvwwvwvvvwwvwvw) & vbCrLf &
+        caption = System.IO.Path.GetFileNameWithoutExtension(ScaleTracker.CurrentFile) & vbCrLf &
             vwwwvwvvvwvwvv.vwvvwvvvwvwvwwv & vbCrLf & TooltipText & Space(1) & CellValue.CellText.ToString()
         Dim fontSize As Single
         If canvas Is Graphics Then
@@ -169,7 +169,7 @@ Partial Friend Class MainForm2
     Friend Sub OnPreviewMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         ' Only a normal window's position is stored, never a minimized or maximized one.
         If IsSelectedTab AndAlso WindowState = FormWindowState.Normal Then
-            CellValue.wvvwvwwvvwwvww.Location = DesktopBounds.Location
+            CellValue.OwnerForm.Location = DesktopBounds.Location
         End If
     End Sub
 
@@ -606,8 +606,8 @@ ErrorHandler:
         ' For the same printer and paper but a different orientation, the stored margins are
         ' passed in left/top and right/bottom pairs.
         If isSamePrinter AndAlso Document.DefaultPageSettings.Landscape <> defaultDocument.DefaultPageSettings.Landscape Then
-            vwvwvwwwvwvwvw(LeftOffset, RowCount)
-            vwvwvwwwvwvwvw(ColorIndex, DefaultZoom)
+            SwapValues(LeftOffset, RowCount)
+            SwapValues(ColorIndex, DefaultZoom)
         End If
 
         ' Otherwise the margins fall back to the printer's hard margins, with the same value on

@@ -96,6 +96,7 @@ Partial Friend Class MainForm2
 	Friend Priority As Integer
 	Friend Const RetryCount As Integer = 3
 	Friend Const HoverDelay As Integer = 18
+	Friend FastStepX As Integer
 	Friend PageImage As System.Drawing.Bitmap
 	Friend TitleSuffix As String
 	Friend BorderWidth As Integer
@@ -105,12 +106,22 @@ Partial Friend Class MainForm2
 	Friend StartTicks As Long
 	Friend EndTicks As Long
 	Friend Const FooterHeight As Integer = 111
+	Friend Const PhysicalWidthCap As Integer = 110
+	Friend Const PhysicalOffsetXCap As Integer = 112
+	Friend Const PhysicalOffsetYCap As Integer = 113
+	Friend PhysicalWidth As Integer
+	Friend PhysicalHeight As Integer
+	Friend PhysicalOffsetX As Integer
+	Friend PhysicalOffsetY As Integer
+	Friend PrintableWidth As Integer
 	Friend ColorIndex As Integer
 	Friend ImageKey As String
 	Friend TagValue As Integer
 	Friend Weight As Integer
 	Friend ColumnCount2 As Integer
 	Friend Indent As Integer
+	Friend FooterRightMargin As Integer
+	Friend FooterWidth As Integer
 	Friend RowCount As Integer
 	''' <summary>
 	''' A stored Graphics stays bound to the surface it was created from. Replacing PageImage or
@@ -141,15 +152,46 @@ Partial Friend Class MainForm2
 	Friend Elevation As Integer
 	Friend FontFamilyName As String = "2a438"
 	Friend ChildWidthRatio As Integer
+	Friend AreaWidth As Integer
+	Friend AreaHeight As Integer
+	Friend BodyBottomMargin As Integer
+	Friend BodyWidth As Integer
+	Friend BodyHeight As Integer
 	''' <summary>
 	''' Inside this class the bare name Graphics now refers to this field, so the type has to be
 	''' written as System.Drawing.Graphics.
 	''' </summary>
 	Friend Graphics As System.Drawing.Graphics
 	Friend Const MaximumZoom As Integer = 100
+	Friend MaximumWidth As Integer
+	Friend MinimumExtent As Integer
+	Friend MaxCopies As Integer
+	Friend MaxPreviewWidth As Integer
+	Friend MaxPreviewHeight As Integer
+	Friend RulerWidth As Integer
+	Friend RulerHeight As Integer
+	Friend MiddleButtonIcon As Integer
+	Friend OkButtonIcon As Integer
+	Friend OverlayPanelIcon As Integer
+	Friend PageComboIcon As Integer
+	Friend PrintButtonIcon As Integer
+	Friend BottomButtonIcon As Integer
+	Friend FooterButtonIcon As Integer
+	Friend ChildPanelIcon As Integer
+	Friend SecondaryRadioIcon As Integer
+	Friend TopButtonIcon As Integer
+	Friend ValueLabelIcon As Integer
+	Friend ActivationState As Integer
+	Friend ErrorChoice As Integer
+	Friend ErrorContext As Integer
+	Friend OptionsReady As Boolean
+	Friend PrinterStep As Integer
+	Friend RenderMode As Integer
+	Friend ResolutionIndexes() As Integer
 	Friend ScaleFactor As Single
 	Friend Const ColumnGap As Integer = 6
 	Friend Summary As String = "45aa8"
+	Friend NoPrinterMessage As String
 	Friend CategoryName As String
 	Friend SlotIndex As Integer
 	Friend Const DefaultTimeout As Integer = 12
@@ -210,6 +252,7 @@ Partial Friend Class MainForm2
 	Friend Const ThumbnailWidth As Integer = 50
 	Friend Const CaptionHeight As Integer = 26
 	Friend TotalPages As Integer
+	Friend HorizontalOffset As Integer
 	Friend SelectionEnd As Integer
 	Friend FormatName As String = "0028600aac7f80"
 	Friend Const GridLineWidth As Integer = 2

@@ -39,13 +39,13 @@ Module MainFormHelpers
         ' Italic, or Regular.
         With MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex)
 
-            buttonFont = New Font(.FontName, ClipRegionHelpers.FontSize, CType(IIf(.IsBold, Drawing.FontStyle.Bold Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular) Or IIf(.IsItalic, Drawing.FontStyle.Italic Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular), Drawing.FontStyle))
+            buttonFont = New Font(.Separator, ClipRegionHelpers.FontSize, CType(IIf(.Sorted, Drawing.FontStyle.Bold Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular) Or IIf(.Reversed, Drawing.FontStyle.Italic Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular), Drawing.FontStyle))
         End With
 
         With TimingState.MainWindow.RepeatButton
             .Bounds = ClipRegionHelpers.PrimaryBounds
-            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).BackColor
-            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).ForeColor
+            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).LegendColor
+            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).HighlightColor
             ' Both buttons share this one Font instance.
             .Font = buttonFont
             .Text = MessageTexts.RepeatCaption
@@ -55,8 +55,8 @@ Module MainFormHelpers
 
         With TimingState.MainWindow.ConfirmButton
             .Bounds = ClipRegionHelpers.SecondaryBounds
-            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).BackColor
-            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).ForeColor
+            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).LegendColor
+            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).HighlightColor
             .Font = buttonFont
             .Text = ButtonTexts.ConfirmCaption
             .BringToFront()
@@ -128,7 +128,7 @@ Module MainFormHelpers
 
 
         Dim recordsFailed As Boolean
-        Call RecordLoader.LoadRecordsFromStream(itemCode, recordsFailed)
+        Call TextLayout.LoadRecordsFromStream(itemCode, recordsFailed)
         If recordsFailed = True Then
             MsgBox(TableData.ResourcePath, MsgBoxStyle.Exclamation)
         End If
@@ -175,13 +175,13 @@ Module MainFormHelpers
             Err.Raise(4010)
         End If
 
-        SeriesAllocator.Allocate(styles, seriesCount, styleCount)
+        ChartHelpers.AllocateStyleArrays(styles, seriesCount, styleCount)
 
 
         ' Three per-series arrays come next, each seriesCount entries long.
-        Call StreamArrays.ReadArray(reader, 1, seriesCount, styles.Labels)
-        Call StreamArrays.ReadArray(reader, 2, seriesCount, styles.Lengths)
-        Call StreamArrays.ReadArray(reader, 2, seriesCount, styles.Offsets)
+        Call ChartDataModule.ReadValues(reader, 1, seriesCount, styles.Values)
+        Call ChartDataModule.ReadValues(reader, 2, seriesCount, styles.Offsets)
+        Call ChartDataModule.ReadValues(reader, 2, seriesCount, styles.Steps)
 
         Dim dataLength As Integer = reader.ReadInt32()
         ' Negative lengths are rejected. On seekable streams, lengths larger than the remaining
@@ -202,10 +202,10 @@ Module MainFormHelpers
             ' Each style has a fixed 10-byte head: width (4), height (4), kind (1) and flags (1).
             ' Optional fields follow in flag-bit order.
             RequireBytes(buffer, position, 10)
-            styles.Widths(item) = BitConverter.ToSingle(buffer, position)
+            styles.ScalesX(item) = BitConverter.ToSingle(buffer, position)
             position = position + 4
 
-            styles.Heights(item) = BitConverter.ToSingle(buffer, position)
+            styles.ScalesY(item) = BitConverter.ToSingle(buffer, position)
             position = position + 4
 
             styles.Kinds(item) = buffer(position)
@@ -213,7 +213,7 @@ Module MainFormHelpers
 
             flags = buffer(position)
             position = position + 1
-            styles.Flags(item) = flags
+            styles.Orders(item) = flags
 
             ' Bit 1 adds a 4-byte colour read in A, R, G, B order.
             If (flags And 1) <> 0 Then
@@ -233,10 +233,10 @@ Module MainFormHelpers
                 ' byte, and get round caps.
                 If lineDash <> DashStyle.Solid Then
                     RequireBytes(buffer, position, 3)
-                    styles.PatternLengths(item) = BitConverter.ToInt16(buffer, position)
+                    styles.LineWidths(item) = BitConverter.ToInt16(buffer, position)
                     position = position + 2
 
-                    styles.PatternTypes(item) = buffer(position)
+                    styles.Alphas(item) = buffer(position)
                     position = position + 1
 
                     styles.StartCaps(item) = LineCap.Round
@@ -248,7 +248,7 @@ Module MainFormHelpers
             ' Bit 4 adds a 16-bit thickness.
             If (flags And 4) <> 0 Then
                 RequireBytes(buffer, position, 2)
-                styles.Thicknesses(item) = BitConverter.ToInt16(buffer, position)
+                styles.MarkerSizes(item) = BitConverter.ToInt16(buffer, position)
                 position = position + 2
             End If
 
@@ -258,37 +258,37 @@ Module MainFormHelpers
                 fillCode = buffer(position)
                 position = position + 1
 
-                styles.FillSizes(item) = buffer(position)
+                styles.MarkerKinds(item) = buffer(position)
                 position = position + 1
 
                 styles.FillColors(item) = Color.FromArgb(buffer(position), buffer(position + 1), buffer(position + 2), buffer(position + 3))
                 position = position + 4
 
-                styles.HatchColors(item) = Color.FromArgb(buffer(position), buffer(position + 1), buffer(position + 2), buffer(position + 3))
+                styles.MarkerColors(item) = Color.FromArgb(buffer(position), buffer(position + 1), buffer(position + 2), buffer(position + 3))
                 position = position + 4
 
-                styles.Spacings(item) = buffer(position)
+                styles.FillAlphas(item) = buffer(position)
                 position = position + 1
 
                 Call FillPatterns.Decode(fillCode, patternIndex, patternFlipped, patternMirrored)
-                styles.PatternIndexes(item) = patternIndex
-                styles.PatternFlipped(item) = patternFlipped
-                styles.PatternMirrored(item) = patternMirrored
+                styles.FillKinds(item) = patternIndex
+                styles.ShowMarkers(item) = patternFlipped
+                styles.Filled(item) = patternMirrored
 
-                ' Spacing is clamped to at least 1 and at most FillSizes \ 5. For size 20 and
+                ' Spacing is clamped to at least 1 and at most MarkerKinds \ 5. For size 20 and
                 ' spacing 9 the result is 4. Below size 5 the upper clamp wins and gives 0.
-                Dim oldSpacing As Integer = styles.Spacings(item)
-                If styles.Spacings(item) < 1 Then
-                    styles.Spacings(item) = 1
+                Dim oldSpacing As Integer = styles.FillAlphas(item)
+                If styles.FillAlphas(item) < 1 Then
+                    styles.FillAlphas(item) = 1
                 End If
 
-                If styles.Spacings(item) > styles.FillSizes(item) \ 5 Then
-                    styles.Spacings(item) = styles.FillSizes(item) \ 5
+                If styles.FillAlphas(item) > styles.MarkerKinds(item) \ 5 Then
+                    styles.FillAlphas(item) = styles.MarkerKinds(item) \ 5
                 End If
 
 
                 ' A message appears whenever clamping changed the stored spacing.
-                If oldSpacing <> styles.Spacings(item) Then
+                If oldSpacing <> styles.FillAlphas(item) Then
                     MsgBox("ERRORE  causa  lettura  percorso  VECCHIO?")
                 End If
 

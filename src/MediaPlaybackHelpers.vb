@@ -15,7 +15,7 @@ Module MediaPlaybackHelpers
 
 			styleKind = reader.ReadByte
 
-			.Kind = styleKind
+			.DividerY = styleKind
 
 			' Files older than version 3 carry no version byte.
 			If fileVersion <= 2 Then
@@ -26,49 +26,49 @@ Module MediaPlaybackHelpers
 				version = reader.ReadByte
 			End If
 
-			.FormatVersion = version
+			.FillMode = version
 
-			.Options = reader.ReadByte
+			.SelectedIndex = reader.ReadByte
 
 			For index = 1 To itemCount
 				itemUsed = reader.ReadByte <> 0
-				.ItemUsed(index) = itemUsed
+				.Selected(index) = itemUsed
 
 				If itemUsed Then
 					If styleKind = 1 Or styleKind = 3 Then
-						StringIO.ReadString(reader, .ItemFontNames(index))
+						StringIO.ReadString(reader, .Keys(index))
 
 						' The shared font fields are stored only once, after the first used text
 						' item.
 						If firstItem Then
-							StringIO.ReadString(reader, .DefaultFontName)
+							StringIO.ReadString(reader, .Separator)
 
-							.Bold = reader.ReadByte <> 0
-							.Italic = reader.ReadByte <> 0
-							.FontSize = reader.ReadInt16
+							.Sorted = reader.ReadByte <> 0
+							.Reversed = reader.ReadByte <> 0
+							.HighlightIndex = reader.ReadInt16
 
-							ColorIO.ReadColor(reader, .TextColor)
+							ColorIO.ReadColor(reader, .HighlightColor)
 
 							firstItem = False
 						End If
 					End If
 
 					If styleKind = 2 Or styleKind = 4 Then
-						.ItemStyles(index) = reader.ReadByte
-						.ItemValues(index) = reader.ReadInt16
-						.ItemScaleX(index) = reader.ReadSingle
-						.ItemScaleY(index) = reader.ReadSingle
+						.ItemX(index) = reader.ReadByte
+						.ItemY(index) = reader.ReadInt16
+						.ItemWidths(index) = reader.ReadSingle
+						.ItemHeights(index) = reader.ReadSingle
 
 					End If
 
 					If styleKind = 1 Or styleKind = 2 Then
-						StringIO.ReadString(reader, .ItemCaptions(index))
+						StringIO.ReadString(reader, .Captions(index))
 					End If
 
-					StringIO.ReadString(reader, .ItemTexts(index))
+					StringIO.ReadString(reader, .Tooltips(index))
 
-					.ItemLeft(index) = reader.ReadInt16
-					.ItemTop(index) = reader.ReadInt16
+					.ColorIndexes(index) = reader.ReadInt16
+					.ImageIndexes(index) = reader.ReadInt16
 
 				End If
 			Next
@@ -79,8 +79,8 @@ Module MediaPlaybackHelpers
 
 			Dim extraLabel As String = ""
 			For index = 1 To styleKind
-				If index <= UBound(.Labels) Then
-					StringIO.ReadString(reader, .Labels(index))
+				If index <= UBound(.Values) Then
+					StringIO.ReadString(reader, .Values(index))
 				Else
 					' Labels beyond the array bound are still read and then dropped, so the reader
 					' stays aligned with the stream.

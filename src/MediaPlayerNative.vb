@@ -15,4 +15,9 @@ Module MediaPlayerNative
     ''' reaches the call. Returns 0 on success, otherwise an MCI error code.
     ''' </summary>
     Friend Declare Ansi Function mciSendCommandPlay Lib "winmm.dll" Alias "mciSendCommandA" (ByVal deviceId As Integer, ByVal myMessage As Integer, ByVal Param1 As Integer, ByRef Param2 As RecordModule.KeyModeLimit) As Integer
+    Friend IsOpen As Boolean
+    Friend PlayerHost As ToolBarHostForm
+    Friend EditorForm As Form
+    Friend QualityForm As Form
+    Friend ViewerWindow As Form
 End Module

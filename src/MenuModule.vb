@@ -8,12 +8,12 @@ Module MenuModule
 		WindowSettings.CaptionIndex = captionCount + 1
 		With entry
 			.ImageSet = -1
-			.Name = ""
-			.Path = ""
-			.Description = ""
+			.FileName = ""
+			.FolderPath = ""
+			.Modified = ""
 			.Size = 0
 			.Extension = ""
-			.IsLoaded = False
+			.Exists = False
 		End With
 	End Sub
 	
@@ -79,7 +79,7 @@ Module MenuModule
 				
 				' While paused, messages are still pumped but every check below is skipped. The
 				' loop has no exit condition, so it spins until the pause clears.
-				If PauseState.IsPaused Then Continue Do
+				If ClipRegionHelpers.IsPaused Then Continue Do
 				If ArchiveSettings.IsArchiveEnabled Then Call ArchiveWriter.WriteArchive()
 				If SessionState.IsFinished Then GoTo endgame
 				If ShapeLibraryPaths.UseDefault Then
@@ -278,16 +278,16 @@ scoreboarderr2:
 		Dim catalogIndex As Integer
 		Dim unit As Integer
 		With FontStyleTable.FontEntries(fontIndex)
-			unit = .Unit
-			catalogIndex = .CatalogIndex
+			unit = .Frame
+			catalogIndex = .Index
 		End With
 		If unit = 1 Then
 			' Example: a Size of 12 at Dpi 144 with Scale 1 gives 12 * 96 / 144 = 8 pixels. Units
 			' other than 1 or 2 leave pixels unchanged.
-			pixels = FontStyleTable.FontEntries(fontIndex).Size * FontCatalog.Fonts(catalogIndex).Scale * 96.0F / ClipRegionHelpers.Dpi
+			pixels = FontStyleTable.FontEntries(fontIndex).Count * FontCatalog.Fonts(catalogIndex).Scale * 96.0F / ClipRegionHelpers.Dpi
 		End If
 		If unit = 2 Then
-			pixels = FontStyleTable.FontEntries(fontIndex).Size * 96 / ClipRegionHelpers.Dpi
+			pixels = FontStyleTable.FontEntries(fontIndex).Count * 96 / ClipRegionHelpers.Dpi
 		End If
 	End Sub
 	

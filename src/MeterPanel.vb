@@ -80,7 +80,7 @@ Partial Friend Class MeterPanel
 			CurrentValue = frameTick.Level
 		End If
 		If meterKind = SCALEMETER Then
-			CurrentValue = ClipRegionHelpers.ScaleIndex
+			CurrentValue = ClipRegionHelpers.SelectedScale
 		End If
 		If meterKind = ZOOMMETER Then
 			CurrentValue = ClipRegionHelpers.ZoomIndex
@@ -393,7 +393,7 @@ Partial Friend Class MeterPanel
 		If kind = SCALEMETER Then
 			' Scale values start at 1, so ScaleSteps is indexed from 0. A value of 0 would index
 			' -1.
-			Caption = ClipRegionHelpers.ScaleSteps(CurrentValue - 1).ToString()
+			Caption = ClipRegionHelpers.ZoomLevels(CurrentValue - 1).ToString()
 		End If
 		If kind = ZOOMMETER Then
 			' The product is clamped to 1..21. For example, a StepSize of 0.5 with value 1 gives

@@ -109,7 +109,7 @@ Module MiscUtilities
 
                 If ClipRegionHelpers.ExtraOrderCount = 0 Then
 
-                    InfoTagTable.IsPairInTable(tagKey, tagValue, paarVorhanden)
+                    TextLayout.IsPairInTable(tagKey, tagValue, paarVorhanden)
                     If Not paarVorhanden Then
                     End If
 

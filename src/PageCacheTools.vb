@@ -179,12 +179,12 @@ Module PageCacheTools
 		ClipRegionHelpers.ZoomLevel = level
 		' For example, StepSize 0.5 at level 10 gives 5. The factor is clamped to 1-21, but
 		' ZoomLevel keeps the unclamped level.
-		ClipRegionHelpers.ZoomFactor = ZoomSettings.StepSize * ClipRegionHelpers.ZoomLevel
-		If ClipRegionHelpers.ZoomFactor < 1.0! Then
-			ClipRegionHelpers.ZoomFactor = 1.0!
+		DisplaySettings.ZoomFactor = ZoomSettings.StepSize * ClipRegionHelpers.ZoomLevel
+		If DisplaySettings.ZoomFactor < 1.0! Then
+			DisplaySettings.ZoomFactor = 1.0!
 		End If
-		If ClipRegionHelpers.ZoomFactor > 21.0! Then
-			ClipRegionHelpers.ZoomFactor = 21.0!
+		If DisplaySettings.ZoomFactor > 21.0! Then
+			DisplaySettings.ZoomFactor = 21.0!
 		End If
 		ZoomView.Apply()
 		StatusDisplay.Update()

@@ -232,7 +232,7 @@ Partial Friend Class PagedToolbarForm
         Dim ix As Integer
 
         LookupImageIndex(ClipRegionHelpers.PointerImageName, ix)
-        SetCaptionImage(ix, bMode, firstCaption)
+        SetCaptionImage(ix, bMode, FirstCaptionLabel)
         bMode = LayerMode.IsActive
         LookupImageIndex(ClipRegionHelpers.LayerImageName, ix)
         SetCaptionImage(ix, bMode, secondCaption)
@@ -243,7 +243,7 @@ Partial Friend Class PagedToolbarForm
         PaintLabelC.Invalidate()
         bMode = HandToolMode.IsActive
         LookupImageIndex(ClipRegionHelpers.HandImageName, ix)
-        SetCaptionImage(ix, bMode, fourthCaption)
+        SetCaptionImage(ix, bMode, FourthCaptionLabel)
         PaintLabelD.Invalidate()
         PaintLabelA.Invalidate()
         PaintLabelB.Invalidate()
@@ -360,7 +360,7 @@ Partial Friend Class PagedToolbarForm
         ' captions and toolbars, in that order.
         bModals = ModeSettings.ModeEnabled(41)
         SecondaryToolBarButton.Enabled = bModals
-        firstCaption.Enabled = bModals
+        FirstCaptionLabel.Enabled = bModals
         bModals = ModeSettings.ModeEnabled(42)
         MainToolBarButton.Enabled = bModals
         secondCaption.Enabled = bModals
@@ -369,7 +369,7 @@ Partial Friend Class PagedToolbarForm
         mouseLeftCount.Enabled = bModals
         bModals = ModeSettings.ModeEnabled(44)
         FourthToolBarButton.Enabled = bModals
-        fourthCaption.Enabled = bModals
+        FourthCaptionLabel.Enabled = bModals
         pageHost.Enabled = True
         PrimaryScrollBar.Enabled = True
         SecondaryScrollBar.Enabled = True

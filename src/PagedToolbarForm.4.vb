@@ -280,10 +280,10 @@ Partial Friend Class PagedToolbarForm
 			
 			' Centred under its caption. Example: caption Left 100, Width 80 and toolbar Width 40
 			' give Left 100 + 20 = 120.
-			SecondaryToolBar.Left = firstCaption.Left + (firstCaption.Width - SecondaryToolBar.Width) \ 2
+			SecondaryToolBar.Left = FirstCaptionLabel.Left + (FirstCaptionLabel.Width - SecondaryToolBar.Width) \ 2
 			MainToolBar.Left = secondCaption.Left + (secondCaption.Width - MainToolBar.Width) \ 2
 			thirdToolBar.Left = thirdCaption.Left + (thirdCaption.Width - thirdToolBar.Width) \ 2
-			fourthToolBar.Left = fourthCaption.Left + (fourthCaption.Width - fourthToolBar.Width) \ 2
+			fourthToolBar.Left = FourthCaptionLabel.Left + (FourthCaptionLabel.Width - fourthToolBar.Width) \ 2
 			
 		End With
 	End Sub
@@ -639,10 +639,10 @@ Partial Friend Class PagedToolbarForm
 			CenterToolBars()
 			
 			'clear all button text
-			firstCaption.Text = ""
+			FirstCaptionLabel.Text = ""
 			secondCaption.Text = ""
 			thirdCaption.Text = ""
-			fourthCaption.Text = ""
+			FourthCaptionLabel.Text = ""
 			
 			'put here because i liked it more
 			InfoLabel.Top = InfoLabel.Top - 3
@@ -686,10 +686,10 @@ Partial Friend Class PagedToolbarForm
 		thirdToolBar.Anchor = System.Windows.Forms.AnchorStyles.Top
 		fourthToolBar.Anchor = System.Windows.Forms.AnchorStyles.Top
 		
-		firstCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
+		FirstCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
 		secondCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
 		thirdCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
-		fourthCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
+		FourthCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
 		
 		PaintLabelA.Anchor = System.Windows.Forms.AnchorStyles.Top
 		PaintLabelB.Anchor = System.Windows.Forms.AnchorStyles.Top

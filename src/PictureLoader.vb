@@ -51,27 +51,27 @@ Module PictureLoader
             ' One pen structure is reused for every record, so each field is reset here. Otherwise
             ' a field that this version or shape type skips would keep the previous record's
             ' value.
-            pen.PointTypes = New Integer(0) {}
-            pen.PointValues = New Integer(0) {}
+            pen.PointsX = New Integer(0) {}
+            pen.PointsY = New Integer(0) {}
             mode = 0
-            pen.LinkMode = mode
-            pen.LinkedIndex = -1
-            pen.LinkStart = -1
-            pen.LinkEnd = -1
-            pen.FillColor = Color.Black
-            pen.ArrowSize = 0
+            pen.StartY = mode
+            pen.EndX = -1
+            pen.EndY = -1
+            pen.StepSize = -1
+            pen.BackColor = Color.Black
+            pen.MarkerSize = 0
             pen.StartCap = LineCap.Flat
-            pen.LineDashCap = DashCap.Flat
+            pen.DashCapStyle = DashCap.Flat
             pen.EndCap = LineCap.Flat
-            pen.FillMode = 0
-            pen.FillIndex = -1
-            pen.FillOption = 0
-            pen.FillName = ""
-            pen.FillPath = ""
-            pen.PointMode = 0
-            pen.ShapeType = shapeType
-            pen.SubType = reader.ReadByte()
-            pen.ShapeId = reader.ReadInt16()
+            pen.MarkerKind = 0
+            pen.Spacing = -1
+            pen.Repeat = 0
+            pen.Label = ""
+            pen.Format = ""
+            pen.LineSpacing = 0
+            pen.Frame = shapeType
+            pen.Index = reader.ReadByte()
+            pen.Count = reader.ReadInt16()
             anchor = reader.ReadByte()
             ' Files of version 8 or lower store alignment codes 1 and 2 the other way round, so
             ' they are swapped to the current meaning.
@@ -82,23 +82,23 @@ Module PictureLoader
                     anchor = 2
                 End If
             End If
-            pen.Alignment = anchor
+            pen.StartX = anchor
 
             If shapeType = 42 Then
                 If fileVersion >= 4 Then
                     mode = reader.ReadByte()
-                    pen.LinkMode = mode
+                    pen.StartY = mode
                     ' A pasted record holds no linked index in the stream, so none is read and
                     ' pasteLink is used instead.
                     If Not isPasted Then
-                        pen.LinkedIndex = reader.ReadInt16()
+                        pen.EndX = reader.ReadInt16()
                     End If
                     If isPasted Then
-                        pen.LinkedIndex = pasteLink
+                        pen.EndX = pasteLink
                     End If
                     If mode = 1 OrElse mode = 2 Then
-                        pen.LinkStart = reader.ReadInt16()
-                        pen.LinkEnd = reader.ReadInt16()
+                        pen.EndY = reader.ReadInt16()
+                        pen.StepSize = reader.ReadInt16()
                     End If
                 End If
             End If
@@ -108,93 +108,93 @@ Module PictureLoader
                 linkedCount += 1
             End If
             If mode <> 2 Then
-                pen.Left = reader.ReadSingle()
-                pen.Top = reader.ReadSingle()
+                pen.X = reader.ReadSingle()
+                pen.Y = reader.ReadSingle()
                 pen.Width = reader.ReadSingle()
                 pen.Height = reader.ReadSingle()
             End If
 
             If fileVersion <= 9 Then
-                pen.FlipHorizontal = False
-                pen.FlipVertical = False
-                pen.Locked = False
-                pen.Rotation = 0
+                pen.Bold = False
+                pen.MultiLine = False
+                pen.Wrap = False
+                pen.Mode = 0
             End If
             If fileVersion >= 10 AndAlso mode <> 2 Then
-                pen.FlipHorizontal = reader.ReadByte() <> 0
-                pen.FlipVertical = reader.ReadByte() <> 0
-                pen.Locked = reader.ReadByte() <> 0
-                pen.Rotation = reader.ReadInt16()
+                pen.Bold = reader.ReadByte() <> 0
+                pen.MultiLine = reader.ReadByte() <> 0
+                pen.Wrap = reader.ReadByte() <> 0
+                pen.Mode = reader.ReadInt16()
             End If
             If fileVersion <= 12 Then
-                pen.Hidden = False
+                pen.Antialias = False
             End If
             If fileVersion >= 13 Then
-                pen.Hidden = reader.ReadByte() <> 0
+                pen.Antialias = reader.ReadByte() <> 0
             End If
 
             ' Only shape types 23, 44 and 45 store a fill colour. All others keep the black
             ' default.
-            ColorIO.ReadColor(reader, pen.LineColor)
+            ColorIO.ReadColor(reader, pen.ForeColor)
             Select Case shapeType
                 Case 23, 44, 45
-                    ColorIO.ReadColor(reader, pen.FillColor)
+                    ColorIO.ReadColor(reader, pen.BackColor)
             End Select
 
             ' Up to version 4 the arrow size comes before the caps. From version 5 it comes after
             ' them, so the two blocks cannot be merged.
             If fileVersion <= 4 Then
                 dash = CType(reader.ReadInt32(), DashStyle)
-                pen.LineDash = dash
+                pen.Dash = dash
                 ' A solid line stores no dash or gap lengths, so 48 and 50 are used.
                 If dash = DashStyle.Solid Then
-                    pen.DashLength = 48
-                    pen.GapLength = 50
+                    pen.PenWidth = 48
+                    pen.Alpha = 50
                 End If
                 If dash <> DashStyle.Solid Then
-                    pen.DashLength = reader.ReadInt16()
-                    pen.GapLength = reader.ReadInt16()
+                    pen.PenWidth = reader.ReadInt16()
+                    pen.Alpha = reader.ReadInt16()
                 End If
                 If shapeType = 41 OrElse shapeType = 42 Then
-                    pen.ArrowSize = reader.ReadInt16()
+                    pen.MarkerSize = reader.ReadInt16()
                 End If
                 If shapeType = 42 Then
                     pen.StartCap = CType(reader.ReadInt32(), LineCap)
-                    pen.LineDashCap = CType(reader.ReadInt32(), DashCap)
+                    pen.DashCapStyle = CType(reader.ReadInt32(), DashCap)
                     pen.EndCap = CType(reader.ReadInt32(), LineCap)
                 End If
             End If
             If fileVersion >= 5 Then
                 dash = CType(reader.ReadInt32(), DashStyle)
-                pen.LineDash = dash
+                pen.Dash = dash
                 If dash = DashStyle.Solid Then
-                    pen.DashLength = 48
-                    pen.GapLength = 50
+                    pen.PenWidth = 48
+                    pen.Alpha = 50
                 End If
                 If dash <> DashStyle.Solid Then
-                    pen.DashLength = reader.ReadInt16()
-                    pen.GapLength = reader.ReadInt16()
+                    pen.PenWidth = reader.ReadInt16()
+                    pen.Alpha = reader.ReadInt16()
                 End If
                 If shapeType = 42 Then
                     pen.StartCap = CType(reader.ReadInt32(), LineCap)
-                    pen.LineDashCap = CType(reader.ReadInt32(), DashCap)
+                    pen.DashCapStyle = CType(reader.ReadInt32(), DashCap)
                     pen.EndCap = CType(reader.ReadInt32(), LineCap)
                 End If
                 If shapeType = 41 OrElse shapeType = 42 Then
-                    pen.ArrowSize = reader.ReadInt16()
+                    pen.MarkerSize = reader.ReadInt16()
                 End If
             End If
 
             If mode <> 2 Then
                 fillMode = reader.ReadByte()
-                pen.FillMode = fillMode
+                pen.MarkerKind = fillMode
                 If fillMode = 1 Then
-                    pen.FillIndex = reader.ReadInt16()
+                    pen.Spacing = reader.ReadInt16()
                 End If
                 If fillMode = 2 Then
-                    pen.FillOption = reader.ReadByte()
-                    IOHelpers.ReadString(reader, pen.FillName)
-                    IOHelpers.ReadString(reader, pen.FillPath)
+                    pen.Repeat = reader.ReadByte()
+                    IOHelpers.ReadString(reader, pen.Label)
+                    IOHelpers.ReadString(reader, pen.Format)
                 End If
             End If
 
@@ -208,7 +208,7 @@ Module PictureLoader
             If lineWidth = 0.0F Then
                 lineWidth = 1.0F
             End If
-            pen.LineWidth = lineWidth
+            pen.Scale = lineWidth
 
             ' Up to version 14 a single action string was stored. A non-empty string becomes
             ' action kind 9, with the string in both file fields.
@@ -219,26 +219,26 @@ Module PictureLoader
                 Else
                     actionKind = 9
                 End If
-                pen.ActionKind = actionKind
-                pen.ActionName = ""
-                pen.ActionText = ""
-                pen.ActionFile = legacyAction
-                pen.ActionFileAlt = legacyAction
+                pen.Status = actionKind
+                pen.Name = ""
+                pen.Caption = ""
+                pen.Text = legacyAction
+                pen.Arguments = legacyAction
             End If
             If fileVersion >= 15 Then
-                pen.ActionKind = reader.ReadByte()
-                IOHelpers.ReadString(reader, pen.ActionName)
-                IOHelpers.ReadString(reader, pen.ActionText)
-                IOHelpers.ReadString(reader, pen.ActionFile)
-                IOHelpers.ReadString(reader, pen.ActionFileAlt)
+                pen.Status = reader.ReadByte()
+                IOHelpers.ReadString(reader, pen.Name)
+                IOHelpers.ReadString(reader, pen.Caption)
+                IOHelpers.ReadString(reader, pen.Text)
+                IOHelpers.ReadString(reader, pen.Arguments)
             End If
 
-            IOHelpers.ReadString(reader, pen.Caption)
-            pen.Layer = reader.ReadInt16()
-            pen.GroupId = reader.ReadInt16()
+            IOHelpers.ReadString(reader, pen.ClassName)
+            pen.Option1 = reader.ReadInt16()
+            pen.Option2 = reader.ReadInt16()
 
             ' For shape type 46, mode is reused as the point mode. The link mode has already been
-            ' saved in pen.LinkMode. Files before version 3 always use point mode 1.
+            ' saved in pen.StartY. Files before version 3 always use point mode 1.
             If shapeType = 46 Then
                 If fileVersion <= 2 Then
                     mode = 1
@@ -246,20 +246,20 @@ Module PictureLoader
                 If fileVersion >= 3 Then
                     mode = reader.ReadByte()
                 End If
-                pen.PointMode = mode
+                pen.LineSpacing = mode
                 If mode = 2 Then
                     pointCount = reader.ReadInt16()
                     ' A negative count raises error 4008. A count of 0 gives empty arrays.
                     If pointCount < 0 Then
                         Err.Raise(4008)
                     End If
-                    pen.PointTypes = New Integer(pointCount - 1) {}
-                    pen.PointValues = New Integer(pointCount - 1) {}
+                    pen.PointsX = New Integer(pointCount - 1) {}
+                    pen.PointsY = New Integer(pointCount - 1) {}
                     ' Slot 0 is never read and stays 0, so a count of 5 reads 4 type/value pairs
                     ' into slots 1 to 4.
                     For p = 1 To pointCount - 1
-                        pen.PointTypes(p) = reader.ReadByte()
-                        pen.PointValues(p) = reader.ReadInt16()
+                        pen.PointsX(p) = reader.ReadByte()
+                        pen.PointsY(p) = reader.ReadInt16()
                     Next
                 End If
             End If
@@ -272,26 +272,26 @@ Module PictureLoader
         ' used.
         If linkedCount > 0 Then
             For i = firstIndex To lastIndex
-                If FontCatalog.Pens(i).LinkMode = 2 Then
+                If FontCatalog.Pens(i).StartY = 2 Then
                     RenderUtilities.CloneIntArrays(pen, FontCatalog.Pens(i))
-                    sourceIndex = pen.LinkedIndex
+                    sourceIndex = pen.EndX
                     If sourceIndex < LBound(FontCatalog.Pens) OrElse sourceIndex > UBound(FontCatalog.Pens) Then
                         Err.Raise(4008)
                     End If
                     RenderUtilities.CloneIntArrays(linked, FontCatalog.Pens(sourceIndex))
-                    pen.Left = linked.Left
-                    pen.Top = linked.Top
+                    pen.X = linked.X
+                    pen.Y = linked.Y
                     pen.Width = linked.Width
                     pen.Height = linked.Height
-                    pen.FlipHorizontal = linked.FlipHorizontal
-                    pen.FlipVertical = linked.FlipVertical
-                    pen.Locked = linked.Locked
-                    pen.Rotation = linked.Rotation
-                    pen.FillMode = linked.FillMode
-                    pen.FillIndex = linked.FillIndex
-                    pen.FillOption = linked.FillOption
-                    pen.FillName = linked.FillName
-                    pen.FillPath = linked.FillPath
+                    pen.Bold = linked.Bold
+                    pen.MultiLine = linked.MultiLine
+                    pen.Wrap = linked.Wrap
+                    pen.Mode = linked.Mode
+                    pen.MarkerKind = linked.MarkerKind
+                    pen.Spacing = linked.Spacing
+                    pen.Repeat = linked.Repeat
+                    pen.Label = linked.Label
+                    pen.Format = linked.Format
                     RenderUtilities.CloneIntArrays(FontCatalog.Pens(i), pen)
                 End If
             Next
@@ -433,7 +433,7 @@ HandleError:
 
         PageCacheTools.Release()
 
-        Call AudioPlayer.CloseStream(stream)
+        Call PictureLoader.CloseStream(stream)
 
         Dim message = TextMeasurer.GetText(CellValue.LoadErrorId, MessageSet.DocumentError, True)
 
@@ -496,44 +496,44 @@ ErrorHandler:
                 End With
             Case 2
                 With TableDefaults.Columns(itemIndex)
-                    actionKind = .ActionKind
-                    actionName = .ActionName
-                    actionText = .ActionText
-                    actionFile = .ActionFile
-                    actionFileAlt = .ActionFileAlt
+                    actionKind = .Status
+                    actionName = .Name
+                    actionText = .Caption
+                    actionFile = .Text
+                    actionFileAlt = .Arguments
                 End With
             Case 3
 
                 With ScaleTable.Scales(itemIndex)
-                    actionKind = .ActionKind
-                    actionName = .ActionName
-                    actionText = .ActionText
-                    actionFile = .ActionFile
-                    actionFileAlt = .ActionFileAlt
+                    actionKind = .Status
+                    actionName = .Name
+                    actionText = .Caption
+                    actionFile = .Text
+                    actionFileAlt = .Arguments
                 End With
             Case 11, 21
                 With FontStyleTable.FontEntries(itemIndex)
-                    actionKind = .ActionKind
-                    actionName = .ActionName
-                    actionText = .ActionText
-                    actionFile = .ActionFile
-                    actionFileAlt = .ActionFileAlt
+                    actionKind = .Status
+                    actionName = .Name
+                    actionText = .Caption
+                    actionFile = .Text
+                    actionFileAlt = .Arguments
                 End With
             Case 22
                 With TextStyleTable.Styles(itemIndex)
-                    actionKind = .ActionKind
-                    actionName = .ActionName
-                    actionText = .ActionText
-                    actionFile = .ActionFile
-                    actionFileAlt = .ActionFileAlt
+                    actionKind = .Status
+                    actionName = .Name
+                    actionText = .Caption
+                    actionFile = .Text
+                    actionFileAlt = .Arguments
                 End With
             Case 23, 31, 42, 44, 45
                 With FontCatalog.Pens(itemIndex)
-                    actionKind = .ActionKind
-                    actionName = .ActionName
-                    actionText = .ActionText
-                    actionFile = .ActionFile
-                    actionFileAlt = .ActionFileAlt
+                    actionKind = .Status
+                    actionName = .Name
+                    actionText = .Caption
+                    actionFile = .Text
+                    actionFileAlt = .Arguments
                 End With
             Case Is = 43
                 With ListCache.Items(itemIndex)

@@ -11,7 +11,7 @@ Friend Module PlayerUiHelper
 			.Visible = False
 			.settings.autoStart = False
 		End With
-		NavigationTree.ResetTreeSelection()
+		TileDrawing.ResetTreeSelection()
 	End Sub
 	Friend Function BuildCodeString() As String
 		Counters.BuildCount = Counters.BuildCount + 1
@@ -47,13 +47,13 @@ Friend Module PlayerUiHelper
 		previousButton = New System.Drawing.Rectangle(bounds.Left + 1 + gap, bounds.Top + verticalOffset, buttonWidth, buttonHeight)
 		nextButton = New System.Drawing.Rectangle(bounds.Right - gap - buttonWidth, bounds.Top + verticalOffset, buttonWidth, buttonHeight)
 		FontSizing.GetFontSize(styleIndex, 2, fontSize)
-		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, previousButton, MeasurementSet.LabelStyles(styleIndex).FrameColor, System.Windows.Forms.ButtonBorderStyle.Outset)
+		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, previousButton, MeasurementSet.LabelStyles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
 		With MeasurementSet.LabelStyles(styleIndex)
-			TextPainter.DrawText(TextUtilities.StripMnemonics(MessageTexts.PreviousCaption), .FontName, fontSize, .IsBold, .IsItalic, .TextColor, previousButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
+			TextPainter.DrawText(Gui.StripMnemonics(MessageTexts.PreviousCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, previousButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
-		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, nextButton, MeasurementSet.LabelStyles(styleIndex).FrameColor, System.Windows.Forms.ButtonBorderStyle.Outset)
+		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, nextButton, MeasurementSet.LabelStyles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
 		With MeasurementSet.LabelStyles(styleIndex)
-			TextPainter.DrawText(TextUtilities.StripMnemonics(ButtonTexts.NextCaption), .FontName, fontSize, .IsBold, .IsItalic, .TextColor, nextButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
+			TextPainter.DrawText(Gui.StripMnemonics(ButtonTexts.NextCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, nextButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
 		' Hit areas and font size are recorded only while clipping is enabled, otherwise earlier
 		' values stay.

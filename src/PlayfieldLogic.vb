@@ -34,30 +34,30 @@ Friend Module PlayfieldLogic
                    ByRef source As TextRenderModule.ListStyle)
         ' This must come first, because it overwrites every member the clones below set.
         target = source
-        target.Labels = source.Labels.Clone()
-        target.Kinds = source.Kinds.Clone()
-        target.Options = source.Options.Clone()
-        target.PositionX = source.PositionX.Clone()
-        target.PositionY = source.PositionY.Clone()
-        target.Colors = source.Colors.Clone()
-        target.Sizes = source.Sizes.Clone()
-        target.OffsetX = source.OffsetX.Clone()
-        target.OffsetY = source.OffsetY.Clone()
-        target.Styles = source.Styles.Clone()
-        target.FontNames = source.FontNames.Clone()
-        target.Prefixes = source.Prefixes.Clone()
-        target.Suffixes = source.Suffixes.Clone()
-        target.Formats = source.Formats.Clone()
-        target.Values = source.Values.Clone()
-        target.Alignments = source.Alignments.Clone()
-        target.Widths = source.Widths.Clone()
-        target.Heights = source.Heights.Clone()
-        target.Keys = source.Keys.Clone()
+        target.Lines = source.Lines.Clone()
+        target.ItemX = source.ItemX.Clone()
+        target.ItemY = source.ItemY.Clone()
+        target.ItemWidths = source.ItemWidths.Clone()
+        target.ItemHeights = source.ItemHeights.Clone()
+        target.IconX = source.IconX.Clone()
+        target.IconY = source.IconY.Clone()
+        target.IconWidths = source.IconWidths.Clone()
+        target.IconHeights = source.IconHeights.Clone()
+        target.ColorIndexes = source.ColorIndexes.Clone()
         target.Captions = source.Captions.Clone()
-        target.Indexes = source.Indexes.Clone()
-        target.Texts = source.Texts.Clone()
+        target.Tooltips = source.Tooltips.Clone()
+        target.Values = source.Values.Clone()
         target.Tags = source.Tags.Clone()
+        target.Keys = source.Keys.Clone()
+        target.ImageIndexes = source.ImageIndexes.Clone()
+        target.Levels = source.Levels.Clone()
         target.States = source.States.Clone()
+        target.Groups = source.Groups.Clone()
+        target.Formats = source.Formats.Clone()
+        target.Widths = source.Widths.Clone()
+        target.Headers = source.Headers.Clone()
+        target.Footers = source.Footers.Clone()
+        target.Order = source.Order.Clone()
     End Sub
 
     ''' <summary>
@@ -232,7 +232,7 @@ Friend Module PlayfieldLogic
         ClipRegionHelpers.RowCount -= rowsRemoved
         ClipRegionHelpers.CellCount -= cellsRemoved
         ClipRegionHelpers.LineCount -= linesRemoved
-        ColumnTools.CopyColumnWidths(ClipRegionHelpers.EntryCount, ClipRegionHelpers.GroupCount, ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.LineCount)
+        MenuModule.CopyColumnWidths(ClipRegionHelpers.EntryCount, ClipRegionHelpers.GroupCount, ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.LineCount)
 
         ' These loops run after the counts shrink, so they touch only the moved items, starting at
         ' the first slot each block moved into.
@@ -395,7 +395,7 @@ Friend Module PlayfieldLogic
 
             If tool = 10 Then
                 ToolActions.Apply(ColorPalette2.CurrentColor, tool, column, row)
-                UpdateQueue.ApplyPendingUpdates(ScrollState.Horizontal, ZoomState.Enabled, SecureStreamState.IsAuthenticated)
+                Gui.ApplyPendingUpdates(ScrollState.Horizontal, ZoomState.Enabled, SecureStreamState.IsAuthenticated)
                 ' Rules apply only outside preview mode. In preview mode the editor switches view
                 ' mode instead.
                 If Not ClipRegionHelpers.IsPreviewMode Then

@@ -144,12 +144,12 @@ Module PreviewRenderer
                 For position = firstIndex To lastIndex
                     charCode = AscW(text.Substring(position, 1))
                     If charCode <> 32 AndAlso charCode <> 13 AndAlso charCode <> 10 Then
-                        GlyphTable.FindGlyph(fontIndex, fontName, charCode, found, glyphIndex)
+                        GlyphLookup.FindGlyph(fontIndex, fontName, charCode, found, glyphIndex)
                         If found Then
-                            unitsPerEm = GlyphMetrics.UnitsPerEm(glyphIndex)
+                            unitsPerEm = GlyphUnits.Values(glyphIndex)
                             ' For example, a glyph height of 1400 with 2048 units per em at scale
                             ' 12 gives about 8.2.
-                            height = CSng(GlyphBounds.Heights(glyphIndex)) / CSng(unitsPerEm) * scale
+                            height = CSng(GlyphCellHeights.Values(glyphIndex)) / CSng(unitsPerEm) * scale
                             anyFound = True
                             If height > largest Then largest = height
                             Exit For
@@ -266,7 +266,7 @@ Module PreviewRenderer
     ''' and layout rules.
     ''' </summary>
     Friend Sub GetCursorKind(ByRef cursorKind As Integer)
-        If ExportOptions.Enabled Then
+        If ExportOptions.IsExportEnabled Then
             Dim kind As Integer
             Dim itemKind As Integer = WindowSettings.ItemKinds(ReportLayout.SelectedItem)
             kind = -1

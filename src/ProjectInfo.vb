@@ -8,4 +8,9 @@ Module ProjectInfo
     ''' SessionFile saves indices 1 to 8. Index 0 is not stored in the session.
     ''' </summary>
     Friend ProjectList(8) As String
+    Friend AboutWindow As Form
+    Friend FormSize As Size
+    Friend HostForm As Form
+    Friend MainView As Form
+    Friend Viewer As Form
 End Module

@@ -336,14 +336,14 @@ Module RegionPainter
                 Frame.ReleaseSelection(kind, id)
             Case 21 To 24
                 If ClipRegionHelpers.TargetCount = 0 Then
-                    PairTable.IsPairInTable(kind, id, inTable)
+                    TextLayout.IsPairInTable(kind, id, inTable)
                     Exit Sub
                 End If
                 For index = 1 To ClipRegionHelpers.TargetCount
                     If ClipRegionHelpers.TargetKinds(index) = kind AndAlso ClipRegionHelpers.TargetIds(index) = id Then Exit For
                 Next index
                 If index > ClipRegionHelpers.TargetCount Then
-                    PairTable.IsPairInTable(kind, id, inTable)
+                    TextLayout.IsPairInTable(kind, id, inTable)
                     Exit Sub
                 End If
                 remaining = ClipRegionHelpers.TargetCount - (index + 1) + 1
@@ -356,14 +356,14 @@ Module RegionPainter
                 ClipRegionHelpers.TargetCount -= 1
             Case 31, 32
                 If ClipRegionHelpers.WaypointCount = 0 Then
-                    PairTable.IsPairInTable(kind, id, inTable)
+                    TextLayout.IsPairInTable(kind, id, inTable)
                     Exit Sub
                 End If
                 For index = 1 To ClipRegionHelpers.WaypointCount
                     If ClipRegionHelpers.WaypointKinds(index) = kind AndAlso ClipRegionHelpers.WaypointIds(index) = id Then Exit For
                 Next index
                 If index > ClipRegionHelpers.WaypointCount Then
-                    PairTable.IsPairInTable(kind, id, inTable)
+                    TextLayout.IsPairInTable(kind, id, inTable)
                     Exit Sub
                 End If
                 remaining = ClipRegionHelpers.WaypointCount - (index + 1) + 1
@@ -376,7 +376,7 @@ Module RegionPainter
                 ClipRegionHelpers.WaypointCount -= 1
             Case 41 To 46
                 If ClipRegionHelpers.PendingKind <> kind OrElse ClipRegionHelpers.PendingId <> id Then
-                    PairTable.IsPairInTable(kind, id, inTable)
+                    TextLayout.IsPairInTable(kind, id, inTable)
                 Else
                     ' The pending entry is cleared before the queue checks, so it is dropped even
                     ' when the queue is full or the pair is not in the table.
@@ -387,7 +387,7 @@ Module RegionPainter
                         index = ClipRegionHelpers.QueuedCount + 1
                         'Queue the entry as the last operation
                         If index <= 6000 Then
-                            PairTable.IsPairInTable(kind, id, inTable)
+                            TextLayout.IsPairInTable(kind, id, inTable)
                             If Not inTable Then Exit Sub
                             ClipRegionHelpers.QueuedKinds(index) = kind
                             ClipRegionHelpers.QueuedIds(index) = id

@@ -7,14 +7,14 @@ Friend Module RenderUtilities
         ' Worked example: offsetY 100 on a canvas height of 400 gives 40 × 1.5 = 60. Zoom 2 then
         ' halves it to 30. CInt rounds to the nearest integer, so both steps round.
         ListCache.ItemHeight = CInt(40.0F * (1 + 2 * offsetY / ClipRegionHelpers.CanvasHeight))
-        ListCache.ItemHeight = CInt(ListCache.ItemHeight / ClipRegionHelpers.ZoomFactor)
+        ListCache.ItemHeight = CInt(ListCache.ItemHeight / DisplaySettings.ZoomFactor)
     End Sub
     Friend Sub AdvanceTimer(ByVal timerId As Integer, ByRef handled As Boolean)
         TimerScheduler.RunTimer(1, timerId, handled)
     End Sub
     Friend Sub CloneIntArrays(ByRef target As TextRenderModule.PenStyle, ByRef source As TextRenderModule.PenStyle)
         target = source
-        If source.TypeCode = 46 AndAlso source.SubType = 2 Then
+        If source.Frame = 46 AndAlso source.LineSpacing = 2 Then
             ' Clone makes new arrays with the same values. Only type 46 subtype 2 gets them.
             target.PointsX = CType(source.PointsX.Clone, Integer())
             target.PointsY = CType(source.PointsY.Clone, Integer())
@@ -30,14 +30,14 @@ Friend Module RenderUtilities
         Dim intShapeWidth, intShapeHeight As Integer
         ObjectTypeInfo.GetTypeFlags(objectKind, isCustomObject, iasp)
         If objectKind = 11 Then
-            intWidth = FontStyleTable.FontEntries(objectIndex).SizeMode
-            intHeight = FontStyleTable.FontEntries(objectIndex).SizeIndex
+            intWidth = FontStyleTable.FontEntries(objectIndex).Frame
+            intHeight = FontStyleTable.FontEntries(objectIndex).Index
         ElseIf objectKind = 21 Then
-            intWidth = FontStyleTable.FontEntries(objectIndex).SizeMode
-            intHeight = FontStyleTable.FontEntries(objectIndex).SizeIndex
+            intWidth = FontStyleTable.FontEntries(objectIndex).Frame
+            intHeight = FontStyleTable.FontEntries(objectIndex).Index
         ElseIf objectKind = 22 Then
-            intWidth = TextStyleTable.Styles(objectIndex).SizeMode
-            intHeight = TextStyleTable.Styles(objectIndex).SizeIndex
+            intWidth = TextStyleTable.Styles(objectIndex).Index
+            intHeight = TextStyleTable.Styles(objectIndex).Count
         ElseIf objectKind = 24 Then
             intWidth = ShapeFileFormat.Shapes(objectIndex).SizeMode
             intHeight = ShapeFileFormat.Shapes(objectIndex).SizeIndex
@@ -49,8 +49,8 @@ Friend Module RenderUtilities
             If intWidth = 2 Then
                 ' A margin of 16 / zoom is removed on each side. Example: canvas 800 at zoom 2
                 ' gives 800 − 8 × 2 = 784.
-                offsetX = ClipRegionHelpers.CanvasWidth - CInt(Fix(16 / ClipRegionHelpers.ZoomFactor)) * 2
-                offsetY = ClipRegionHelpers.CanvasHeight - CInt(Fix(16 / ClipRegionHelpers.ZoomFactor)) * 2
+                offsetX = ClipRegionHelpers.CanvasWidth - CInt(Fix(16 / DisplaySettings.ZoomFactor)) * 2
+                offsetY = ClipRegionHelpers.CanvasHeight - CInt(Fix(16 / DisplaySettings.ZoomFactor)) * 2
             End If
             ' Kind 24 returns here, so its offsets never go through the SizeTable or position
             ' scaling below.
@@ -67,14 +67,14 @@ Friend Module RenderUtilities
         End If
 
         If objectKind = 11 Then
-            sngPosX = FontStyleTable.FontEntries(objectIndex).OffsetX
-            sngPosY = FontStyleTable.FontEntries(objectIndex).OffsetY
+            sngPosX = FontStyleTable.FontEntries(objectIndex).X
+            sngPosY = FontStyleTable.FontEntries(objectIndex).Y
         ElseIf objectKind = 21 Then
-            sngPosX = FontStyleTable.FontEntries(objectIndex).OffsetX
-            sngPosY = FontStyleTable.FontEntries(objectIndex).OffsetY
+            sngPosX = FontStyleTable.FontEntries(objectIndex).X
+            sngPosY = FontStyleTable.FontEntries(objectIndex).Y
         ElseIf objectKind = 22 Then
-            sngPosX = TextStyleTable.Styles(objectIndex).OffsetX
-            sngPosY = TextStyleTable.Styles(objectIndex).OffsetY
+            sngPosX = TextStyleTable.Styles(objectIndex).X
+            sngPosY = TextStyleTable.Styles(objectIndex).Y
         ElseIf isCustomObject Then
             sngPosX = FontCatalog.Items(objectIndex).OffsetX
             sngPosY = FontCatalog.Items(objectIndex).OffsetY
@@ -83,14 +83,14 @@ Friend Module RenderUtilities
         ' value and only divides it by zoom.
         If intWidth = 1 Then
             sngOffsetX = FontCatalog.SizeTable(intHeight).Scale
-            offsetX = sngPosX * sngOffsetX / ClipRegionHelpers.ZoomFactor
-            offsetY = sngPosY * sngOffsetX / ClipRegionHelpers.ZoomFactor
+            offsetX = sngPosX * sngOffsetX / DisplaySettings.ZoomFactor
+            offsetY = sngPosY * sngOffsetX / DisplaySettings.ZoomFactor
         End If
 
         If intWidth = 2 Then
 
-            offsetX = sngPosX / ClipRegionHelpers.ZoomFactor
-            offsetY = sngPosY / ClipRegionHelpers.ZoomFactor
+            offsetX = sngPosX / DisplaySettings.ZoomFactor
+            offsetY = sngPosY / DisplaySettings.ZoomFactor
         End If
     End Sub
     Friend Sub DrawBorderStyled(ByVal columnIndex As Integer, ByVal bounds As Rectangle)
@@ -108,8 +108,8 @@ Friend Module RenderUtilities
         Dim sngIndex As Single
         Dim intDashIndex As Integer
 
-        intLineStyle = TableDefaults.Columns(columnIndex).LineStyle
-        intColor = TableDefaults.Columns(columnIndex).LineColor
+        intLineStyle = TableDefaults.Columns(columnIndex).LabelSpacing
+        intColor = TableDefaults.Columns(columnIndex).GridColor
         ' Returning before the pen exists means there is nothing to dispose on this path. Every
         ' later path, including the GoTo, reaches Dispose.
         If intLineStyle = 0 OrElse intColor.A = 0 Then Return
@@ -117,8 +117,8 @@ Friend Module RenderUtilities
         mypen = New Pen(intColor)
 
 
-        sngColPerM = TableDefaults.Columns(columnIndex).ColumnSpacing / ClipRegionHelpers.ZoomFactor
-        sngRowPerM = TableDefaults.Columns(columnIndex).RowSpacing / ClipRegionHelpers.ZoomFactor
+        sngColPerM = TableDefaults.Columns(columnIndex).Multiplier / DisplaySettings.ZoomFactor
+        sngRowPerM = TableDefaults.Columns(columnIndex).Started / DisplaySettings.ZoomFactor
         intLeft = bounds.Left
         intTop = bounds.Top
         ' Rectangle.Right and Bottom are exclusive, so 1 is subtracted to stay on the last pixel
@@ -218,7 +218,7 @@ exitsub:
     Friend Sub CalculateSpacing(ByVal count As Integer, ByVal unitSize As Integer, ByVal factor As Single, ByRef result As Integer)
         ' Converting count to Single first keeps count × unitSize out of Integer overflow.
         ' Example: 5 × 200 × 1.0 / (1000 × 1) = 1. Fix truncates toward zero.
-        result = CInt(Fix(CSng(count) * unitSize * factor / (1000.0F * ClipRegionHelpers.ZoomFactor)))
+        result = CInt(Fix(CSng(count) * unitSize * factor / (1000.0F * DisplaySettings.ZoomFactor)))
     End Sub
 
     Friend Sub ApplyQualityPreset(ByVal qualityLevel As Integer)

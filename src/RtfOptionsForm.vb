@@ -210,7 +210,7 @@ Friend Class RtfOptionsForm
         ' which reads MinimumSize.
         MinimumSize = Size
         UpdateMaximumSize()
-        BackColor = ColorScheme.FormBack
+        BackColor = ColorScheme.FormBackColor
         ' The form's KeyDown sees keys before the focused control does.
         KeyPreview = True
         CancelButton.BackColor = MeasurementSet.ButtonBack

@@ -348,17 +348,17 @@ Friend Module ScoreUpdater
         If (FontStyleTable.FontEntries(entryIndex).Bold) Then
             style = (style Or FontStyle.Bold)
         End If
-        If (FontStyleTable.FontEntries(entryIndex).Italic) Then
+        If (FontStyleTable.FontEntries(entryIndex).MultiLine) Then
             style = (style Or FontStyle.Italic)
         End If
-        If (FontStyleTable.FontEntries(entryIndex).Underline) Then
+        If (FontStyleTable.FontEntries(entryIndex).Wrap) Then
             style = (style Or FontStyle.Underline)
         End If
         If (FontStyleTable.FontEntries(entryIndex).Strikeout) Then
             style = (style Or FontStyle.Strikeout)
         End If
-        labelFont = New Font(FontStyleTable.FontEntries(entryIndex).FontName, fontSize, style)
-        textColor = FontStyleTable.FontEntries(entryIndex).ForeColor
+        labelFont = New Font(FontStyleTable.FontEntries(entryIndex).Title, fontSize, style)
+        textColor = FontStyleTable.FontEntries(entryIndex).BorderColor
         ' The override has to come before the brush is made, because the brush takes textColor at
         ' creation.
         If (Not DrawTileImage.Suppressed AndAlso DepthCounter.UseOverrides AndAlso ListCache.SingleMode) Then
@@ -384,7 +384,7 @@ Friend Module ScoreUpdater
         If (useTransform) Then
             ClipRegionHelpers.Graphics2.Transform = MatrixBuilder.BuildMatrix(fieldId, entryIndex, emptyBounds, flipX, flipY, rotate, angle)
         End If
-        CellRenderer.DrawCellText(ClipRegionHelpers.Graphics2, FontStyleTable.FontEntries(entryIndex).Text, labelFont, textBrush, layoutRect, format)
+        CellRenderer.DrawCellText(ClipRegionHelpers.Graphics2, FontStyleTable.FontEntries(entryIndex).SubTitle, labelFont, textBrush, layoutRect, format)
         If (fieldId = 21) Then
             If (useTransform) Then
                 ' ResetTransform sets the identity matrix rather than any earlier transform.

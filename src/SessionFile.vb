@@ -34,7 +34,7 @@ Friend Class SessionFile
         For i As Integer = 1 To count
             BinaryTextReader.ReadText(reader, ItemTexts.Titles(i))
             BinaryTextReader.ReadText(reader, SelectionBounds.Captions(i))
-            BinaryTextReader.ReadText(reader, ItemNotes.Notes(i))
+            BinaryTextReader.ReadText(reader, ClipRegionHelpers.ItemNotes(i))
             ItemDurations.Durations(i) = reader.ReadInt32()
             BinaryTextReader.ReadText(reader, TextStyles.StyleNames(i))
             FontSettings.FontSizes(i) = reader.ReadInt32()
@@ -53,16 +53,16 @@ Friend Class SessionFile
     ''' </summary>
     Friend Sub WriteSlots(ByVal writer As BinaryWriter)
         For i As Integer = 1 To 8
-            BinaryTextWriter.WriteText(writer, FileExtensions.SlotFiles(i))
-            BinaryTextWriter.WriteText(writer, EffectDefaults.EffectNames(i))
+            ChartDataModule.WriteText(writer, FileExtensions.SlotFiles(i))
+            ChartDataModule.WriteText(writer, EffectDefaults.EffectNames(i))
             writer.Write(SlotModes.Modes(i))
-            BinaryTextWriter.WriteText(writer, PayloadTables.LabelList(i))
+            ChartDataModule.WriteText(writer, PayloadTables.LabelList(i))
             writer.Write(BackupSettings.RecentIndices(i))
             writer.Write(SlotStates.States(i))
             writer.Write(VersionPaths2.ThresholdLevels(i))
             writer.Write(BitmapCache.SlotSizes(i))
-            BinaryTextWriter.WriteText(writer, PlayerStrings.SlotTitles(i))
-            BinaryTextWriter.WriteText(writer, ProjectInfo.ProjectList(i))
+            ChartDataModule.WriteText(writer, PlayerStrings.SlotTitles(i))
+            ChartDataModule.WriteText(writer, ProjectInfo.ProjectList(i))
             BinaryImageWriter.WriteImage(writer, ImageTileSet.TileBitmaps(i))
             writer.Write(SignalSettings.WeightValues(i))
         Next
@@ -93,17 +93,17 @@ Friend Class SessionFile
         ItemCounter.GetItemCount(count)
         writer.Write(count)
         For i As Integer = 1 To count
-            BinaryTextWriter.WriteText(writer, ItemTexts.Titles(i))
-            BinaryTextWriter.WriteText(writer, SelectionBounds.Captions(i))
-            BinaryTextWriter.WriteText(writer, ItemNotes.Notes(i))
+            ChartDataModule.WriteText(writer, ItemTexts.Titles(i))
+            ChartDataModule.WriteText(writer, SelectionBounds.Captions(i))
+            ChartDataModule.WriteText(writer, ClipRegionHelpers.ItemNotes(i))
             writer.Write(ItemDurations.Durations(i))
-            BinaryTextWriter.WriteText(writer, TextStyles.StyleNames(i))
+            ChartDataModule.WriteText(writer, TextStyles.StyleNames(i))
             writer.Write(FontSettings.FontSizes(i))
             writer.Write(ItemColors.ColorValues(i))
             writer.Write(ItemFlags.FlagValues(i))
             writer.Write(ItemPositions.Positions(i))
-            BinaryTextWriter.WriteText(writer, ExportOptions.ItemCodes(i))
-            BinaryTextWriter.WriteText(writer, ListCache.Entries(i))
+            ChartDataModule.WriteText(writer, ExportOptions.ItemCodes(i))
+            ChartDataModule.WriteText(writer, ListCache.Entries(i))
             BinaryImageWriter.WriteImage(writer, IndexTable.Images(i))
         Next
     End Sub
@@ -181,7 +181,7 @@ Cancelled:
         Exit Sub
 ShowError:
         On Error Resume Next
-        StreamCleanup.CloseStreams(stream, writer)
+        MenuModule.CloseStreams(stream, writer)
         message = TextMeasurer.FormatSaveError(_vwvvwvvwwwvvwwv, SessionCaption, True)
         style = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
         ' Retry restarts the whole save with a new temp file.

@@ -23,4 +23,12 @@ Module ShapeLibraryPaths
     ''' Holds 51 elements, indices 0 to 50.
     ''' </summary>
     Friend ShapeSizes(50) As Integer
+    Friend CurrentLibrary As Integer
+    Friend SelectedIndex As Integer
+    Friend PathIds As Integer()
+    Friend ExitRequested As Boolean
+    Friend NeedsReload As Boolean
+    Friend PreviousRequested As Boolean
+    Friend UseDefault As Boolean
+    Friend LibraryForm As Form
 End Module

@@ -116,9 +116,9 @@ Friend Class SliderDialog
         SecureStreamState.HostForm = Me
         ThreadHelper.Pause(5)
         SecureStreamState.HostForm = Nothing
-        FormRegistry.PreviewForm = New PrintPreviewForm
-        FormRegistry.PreviewForm.Show()
-        FormRegistry.PreviewForm.AttachOwner(Me)
+        FormRegistry.Preview = New PrintPreviewForm
+        FormRegistry.Preview.Show()
+        FormRegistry.Preview.SetOwnerForm(Me)
         StoreOriginalValue()
         InitializeSlider()
         _sliderEnabled = True
@@ -305,7 +305,7 @@ Friend Class SliderDialog
         Me.Visible = False
         Menu.Dispose()
         Menu = Nothing
-        FormRegistry.PreviewForm.Dispose()
-        FormRegistry.PreviewForm = Nothing
+        FormRegistry.Preview.Dispose()
+        FormRegistry.Preview = Nothing
     End Sub
 End Class

@@ -21,4 +21,13 @@ Module StatusFormat
     Friend StatusText As String = ""
     Friend StatusWidth As Single = 46.0F
     Friend StatusBackColor As Color = Color.FromArgb(255, 224, 224, 224)
+    Friend Amount As Single
+    Friend Weight As Single
+    Friend Width As Integer
+    Friend Idle As Integer
+    Friend TickValue As Integer
+    Friend HandOverLinks As Boolean
+    Friend IsBold As Boolean
+    Friend NeedsRedraw As Boolean
+    Friend Checksums As Integer()
 End Module

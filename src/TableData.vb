@@ -16,4 +16,9 @@ Module TableData
 	Friend IndexTable() As Integer
 	Friend Const RecordSize As Integer = 7
 	Friend Const HeaderSize As Integer = 5
+	Friend RowHeight As Integer
+	Friend ScrollValue As Integer
+	Friend Values() As Integer
+	Friend Entries() As Integer
+	Friend BlockChecks() As Integer
 End Module

@@ -1,4 +1,8 @@
 Module TalkingBookTools
+    Friend mciPlayParams As MCI_PLAY_PARMS
+    Friend ErrorMessageStrings As String()
+    Friend GrabGraphic As Graphics
+    Friend UseFMODSounds As Boolean
     ''' <summary>
     ''' Preserve keeps the words already stored; the new upper bound is WordCount, so the array
     ''' holds WordCount + 1 slots.

@@ -266,17 +266,17 @@ Friend Module TextDrawing
                 End With
             Case 2
                 With TableDefaults.Columns(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    firstColumn = .X
+                    firstRow = .Y
+                    lastColumn = firstColumn + .Width
+                    lastRow = firstRow + .Height
                 End With
             Case 3
                 With ScaleItems.Items(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    firstColumn = .X
+                    firstRow = .Y
+                    lastColumn = firstColumn + .Width
+                    lastRow = firstRow + .Height
                 End With
             Case 4
                 With CursorItems.Items(index)
@@ -294,17 +294,17 @@ Friend Module TextDrawing
                 End With
             Case 6
                 With MeasurementSet.Labels(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    firstColumn = .X
+                    firstRow = .Y
+                    lastColumn = firstColumn + .Width
+                    lastRow = firstRow + .Height
                 End With
             Case 7
                 With RichTextDefaults.Controls(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    firstColumn = .X
+                    firstRow = .Y
+                    lastColumn = firstColumn + .Width
+                    lastRow = firstRow + .Height
                 End With
         End Select
         ' Integer division gives the midpoint. For example, positions 100 and 251 give 100 + 151 \

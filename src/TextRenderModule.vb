@@ -132,6 +132,8 @@ Module TextRenderModule
         Friend ClassName As String
         Friend Option1 As Integer
         Friend Option2 As Integer
+        Friend HasBorder As Boolean
+        Friend NoBorder As Boolean
     End Structure
 
     ''' <summary>
@@ -169,6 +171,12 @@ Module TextRenderModule
         Friend ClassName As String
         Friend Option1 As Integer
         Friend Option2 As Integer
+        Friend Strikeout As Boolean
+        Friend IsRotated As Boolean
+        Friend ParentKind As Integer
+        Friend ParentId As Integer
+        Friend PrimaryId As Integer
+        Friend SecondaryId As Integer
     End Structure
 
     ''' <summary>
@@ -413,6 +421,40 @@ Module TextRenderModule
         Friend ClassName As String
         Friend Option1 As Integer
         Friend Option2 As Integer
+    End Structure
+
+    Friend Structure TextEntry
+        Friend SizeMode As Integer
+        Friend FontIndex As Integer
+        Friend Width As Integer
+        Friend BorderColor As Color
+        Friend FillColor As Color
+        Friend LineWidth As Integer
+        Friend DashStyle As Integer
+    End Structure
+
+    ''' <summary>
+    ''' StartIndex and EndIndex are -1 for a line with no characters.
+    ''' </summary>
+    Friend Structure LineInfo
+        Friend FontIndex As Integer
+        Friend FontName As String
+        Friend Size As Single
+        Friend StartIndex As Integer
+        Friend EndIndex As Integer
+    End Structure
+
+    ''' <summary>
+    ''' RangeCount 0 marks plain text. VisibleStart and VisibleEnd are -1 when nothing is visible.
+    ''' </summary>
+    Friend Structure TextCellInfo
+        Friend RangeCount As Integer
+        Friend Text As String
+        Friend LineSpacingMode As Integer
+        Friend LineFontRange As Integer
+        Friend LineSpacingValue As Single
+        Friend VisibleStart As Integer
+        Friend VisibleEnd As Integer
     End Structure
 
 End Module

@@ -13,4 +13,6 @@ Module ThemeSettings
     ''' This is a plain string, not a number, so any leading zeros are kept.
     ''' </summary>
     Friend BuildId As String = "3116e50b"
+    Friend BackColors As Color()
+    Friend SessionFolder As String
 End Module

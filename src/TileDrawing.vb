@@ -121,7 +121,7 @@ Module TileDrawing
             FramePainter.MeasureLineWidth(tileIndex, ListCache.Entries(tileIndex).LineWidth, lineWidth, 8.0F)
             dashStyle = ListCache.Entries(tileIndex).DashStyle
         End If
-        PenStyles.ApplyDashPattern(dashMode, lineWidth, dashStyle, tilePen)
+        TextLayout.ApplyDashPattern(dashMode, lineWidth, dashStyle, tilePen)
     End Sub
 
     Friend Sub AdvanceFrameCounter(ByVal frameIndex As Integer, ByRef finished As Boolean)
@@ -157,17 +157,17 @@ Module TileDrawing
             Err.Raise(3003)
         End If
         ' The arrays are read in file order, so this sequence must match the stream layout.
-        SeriesAllocator.Allocate(tile, rowCount, columnCount)
-        TileData.ReadIntegerArray(reader, 1, rowCount, tile.RowTypes)
-        TileData.ReadIntegerArray(reader, 2, rowCount, tile.RowColors)
-        TileData.ReadIntegerArray(reader, 2, rowCount, tile.RowMarkers)
-        ViewerUtilities.ReadFloatArray(reader, columnCount, tile.ColumnWidths)
-        ViewerUtilities.ReadFloatArray(reader, columnCount, tile.ColumnPositions)
-        TileData.ReadIntegerArray(reader, 1, columnCount, tile.ColumnStyles)
+        ChartHelpers.AllocateStyleArrays(tile, rowCount, columnCount)
+        ChartDataModule.ReadValues(reader, 1, rowCount, tile.Values)
+        ChartDataModule.ReadValues(reader, 2, rowCount, tile.Offsets)
+        ChartDataModule.ReadValues(reader, 2, rowCount, tile.Steps)
+        ViewerUtilities.ReadFloatArray(reader, columnCount, tile.ScalesX)
+        ViewerUtilities.ReadFloatArray(reader, columnCount, tile.ScalesY)
+        ChartDataModule.ReadValues(reader, 1, columnCount, tile.Kinds)
         ' Column flags are not stored in the stream and start cleared for columns 1 to
         ' columnCount.
         For column = 1 To columnCount
-            tile.ColumnFlags(column) = 0
+            tile.Orders(column) = 0
         Next
         SeriesStore.Assign(header, tile)
     End Sub

@@ -23,4 +23,23 @@ Module TimingState
     ''' Holds 2000 elements, indices 0 to 1999.
     ''' </summary>
     Friend Timings(1999) As Integer
+    Friend CurrentText As String
+    Friend CurrentZoom As Single
+    Friend SavedZoom As Single
+    Friend GlyphCount As Integer
+    Friend MainBounds As Rectangle
+    Friend PathSeparator As String
+    Friend TempPrefix As String
+    Friend PrinterName As String
+    Friend Selected As Boolean()
+    Friend StartTicks As Long()
+    Friend WasScrolling As Boolean
+    Friend PlayerForm As MainForm
+    Friend Viewer As MainForm
+    Friend EditorForm As Form
+    Friend ScreenGrabForm As Form
+    Friend SettingsForm As Form
+    Friend TargetForm As Form
+    Friend ViewerForm As Form
+    Friend Owner As Form
 End Module

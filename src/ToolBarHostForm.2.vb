@@ -151,7 +151,7 @@ Partial Friend Class ToolBarHostForm
             End If
             ImageRenderer.RunStartup()
         End If
-        If e.Button Is SaveButton Then PanelScroll.SyncPanelScroll()
+        If e.Button Is SaveButton Then Gui.SyncPanelScroll()
         If e.Button Is PrintButton Then PrintCommands.Print()
         If e.Button Is ExportButton Then AudioUtilities.Export()
         If e.Button Is ReportButton Then PlayerUiHelper.ScrollPanelToTop()

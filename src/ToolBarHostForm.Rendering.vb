@@ -9,6 +9,18 @@ Partial Friend Class ToolBarHostForm
     '
     Friend WithEvents Preview As MediaItem
     Friend Canvas As Graphics
+    Friend m_LastFocused As Control
+    Friend m_ClearingTree As Boolean
+    Friend m_CurrentNode As TreeNode
+    Friend m_NavigationState As Integer
+    Friend ReadyMessage As String
+    Friend ErrorMessage As String
+    Friend EdgeOffset As Integer
+    Friend SideBarTabIndex As Integer
+    Friend ThirdCommandIndex As Integer
+    Friend ToggleBarHeight As Integer
+    Friend TreeCommandIndex As Integer
+    Friend ViewModeCommand As Integer
 
     '
     ' Functions used to update the graphical display
@@ -59,7 +71,7 @@ Partial Friend Class ToolBarHostForm
         For Each node In nodes
             With node
                 .BackColor = PreviewSettings2.BackgroundColor
-                .ForeColor = ThemeSettings.TextColor
+                .ForeColor = ThemeColors.TextColor
                 ' The walk goes down only into nodes that have children, so leaf nodes end each
                 ' branch.
                 If .Nodes.Count > 0 Then

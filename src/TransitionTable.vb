@@ -98,7 +98,7 @@ ClearCurrent:
             ' History holds at most 6000 entries. Later pairs, and pairs not in the table, are
             ' silently dropped.
             If index > 6000 Then Exit Sub
-            PairTable.IsPairInTable(code, target, allowed)
+            TextLayout.IsPairInTable(code, target, allowed)
             If Not allowed Then Exit Sub
             ClipRegionHelpers.HistoryCodes(index) = code
             ClipRegionHelpers.HistoryTargets(index) = target

@@ -45,15 +45,15 @@ Friend Module ViewerUtilities
             ScreenHelper.ViewerForm.ArrangeView()
         End If
         If DrawTileImage.UseSecondScreen = False Then
-            TimingState.MainForm.SetDisplayMode(2, 1)
+            TimingState.MainWindow.SetDisplayMode(2, 1)
             ' Resize handling is suppressed only while the main form switches to or from full
             ' screen.
             PathConstants.SuppressResize = True
-            TimingState.MainForm.SetFullScreen(layoutMode = 4)
+            TimingState.MainWindow.SetFullScreen(layoutMode = 4)
             PathConstants.SuppressResize = False
-            TimingState.MainForm.HideToolbars()
-            TimingState.MainForm.SetViewMode(3)
-            TimingState.MainForm.UpdateView()
+            TimingState.MainWindow.HideToolbars()
+            TimingState.MainWindow.SetViewMode(3)
+            TimingState.MainWindow.UpdateView()
             If PlayerWindows.FloatingPlayer IsNot Nothing Then
                 If PlayerWindows.FloatingPlayer.IsShown = True Then
                     PlayerWindows.FloatingPlayer.Reposition()
@@ -66,8 +66,8 @@ Friend Module ViewerUtilities
                 MediaPlayerNative.PlayerHost.AttachTo(ScreenHelper.ViewerForm, 1)
             End If
             If DrawTileImage.UseSecondScreen = False Then
-                ProjectInfo.ToolBarHost.AttachTo(TimingState.MainForm, 1)
-                MediaPlayerNative.PlayerHost.AttachTo(TimingState.MainForm, 1)
+                ProjectInfo.ToolBarHost.AttachTo(TimingState.MainWindow, 1)
+                MediaPlayerNative.PlayerHost.AttachTo(TimingState.MainWindow, 1)
             End If
         End If
         Dim bottomBounds As Rectangle
@@ -80,8 +80,8 @@ Friend Module ViewerUtilities
                 areaBounds = ScreenHelper.ViewerForm.ContentPanel.Bounds
             End If
             If DrawTileImage.UseSecondScreen = False Then
-                layoutForm = TimingState.MainForm
-                areaBounds = TimingState.MainForm.ViewPanel.Bounds
+                layoutForm = TimingState.MainWindow
+                areaBounds = TimingState.MainWindow.ViewPanel.Bounds
             End If
             MiscUtilities.ComputeFormBounds(layoutForm, areaBounds, toolBarBounds, sideBounds, bottomBounds)
             ProjectInfo.ToolBarHost.SetToolBarBounds(toolBarBounds)
@@ -108,7 +108,7 @@ Friend Module ViewerUtilities
     ''' </summary>
     Friend Sub SetScale(ByVal scaleIndex As Integer)
         ClipRegionHelpers.SelectedScale = scaleIndex
-        ZoomState.CurrentScale = ClipRegionHelpers.ScaleSteps(ClipRegionHelpers.SelectedScale - 1)
+        ZoomState.CurrentScale = ClipRegionHelpers.ZoomLevels(ClipRegionHelpers.SelectedScale - 1)
         ImageEffects.ApplyTransition(2, ZoomState.CurrentScale)
         ' The zoom level is clamped to 1..21. For example, a scale of 2 with ZoomBase 12 gives 24,
         ' which is stored as 21.
@@ -266,28 +266,28 @@ ErrorHandler:
         For index = first To last
             ' The structure is reused on every pass, so fields the current kind does not read are
             ' reset here.
-            style.PatternIndex = 0
-            style.PatternColor = Color.Black
-            style.FillColor = Color.Black
-            style.Value1 = 0
-            style.Value2 = 0
-            style.Flags = reader.ReadByte
-            style.StyleId = reader.ReadInt16
+            style.HatchKind = 0
+            style.HatchForeColor = Color.Black
+            style.HatchBackColor = Color.Black
+            style.OffsetX = 0
+            style.OffsetY = 0
+            style.Index = reader.ReadByte
+            style.Count = reader.ReadInt16
             kind = reader.ReadByte
-            style.FillType = kind
+            style.Checked = kind
             If kind = 1 Then
-                style.PatternIndex = reader.ReadInt16
-                ColorIO.ReadColor(reader, style.PatternColor)
+                style.HatchKind = reader.ReadInt16
+                ColorIO.ReadColor(reader, style.HatchForeColor)
             End If
             If kind = 2 Then
-                ColorIO.ReadColor(reader, style.FillColor)
+                ColorIO.ReadColor(reader, style.HatchBackColor)
             End If
             If kind = 3 Then
-                style.Value1 = reader.ReadSingle
+                style.OffsetX = reader.ReadSingle
             End If
             If kind = 4 Then
-                style.Value1 = reader.ReadSingle
-                style.Value2 = reader.ReadSingle
+                style.OffsetX = reader.ReadSingle
+                style.OffsetY = reader.ReadSingle
             End If
             ShapeFileFormat.Styles(index) = style
         Next
@@ -355,7 +355,7 @@ ErrorHandler:
                 ConfigurationHelper.ApplyOptions(1, True)
             End If
             If DrawTileImage.UseSecondScreen = False Then
-                MainOptions.ApplyOptions(1, True)
+                ConfigurationHelper.ApplyOptions(1, True)
             End If
         End If
     End Sub

@@ -108,7 +108,7 @@ GroupFound:
         region = New System.Drawing.Region(New System.Drawing.RectangleF(left, top, width, height))
 
         isRotated = FontStyleTable.FontEntries(index).IsRotated
-        angle = FontStyleTable.FontEntries(index).Angle
+        angle = FontStyleTable.FontEntries(index).Mode
         If Not isRotated OrElse angle = 0 Then Exit Sub
 
         ' The stored angle is negated and the region is rotated about the cell's center.

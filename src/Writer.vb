@@ -15,7 +15,7 @@ Friend Module Writer
 			ConfigurationHelper.ApplyOptions(value, False)
 		End If
 		If Not DrawTileImage.UseConfiguration Then
-			PlayerControls.ApplyOptions(value, False)
+			ConfigurationHelper.ApplyOptions(value, False)
 		End If
 	End Sub
 

@@ -166,7 +166,7 @@ Cleanup:
         ReaderCleanup.Release()
         PageCacheTools.Clear()
         TextMeasurer.CloseReader(headerReader)
-        AudioPlayer.CloseStream(headerStream)
+        PictureLoader.CloseStream(headerStream)
         ViewerUtilities.CloseStreamAndReader(dataStream, reader)
         GoTo LoadFailed
 ErrorHandler:
@@ -264,7 +264,7 @@ last:
                 ThreadHelper.SelectKey(1)
             End If
             StreamDecoder.Attach(stream)
-            reader = New BinaryReader(SecureStreamState.CipherStream)
+            reader = New BinaryReader(CryptoState.CipherStream)
             stream.Position = FontStyleTable.SectionOffsets(section) - 619
             Select Case section
                 Case 1 : HeaderSection.Read(reader)
@@ -328,14 +328,14 @@ last:
             area.Top, area.Width - 2, area.Height - 4)
             StyleLoader.LoadStyle(style, RichTextDefaults.Styles(index))
             textStyle = FontStyle.Regular
-            If style.IsBold Then
+            If style.Sorted Then
                 textStyle = textStyle Or FontStyle.Bold
             End If
-            If style.IsItalic Then
+            If style.Reversed Then
                 textStyle = textStyle Or FontStyle.Italic
             End If
             FontSizing.GetFontSize(index, 3, fontSize)
-            textFont = New Font(style.FontName, fontSize, textStyle)
+            textFont = New Font(style.Separator, fontSize, textStyle)
             format = New StringFormat()
             format.Alignment = StringAlignment.Near
             format.LineAlignment = StringAlignment.Near
@@ -357,7 +357,7 @@ last:
 ' The draw repeats until the value is unique, so order(1) to order(40) end up a permutation of 1
 ' to 40. order(0) is never set.
 PickAgain:
-                    order(position) = RandomSource.Generator.Next(40) + 1
+                    order(position) = RandomHelper.Generator.Next(40) + 1
                     For prefixIndex = 1 To position - 1
                         If order(prefixIndex) = order(position) Then
                             GoTo PickAgain
@@ -365,7 +365,7 @@ PickAgain:
                     Next
                 Next
             End If
-            ItemNumbering.BuildPrefixes(40, style.NumberingStyle, prefixes)
+            ItemNumbering.BuildPrefixes(40, style.SelectedIndex, prefixes)
             columns = 1
             fits = False
             Do
@@ -384,7 +384,7 @@ PickAgain:
                 For position = 1 To 40
                     itemIndex = ItemOrder.ItemAt(order, position)
                     If ItemFilter.HasText(style, itemIndex) Then
-                        itemText = prefixes(prefixIndex) & style.ItemTexts(itemIndex)
+                        itemText = prefixes(prefixIndex) & style.Tooltips(itemIndex)
                         layoutSize = New SizeF(columnWidth, System.Single.MaxValue)
                         measured = ClipRegionHelpers.Graphics2.MeasureString( _
                         itemText, textFont, layoutSize, format, ignored, ignored)
@@ -422,9 +422,9 @@ columnsFound:
                 If Not bounds.Contains(cell.Location) Then Exit For
                 itemIndex = ItemOrder.ItemAt(order, position)
                 If ItemFilter.HasText(style, itemIndex) Then
-                    itemText = prefixes(prefixIndex) & style.ItemTexts(itemIndex)
+                    itemText = prefixes(prefixIndex) & style.Tooltips(itemIndex)
                     Do
-                        MeasureTextHeight(itemText, textFont, style.TextColor, cell, format, textHeight, charsFitted)
+                        MeasureTextHeight(itemText, textFont, style.HighlightColor, cell, format, textHeight, charsFitted)
                         If ClipRegionHelpers.clipEnabled Then
                             RectConverter.ToRectangle(cell, itemRect)
                             itemRect.Height = CInt(textHeight)

@@ -170,7 +170,7 @@ Friend Class frmOrderUpdate
 
         FormRegistry.Preview = New PrintPreviewForm
         FormRegistry.Preview.Show()
-        FormRegistry.Preview.AttachTo(Me)
+        FormRegistry.Preview.SetOwnerForm(Me)
 
         SetupForm()
         ShowStatusText()

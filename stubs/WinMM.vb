@@ -46,7 +46,7 @@ Partial Friend Module MciNative
     Friend Function mciGetErrorString(ByVal errorCode As Integer, ByRef buffer As String, ByVal length As Integer) As Integer
         Dim text As String = MciDevices.ErrorText(errorCode)
         If text = "" Then Return 0
-        buffer = Left(text, Math.Max(0, length - 1))
+        buffer = Microsoft.VisualBasic.Strings.Left(text, Math.Max(0, length - 1))
         Return 1
     End Function
 End Module

@@ -1,0 +1,3 @@
+Module ActiveColors
+    Friend ForeColor As Color
+End Module

@@ -1,0 +1,3 @@
+Module ActiveShades
+    Friend BackColor As Color
+End Module

@@ -1,0 +1,4 @@
+Module ActiveState
+    Friend CurrentEntry As Integer
+    Friend ForceRepaint As Boolean
+End Module

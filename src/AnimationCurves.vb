@@ -1,0 +1,4 @@
+Module AnimationCurves
+    Friend BlockOffsets As Long()
+    Friend Ticks As Long()
+End Module

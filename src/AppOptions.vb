@@ -1,0 +1,4 @@
+Module AppOptions
+    Friend ShowScreenInfo As Boolean
+    Friend Volume As Integer
+End Module

@@ -1,0 +1,70 @@
+Partial Class ArchiveDialog
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents SizeUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.SizeUpDown = New System.Windows.Forms.NumericUpDown
+        Me.OkButton = New System.Windows.Forms.Button
+        Me.CancelButton = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'SizeUpDown
+        '
+        Me.SizeUpDown.Location = New System.Drawing.Point(12, 12)
+        Me.SizeUpDown.Name = "SizeUpDown"
+        Me.SizeUpDown.Size = New System.Drawing.Size(276, 20)
+        Me.SizeUpDown.TabIndex = 0
+        '
+        'OkButton
+        '
+        Me.OkButton.Location = New System.Drawing.Point(102, 42)
+        Me.OkButton.Name = "OkButton"
+        Me.OkButton.Size = New System.Drawing.Size(90, 30)
+        Me.OkButton.TabIndex = 1
+        Me.OkButton.Text = "OK"
+        '
+        'CancelButton
+        '
+        Me.CancelButton.Location = New System.Drawing.Point(198, 42)
+        Me.CancelButton.Name = "CancelButton"
+        Me.CancelButton.Size = New System.Drawing.Size(90, 30)
+        Me.CancelButton.TabIndex = 2
+        Me.CancelButton.Text = "Cancel"
+        '
+        'ArchiveDialog
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(300, 84)
+        Me.Controls.Add(Me.SizeUpDown)
+        Me.Controls.Add(Me.OkButton)
+        Me.Controls.Add(Me.CancelButton)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Name = "ArchiveDialog"
+        Me.Text = ""
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

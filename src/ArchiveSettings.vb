@@ -1,0 +1,7 @@
+Module ArchiveSettings
+    Friend ArchiveFlags As Integer
+    Friend ArchiveVersion As Integer
+    Friend ArchivedItemCount As Integer
+    Friend Dialog As ArchiveDialog
+    Friend IsArchiveEnabled As Boolean
+End Module

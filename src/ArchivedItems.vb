@@ -1,0 +1,3 @@
+Module ArchivedItems
+    Friend Positions As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module AreaOrigin
+    Friend StartX As Integer
+End Module

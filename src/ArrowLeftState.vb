@@ -1,0 +1,3 @@
+Module ArrowLeftState
+    Friend IsDown As Boolean
+End Module

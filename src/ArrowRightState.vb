@@ -1,0 +1,3 @@
+Module ArrowRightState
+    Friend IsDown As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ArtistList
+    Friend Artists As String()
+End Module

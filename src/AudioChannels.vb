@@ -1,0 +1,3 @@
+Module AudioChannels
+    Friend Effects As Single
+End Module

@@ -1,0 +1,3 @@
+Module AudioData
+    Friend Lengths As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module AudioFileFilters
+    Friend ShadowAngle As Single
+    Friend TargetAngle As Single
+End Module

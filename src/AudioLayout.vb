@@ -1,0 +1,3 @@
+Module AudioLayout
+    Friend Offsets As Integer()
+End Module

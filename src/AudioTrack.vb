@@ -1,0 +1,4 @@
+Module AudioTrack
+    Friend FileName As String
+    Friend IsLoaded As Boolean
+End Module

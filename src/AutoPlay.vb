@@ -1,0 +1,3 @@
+Module AutoPlay
+    Friend IsEnabled As Boolean
+End Module

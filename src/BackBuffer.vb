@@ -1,0 +1,3 @@
+Module BackBuffer
+    Friend Canvas As Graphics
+End Module

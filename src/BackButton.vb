@@ -1,0 +1,3 @@
+Module BackButton
+    Friend IsPressed As Boolean
+End Module

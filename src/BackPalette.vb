@@ -1,0 +1,3 @@
+Module BackPalette
+    Friend Colors As Color()
+End Module

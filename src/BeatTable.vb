@@ -1,0 +1,3 @@
+Module BeatTable
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module BookmarkLayout
+    Friend Bounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module BookmarkPaths
+    Friend PurchasedFolder As String
+End Module

@@ -1,0 +1,3 @@
+Module BufferCounter
+    Friend Count As Integer
+End Module

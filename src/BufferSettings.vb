@@ -1,0 +1,3 @@
+Module BufferSettings
+    Friend BufferSize As Integer
+End Module

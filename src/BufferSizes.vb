@@ -1,0 +1,4 @@
+Module BufferSizes
+    Friend ReadBufferSize As Integer
+    Friend WriteBufferSize As Integer
+End Module

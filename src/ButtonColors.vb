@@ -1,0 +1,4 @@
+Module ButtonColors
+    Friend CancelBackColor As Color
+    Friend NextButtonColor As Color
+End Module

@@ -1,0 +1,3 @@
+Module ButtonState
+    Friend CallCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module CachePaths
+    Friend Targets As String()
+End Module

@@ -1,0 +1,3 @@
+Module CacheSettings
+    Friend MaxItems As Integer
+End Module

@@ -1,0 +1,3 @@
+Module CallTally
+    Friend Calls As Integer
+End Module

@@ -1,0 +1,3 @@
+Module CancelState
+    Friend IsCancelled As Boolean
+End Module

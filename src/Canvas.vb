@@ -1,0 +1,3 @@
+Module Canvas
+    Friend Surface As Graphics
+End Module

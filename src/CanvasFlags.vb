@@ -1,0 +1,3 @@
+Module CanvasFlags
+    Friend NeedsRepaint As Boolean
+End Module

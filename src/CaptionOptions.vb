@@ -1,0 +1,4 @@
+Module CaptionOptions
+    Friend Mode As Integer
+    Friend ShowFileName As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module CaptionStrings
+    Friend SingleItem As String
+End Module

@@ -1,0 +1,3 @@
+Module CaptionTables
+    Friend Offsets As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module CaretState
+    Friend Position As Integer
+End Module

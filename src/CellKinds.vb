@@ -1,0 +1,3 @@
+Module CellKinds
+    Friend Kinds As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module CellLabelStrings
+    Friend Bounds As Rectangle
+    Friend SingleItemSlots As String
+End Module

@@ -1,0 +1,3 @@
+Module CellTypes
+    Friend Kinds As Integer()
+End Module

@@ -1,0 +1,7 @@
+Module CellValue
+    Friend Bounds As Rectangle
+    Friend CellText As Integer
+    Friend Codes As Integer()
+    Friend LoadErrorId As Integer
+    Friend OwnerForm As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module ChannelState
+    Friend Current As Byte
+End Module

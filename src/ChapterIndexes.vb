@@ -1,0 +1,3 @@
+Module ChapterIndexes
+    Friend Values(49) As Integer
+End Module

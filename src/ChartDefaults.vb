@@ -1,0 +1,4 @@
+Module ChartDefaults
+    Friend BoundsList As LayoutModule.Bounds()
+    Friend FrameColor As Color
+End Module

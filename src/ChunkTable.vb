@@ -1,0 +1,3 @@
+Module ChunkTable
+    Friend DataOffsets As Long()
+End Module

@@ -1,0 +1,3 @@
+Module CipherIvData
+    Friend IvBytes As Byte()
+End Module

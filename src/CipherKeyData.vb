@@ -1,0 +1,3 @@
+Module CipherKeyData
+    Friend KeyBytes As Byte()
+End Module

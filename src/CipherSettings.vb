@@ -1,0 +1,3 @@
+Module CipherSettings
+    Friend Algorithm As System.Security.Cryptography.SymmetricAlgorithm
+End Module

@@ -1,0 +1,3 @@
+Module ClickState
+    Friend JustClicked As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ClickTimer
+    Friend LastTicks As Long
+End Module

@@ -1,0 +1,3 @@
+Module ClickTiming
+    Friend LastClickTicks As Long
+End Module

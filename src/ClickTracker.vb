@@ -1,0 +1,3 @@
+Module ClickTracker
+    Friend ClickCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ClipOptions
+    Friend UseClipRegion As Boolean
+End Module

@@ -1,0 +1,5 @@
+Module ClipboardState
+    Friend Anchor As Point
+    Friend position As Integer
+    Friend SavedLocation As Point
+End Module

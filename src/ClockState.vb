@@ -1,0 +1,3 @@
+Module ClockState
+    Friend StartTicks As Long
+End Module

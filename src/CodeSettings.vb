@@ -1,0 +1,3 @@
+Module CodeSettings
+    Friend CodeText As String
+End Module

@@ -1,0 +1,3 @@
+Module ColorPalette
+    Friend Swatches As Color()
+End Module

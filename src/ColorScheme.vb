@@ -1,0 +1,3 @@
+Module ColorScheme
+    Friend FormBackColor As Color
+End Module

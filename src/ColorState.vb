@@ -1,0 +1,3 @@
+Module ColorState
+    Friend IsChanged As Boolean
+End Module

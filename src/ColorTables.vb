@@ -1,0 +1,3 @@
+Module ColorTables
+    Friend Indexes As Integer()
+End Module

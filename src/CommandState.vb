@@ -1,0 +1,4 @@
+Module CommandState
+    Friend CurrentValue As Integer
+    Friend PendingCommand As Integer
+End Module

@@ -1,0 +1,3 @@
+Module CommentList
+    Friend Comments As String()
+End Module

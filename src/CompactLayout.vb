@@ -1,0 +1,3 @@
+Module CompactLayout
+    Friend ViewerSize As Size
+End Module

@@ -1,0 +1,3 @@
+Module CountStrings
+    Friend SeveralItemsSlots As String
+End Module

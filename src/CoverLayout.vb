@@ -1,0 +1,3 @@
+Module CoverLayout
+    Friend Bounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module CoverState
+    Friend IsShown As Boolean
+End Module

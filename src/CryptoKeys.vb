@@ -1,0 +1,4 @@
+Module CryptoKeys
+    Friend ImageDefaults As Single
+    Friend PendingKey As String
+End Module

@@ -1,0 +1,3 @@
+Module CurrentItem
+    Friend Title As String
+End Module

@@ -1,0 +1,4 @@
+Module CurrentPage
+    Friend Index As Integer
+    Friend Offset As Integer
+End Module

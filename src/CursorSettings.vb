@@ -1,0 +1,3 @@
+Module CursorSettings
+    Friend StepSize As Integer
+End Module

@@ -1,0 +1,3 @@
+Module CustomFormats
+    Friend FrameSizes As Integer()
+End Module

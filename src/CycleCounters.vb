@@ -1,0 +1,3 @@
+Module CycleCounters
+    Friend Steps As Integer
+End Module

@@ -1,0 +1,3 @@
+Module DefaultColors
+    Friend Fill As Color
+End Module

@@ -1,0 +1,3 @@
+Module DeviceSlots
+    Friend DeviceIds(5) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module DialogState
+    Friend IsShowing As Boolean
+End Module

@@ -1,0 +1,4 @@
+Module DisplayMode
+    Friend Current As Integer
+    Friend Offset As Integer
+End Module

@@ -1,0 +1,3 @@
+Module DisplayOptions
+    Friend AutoRedraw As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module DockState
+    Friend Docked As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module DocumentBounds
+    Friend MaxPosition As Integer
+End Module

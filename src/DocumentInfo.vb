@@ -1,0 +1,3 @@
+Module DocumentInfo
+    Friend Title As String
+End Module

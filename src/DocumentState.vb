@@ -1,0 +1,4 @@
+Module DocumentState
+    Friend IsHexFormat As Boolean
+    Friend Version As Integer
+End Module

@@ -1,0 +1,3 @@
+Module DragOrigin
+    Friend X As Integer
+End Module

@@ -1,0 +1,3 @@
+Module DragState
+    Friend IsDragging As Boolean
+End Module

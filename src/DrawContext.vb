@@ -1,0 +1,3 @@
+Module DrawContext
+    Friend Target As Graphics
+End Module

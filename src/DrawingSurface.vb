@@ -1,0 +1,3 @@
+Module DrawingSurface
+    Friend Canvas As Graphics
+End Module

@@ -1,0 +1,3 @@
+Module DurationList
+    Friend Durations As Integer()
+End Module

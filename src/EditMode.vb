@@ -1,0 +1,3 @@
+Module EditMode
+    Friend IsTextMode As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module EditState
+    Friend IsBusy As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module EditTracker
+    Friend Modified As Boolean
+End Module

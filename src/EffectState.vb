@@ -1,0 +1,3 @@
+Module EffectState
+    Friend Index As Integer
+End Module

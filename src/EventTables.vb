@@ -1,0 +1,4 @@
+Module EventTables
+    Friend Extras As Integer()
+    Friend Kinds As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module ExitState
+    Friend IsClosing As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module FadeSettings
+    Friend FadeStart As Single
+End Module

@@ -1,0 +1,3 @@
+Module FileCache
+    Friend SourcePaths(9) As String
+End Module

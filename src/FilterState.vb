@@ -1,0 +1,4 @@
+Module FilterState
+    Friend CurrentValue As Integer
+    Friend IsChanged As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module FilterTables
+    Friend Values As Integer()
+End Module

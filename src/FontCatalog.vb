@@ -1,0 +1,4 @@
+Module FontCatalog
+    Friend Pens As TextRenderModule.PenStyle()
+    Friend Slots As TextRenderModule.RenderQuality()
+End Module

@@ -1,0 +1,3 @@
+Module FontOptions
+    Friend UseSaved As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ForePalette
+    Friend Colors As Color()
+End Module

@@ -1,0 +1,3 @@
+Module FormColors
+    Friend Background As Color
+End Module

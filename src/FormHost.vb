@@ -1,0 +1,3 @@
+Module FormHost
+    Friend Editor As Form
+End Module

@@ -1,0 +1,3 @@
+Module FormInstances
+    Friend Main As MainForm
+End Module

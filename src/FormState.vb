@@ -1,0 +1,3 @@
+Module FormState
+    Friend CloseRequested As Boolean
+End Module

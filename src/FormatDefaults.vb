@@ -1,0 +1,3 @@
+Module FormatDefaults
+    Friend FrameSize As Integer
+End Module

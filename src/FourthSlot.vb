@@ -1,0 +1,3 @@
+Module FourthSlot
+    Friend Active As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module FrameLimits
+    Friend CyclesPerFrame As Integer
+End Module

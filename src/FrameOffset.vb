@@ -1,0 +1,4 @@
+Module FrameOffset
+    Friend X As Integer
+    Friend Y As Integer
+End Module

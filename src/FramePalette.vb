@@ -1,0 +1,3 @@
+Module FramePalette
+    Friend DarkShadow As Color
+End Module

@@ -1,0 +1,3 @@
+Module FramePosition
+    Friend Left As Integer
+End Module

@@ -1,0 +1,3 @@
+Module FrameSize
+    Friend Width As Integer
+End Module

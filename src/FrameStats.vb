@@ -1,0 +1,3 @@
+Module FrameStats
+    Friend Frames As Integer
+End Module

@@ -1,0 +1,4 @@
+Module FrameTotals
+    Friend CombinedCount As Integer
+    Friend Total As Integer
+End Module

@@ -1,0 +1,4 @@
+Module GlyphAdvance
+    Friend Styles As ChartStyles.SeriesStyleArrays()
+    Friend Values As Single()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphBaselines
+    Friend Values As Single()
+End Module

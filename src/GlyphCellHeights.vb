@@ -1,0 +1,3 @@
+Module GlyphCellHeights
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphFontNames
+    Friend Names As String()
+End Module

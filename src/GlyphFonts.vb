@@ -1,0 +1,3 @@
+Module GlyphFonts
+    Friend FontIndexes As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module GlyphHeights
+    Friend Outlines As ChartStyles.SeriesStyleArrays()
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphOffsetX
+    Friend Values As Single()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphOffsetY
+    Friend Values As Single()
+End Module

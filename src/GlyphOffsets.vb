@@ -1,0 +1,3 @@
+Module GlyphOffsets
+    Friend Offsets As Integer()
+End Module

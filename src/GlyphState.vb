@@ -1,0 +1,3 @@
+Module GlyphState
+    Friend IsSymbol As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module GlyphTables
+    Friend Widths As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphUnits
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module GlyphWidths
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module GraphicDefaults
+    Friend ErrorTemplate As String
+    Friend SelectedForeColor As Color
+End Module

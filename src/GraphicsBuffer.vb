@@ -1,0 +1,3 @@
+Module GraphicsBuffer
+    Friend Surface As Graphics
+End Module

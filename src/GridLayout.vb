@@ -1,0 +1,5 @@
+Module GridLayout
+
+    Friend ColumnWidth As Integer
+
+End Module

@@ -1,0 +1,3 @@
+Module GridSettings
+    Friend GridLayer As Integer
+End Module

@@ -1,0 +1,3 @@
+Module GridStore
+    Friend Grids As LayoutModule.GridLayout()
+End Module

@@ -1,0 +1,3 @@
+Module GroupMode
+    Friend Active As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module GroupTable
+    Friend NameLengths As Short()
+End Module

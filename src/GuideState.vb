@@ -1,0 +1,3 @@
+Module GuideState
+    Friend Visible As Boolean
+End Module

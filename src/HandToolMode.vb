@@ -1,0 +1,3 @@
+Module HandToolMode
+    Friend IsActive As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module HeaderInfo
+    Friend Revision As Byte
+End Module

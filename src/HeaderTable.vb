@@ -1,0 +1,3 @@
+Module HeaderTable
+    Friend Sizes As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module HelpState
+    Friend ActiveForm As RtfOptionsForm
+    Friend IsOpen As Boolean
+End Module

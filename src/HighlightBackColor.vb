@@ -1,0 +1,4 @@
+Friend NotInheritable Class HighlightBackColor
+    Friend Shared Color As Color
+    Friend Shared Light As Color
+End Class

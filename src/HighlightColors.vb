@@ -1,0 +1,3 @@
+Module HighlightColors
+    Friend FirstPage As Color
+End Module

@@ -1,0 +1,4 @@
+Module HighlightState
+    Friend Area As Rectangle
+    Friend IsActive As Boolean
+End Module

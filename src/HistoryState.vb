@@ -1,0 +1,3 @@
+Module HistoryState
+    Friend Position As Integer
+End Module

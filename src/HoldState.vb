@@ -1,0 +1,3 @@
+Module HoldState
+    Friend IsHolding As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module HoverState
+    Friend Suppressed As Boolean
+End Module

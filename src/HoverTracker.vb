@@ -1,0 +1,3 @@
+Module HoverTracker
+    Friend HoverCount As Integer
+End Module

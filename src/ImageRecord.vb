@@ -1,0 +1,3 @@
+Module ImageRecord
+    Friend Options As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ImageTrack
+    Friend IsLoaded As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ImportCodes
+    Friend IsImporting As Boolean
+End Module

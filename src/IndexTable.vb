@@ -1,0 +1,12 @@
+Module IndexTable
+    Friend Current As Integer
+    Friend Columns As Integer()
+    Friend Rows As Integer()
+    Friend ImageIndex As Integer
+    Friend MarkerIndex As Integer
+    Friend StatusLabel As Label
+    Friend TitleSource As Control
+    Friend TitleTextBox As TextBox
+    Friend Entries(50) As Object
+    Friend Images(50) As Image
+End Module

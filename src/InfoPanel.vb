@@ -1,0 +1,4 @@
+Module InfoPanel
+    Friend Bounds As Rectangle
+    Friend IsOpen As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module InfoWindows
+    Friend InfoWindow As Form
+End Module

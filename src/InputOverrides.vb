@@ -1,0 +1,3 @@
+Module InputOverrides
+    Friend ForceSoftHit As Boolean
+End Module

@@ -1,0 +1,4 @@
+Module InputState
+    Friend RepaintRequested As Boolean
+    Friend SoftHit As Boolean
+End Module

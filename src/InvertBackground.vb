@@ -1,0 +1,3 @@
+Friend NotInheritable Class InvertBackground
+    Friend Shared Color As Color
+End Class

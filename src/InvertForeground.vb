@@ -1,0 +1,3 @@
+Friend NotInheritable Class InvertForeground
+    Friend Shared Color As Color
+End Class

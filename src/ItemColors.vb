@@ -1,0 +1,3 @@
+Module ItemColors
+    Friend ColorValues(50) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ItemDurations
+    Friend Durations(50) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ItemFlags
+    Friend FlagValues(50) As Integer
+End Module

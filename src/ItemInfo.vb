@@ -1,0 +1,3 @@
+Module ItemInfo
+    Friend Index As Integer
+End Module

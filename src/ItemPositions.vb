@@ -1,0 +1,3 @@
+Module ItemPositions
+    Friend Positions(50) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ItemTable
+    Friend NameLengths As Short()
+End Module

@@ -1,0 +1,3 @@
+Module ItemTexts
+    Friend Titles(50) As String
+End Module

@@ -1,0 +1,3 @@
+Module KeyTracker
+    Friend LastKeyCode As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LabelMetrics
+    Friend Height As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LabelTables
+    Friend Ids As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module LanguageFiles
+    Friend FolderName As String
+End Module

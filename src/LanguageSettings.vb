@@ -1,0 +1,3 @@
+Module LanguageSettings
+    Friend Language As Integer
+End Module

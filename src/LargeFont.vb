@@ -1,0 +1,3 @@
+Module LargeFont
+    Friend Enabled As Boolean
+End Module

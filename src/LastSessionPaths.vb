@@ -1,0 +1,3 @@
+Module LastSessionPaths
+    Friend DataFolder As String
+End Module

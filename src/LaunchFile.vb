@@ -1,0 +1,3 @@
+Module LaunchFile
+    Friend Name As String
+End Module

@@ -1,0 +1,3 @@
+Module LaunchOptions
+    Friend Mode As Integer
+End Module

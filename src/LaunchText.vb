@@ -1,0 +1,3 @@
+Module LaunchText
+    Friend Title As String
+End Module

@@ -1,0 +1,3 @@
+Module LayerMode
+    Friend IsActive As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module LayerState
+    Friend Visible As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module LayerStore
+    Friend Layers As LayoutModule.GridLayout()
+End Module

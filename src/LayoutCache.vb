@@ -1,0 +1,3 @@
+Module LayoutCache
+    Friend SavedHeight As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LayoutCounter
+    Friend Passes As Integer
+End Module

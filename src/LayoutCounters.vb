@@ -1,0 +1,3 @@
+Module LayoutCounters
+    Friend ArrangeCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LayoutFlags
+    Friend Disabled As Boolean
+End Module

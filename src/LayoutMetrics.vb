@@ -1,0 +1,3 @@
+Module LayoutMetrics
+    Friend Factor As Single
+End Module

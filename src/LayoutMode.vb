@@ -1,0 +1,3 @@
+Module LayoutMode
+    Friend Current As Integer
+End Module

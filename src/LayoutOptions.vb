@@ -1,0 +1,4 @@
+Module LayoutOptions
+    Friend Arrangement As Integer
+    Friend Margin As Integer
+End Module

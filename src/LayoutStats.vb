@@ -1,0 +1,4 @@
+Module LayoutStats
+    Friend LineCount As Integer
+    Friend Passes As Integer
+End Module

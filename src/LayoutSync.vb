@@ -1,0 +1,3 @@
+Module LayoutSync
+    Friend AppliedVersion As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LeaveTracker
+    Friend Total As Single
+End Module

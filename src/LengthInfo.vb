@@ -1,0 +1,3 @@
+Module LengthInfo
+    Friend Text As String
+End Module

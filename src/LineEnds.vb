@@ -1,0 +1,3 @@
+Module LineEnds
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module LineLengths
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module LineNumbers
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module LineOptions
+    Friend Enabled As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module LineStarts
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Friend NotInheritable Class LineStyle
+    Friend Shared Color As Color
+End Class

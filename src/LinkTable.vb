@@ -1,0 +1,4 @@
+Module LinkTable
+    Friend Dirty As Boolean
+    Friend Kinds As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module LinkValues
+    Friend Items As Integer()
+End Module

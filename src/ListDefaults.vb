@@ -1,0 +1,4 @@
+Module ListDefaults
+    Friend ListKeys As Short()
+    Friend Widths As Integer()
+End Module

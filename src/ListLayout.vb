@@ -1,0 +1,4 @@
+Module ListLayout
+    Friend ColumnWidth As Integer
+    Friend IsExpanded As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ListOffsets
+    Friend TopIndex As Integer
+End Module

@@ -1,0 +1,3 @@
+Module LoadState
+    Friend IsWaiting As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module LoopState
+    Friend IsDone As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module MainForms
+    Friend Viewer As Form
+End Module

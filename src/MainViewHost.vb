@@ -1,0 +1,3 @@
+Module MainViewHost
+    Friend Current As Form
+End Module

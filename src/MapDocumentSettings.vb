@@ -1,0 +1,4 @@
+Module MapDocumentSettings
+    Friend DisabledButtonColor As Color
+    Friend LoadedCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module MarkMode
+    Friend Active As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module MarkTable
+    Friend Kinds As Integer()
+End Module

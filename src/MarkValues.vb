@@ -1,0 +1,3 @@
+Module MarkValues
+    Friend Items As Integer()
+End Module

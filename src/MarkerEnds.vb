@@ -1,0 +1,7 @@
+Module MarkerEnds
+    ''' <summary>
+    ''' Holds 6 elements; SessionInitializer resets indices 1 to 5.
+    ''' </summary>
+    Friend Positions(5) As Integer
+    Friend SelectedIndex As Integer
+End Module

@@ -1,0 +1,3 @@
+Module MarkerMetrics
+    Friend Width As Integer
+End Module

@@ -1,0 +1,3 @@
+Module MarkerShape
+    Friend Points As Point()
+End Module

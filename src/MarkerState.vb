@@ -1,0 +1,4 @@
+Module MarkerState
+    Friend HasMarkers As Boolean
+    Friend Index As Integer
+End Module

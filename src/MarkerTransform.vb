@@ -1,0 +1,3 @@
+Module MarkerTransform
+    Friend Angle As Single
+End Module

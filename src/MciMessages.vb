@@ -1,0 +1,3 @@
+Module MciMessages
+    Friend CommandNames As String()
+End Module

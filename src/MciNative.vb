@@ -1,0 +1,3 @@
+Module MciNative
+    Friend TransitionWidth As Integer
+End Module

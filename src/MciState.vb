@@ -1,0 +1,3 @@
+Module MciState
+    Friend Ready As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module MediaTimes
+    Friend Duration As Integer
+End Module

@@ -1,0 +1,3 @@
+Module MenuState
+    Friend IsOpen As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module MessageIndex
+    Friend Names As String()
+End Module

@@ -1,0 +1,3 @@
+Module MessageOffsets
+    Friend Offsets As Long()
+End Module

@@ -1,0 +1,3 @@
+Module MessageSet
+    Friend DocumentError As String
+End Module

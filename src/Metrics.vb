@@ -1,0 +1,3 @@
+Module Metrics
+    Friend Weight As Single
+End Module

@@ -1,0 +1,3 @@
+Module MixerState
+    Friend IsOpen As Boolean
+End Module

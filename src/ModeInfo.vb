@@ -1,0 +1,3 @@
+Module ModeInfo
+    Friend Name As String
+End Module

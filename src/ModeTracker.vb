@@ -1,0 +1,3 @@
+Module ModeTracker
+    Friend ChangeCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module NameTable
+    Friend NameLengths As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module NodeLabel
+    Friend Current As String
+End Module

@@ -1,0 +1,3 @@
+Module NoiseSettings
+    Friend NoiseLevel As Single
+End Module

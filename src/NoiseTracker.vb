@@ -1,0 +1,3 @@
+Module NoiseTracker
+    Friend NoiseLevel As Integer
+End Module

@@ -1,0 +1,3 @@
+Module NormalBackStyle
+    Friend Value As Color
+End Module

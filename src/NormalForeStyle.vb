@@ -1,0 +1,3 @@
+Module NormalForeStyle
+    Friend Value As Color
+End Module

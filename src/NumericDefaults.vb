@@ -1,0 +1,3 @@
+Module NumericDefaults
+    Friend ScaleFactor As Single
+End Module

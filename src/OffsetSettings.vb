@@ -1,0 +1,3 @@
+Module OffsetSettings
+    Friend OffsetX As Integer
+End Module

@@ -1,0 +1,3 @@
+Module OffsetTable
+    Friend Offsets As Integer()
+End Module

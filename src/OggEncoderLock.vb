@@ -1,0 +1,3 @@
+Module OggEncoderLock
+    Friend Stream As IO.FileStream
+End Module

@@ -1,0 +1,3 @@
+Module OpenFiles
+    Friend MainHandle As Integer
+End Module

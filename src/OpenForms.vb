@@ -1,0 +1,3 @@
+Module OpenForms
+    Friend PreviewWindow As PrintPreviewForm
+End Module

@@ -1,0 +1,3 @@
+Module OptionFlags
+    Friend Values As Boolean()
+End Module

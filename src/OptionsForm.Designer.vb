@@ -1,0 +1,49 @@
+Partial Class OptionsForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents ShowAllCheckBox As System.Windows.Forms.CheckBox
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.ShowAllCheckBox = New System.Windows.Forms.CheckBox
+        Me.SuspendLayout()
+        '
+        'ShowAllCheckBox
+        '
+        Me.ShowAllCheckBox.Location = New System.Drawing.Point(12, 12)
+        Me.ShowAllCheckBox.Name = "ShowAllCheckBox"
+        Me.ShowAllCheckBox.Size = New System.Drawing.Size(276, 24)
+        Me.ShowAllCheckBox.TabIndex = 0
+        Me.ShowAllCheckBox.Text = ""
+        '
+        'OptionsForm
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(300, 48)
+        Me.Controls.Add(Me.ShowAllCheckBox)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Name = "OptionsForm"
+        Me.Text = ""
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,6 @@
+Friend Class OptionsForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Module OptionsPanel
+    Friend Instance As Form
+End Module

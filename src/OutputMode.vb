@@ -1,0 +1,3 @@
+Module OutputMode
+    Friend IsLive As Boolean
+End Module

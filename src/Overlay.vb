@@ -1,0 +1,3 @@
+Module Overlay
+    Friend Canvas As Graphics
+End Module

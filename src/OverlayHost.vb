@@ -1,0 +1,3 @@
+Module OverlayHost
+    Friend OverlayWindow As Form
+End Module

@@ -1,0 +1,3 @@
+Module OverlayImages
+    Friend SecondBitmap As Bitmap
+End Module

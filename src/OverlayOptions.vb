@@ -1,0 +1,3 @@
+Module OverlayOptions
+    Friend ForceReset As Boolean
+End Module

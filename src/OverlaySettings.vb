@@ -1,0 +1,3 @@
+Module OverlaySettings
+    Friend BackColor As Color
+End Module

@@ -1,0 +1,3 @@
+Module OverlayState
+    Friend Visible As Boolean
+End Module

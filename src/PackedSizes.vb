@@ -1,0 +1,3 @@
+Module PackedSizes
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module PaddingTable
+    Friend Sizes As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module PageBackground
+    Friend NormalColor As Color
+End Module

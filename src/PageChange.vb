@@ -1,0 +1,3 @@
+Module PageChange
+    Friend IsChanging As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module PageColors
+    Friend Background As Color
+End Module

@@ -1,0 +1,6 @@
+Friend Class PageEditorForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class

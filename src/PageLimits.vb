@@ -1,0 +1,3 @@
+Module PageLimits
+    Friend MaxPosition As Integer
+End Module

@@ -1,0 +1,3 @@
+Module PageNavigation
+    Friend PageTotal As Integer
+End Module

@@ -1,0 +1,3 @@
+Module PageRange
+    Friend FirstPage As Integer
+End Module

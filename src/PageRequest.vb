@@ -1,0 +1,3 @@
+Module PageRequest
+    Friend Column As Integer
+End Module

@@ -1,0 +1,4 @@
+Module PageState
+    Friend CurrentPage As Integer
+    Friend StartPage As Integer
+End Module

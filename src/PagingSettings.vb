@@ -1,0 +1,3 @@
+Module PagingSettings
+    Friend TotalPages As Integer
+End Module

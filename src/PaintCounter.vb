@@ -1,0 +1,3 @@
+Module PaintCounter
+    Friend Count As Integer
+End Module

@@ -1,0 +1,6 @@
+Friend Class PaletteForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Module PathPoints
+    Friend Xs As Single()
+End Module

@@ -1,0 +1,6 @@
+Module PayloadTables
+    ''' <summary>
+    ''' SessionFile writes and reads indices 1 to 8.
+    ''' </summary>
+    Friend LabelList(8) As String
+End Module

@@ -1,0 +1,4 @@
+Module PlaybackOptions
+    Friend AutoPlay As Boolean
+    Friend HiddenMode As Integer
+End Module

@@ -1,0 +1,3 @@
+Module PlaybackSettings
+    Friend Rate As Double
+End Module

@@ -1,0 +1,3 @@
+Module PlayerMode
+    Friend Current As Integer
+End Module

@@ -1,0 +1,3 @@
+Module PlayerOptions
+    Friend PlayerEnabled As Boolean
+End Module

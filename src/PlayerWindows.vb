@@ -1,0 +1,3 @@
+Module PlayerWindows
+    Friend FloatingPlayer As Form
+End Module

@@ -1,0 +1,3 @@
+Module PluralStrings
+    Friend SeveralItems As String
+End Module

@@ -1,0 +1,3 @@
+Module PointerState
+    Friend IsTracking As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module PositionInfo
+    Friend Text As String
+End Module

@@ -1,0 +1,47 @@
+Partial Class PreferencesForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents PagesTabControl As System.Windows.Forms.TabControl
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.PagesTabControl = New System.Windows.Forms.TabControl
+        Me.SuspendLayout()
+        '
+        'PagesTabControl
+        '
+        Me.PagesTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PagesTabControl.Name = "PagesTabControl"
+        Me.PagesTabControl.TabIndex = 0
+        '
+        'PreferencesForm
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(400, 300)
+        Me.Controls.Add(Me.PagesTabControl)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Name = "PreferencesForm"
+        Me.Text = ""
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,4 @@
+Module PreviewCache
+    Friend Bitmap As Bitmap
+    Friend RenderedVersion As Integer
+End Module

@@ -1,0 +1,6 @@
+Friend Class PreviewForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Module PreviewForms
+    Friend Main As ToolBarHostForm
+End Module

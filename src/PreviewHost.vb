@@ -1,0 +1,3 @@
+Module PreviewHost
+    Friend Viewer As Form
+End Module

@@ -1,0 +1,3 @@
+Module PreviewOptions
+    Friend AutoRefresh As Boolean
+End Module

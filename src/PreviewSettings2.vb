@@ -1,0 +1,9 @@
+Module PreviewSettings2
+    Friend BackgroundColor As Color
+    Friend IsPreviewReady As Boolean
+    Friend PageIndexes As Integer()
+    Friend PreviewBitmap As Bitmap
+    Friend PreviewGraphics As Graphics
+    Friend PreviewRevision As Short
+    Friend SourceDirectory As String
+End Module

@@ -1,0 +1,3 @@
+Module PreviewWindows
+    Friend Preview As PreviewForm
+End Module

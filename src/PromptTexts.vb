@@ -1,0 +1,3 @@
+Module PromptTexts
+    Friend ConvertBackup As String
+End Module

@@ -1,0 +1,4 @@
+Module RandomHelper
+    Friend Generator As Random
+    Friend IsSeeded As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module RangeLimits
+    Friend LastRecord As Integer
+End Module

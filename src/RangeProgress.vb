@@ -1,0 +1,3 @@
+Module RangeProgress
+    Friend NextRecord As Integer
+End Module

@@ -1,0 +1,3 @@
+Module RangeState
+    Friend RangeEnabled As Boolean
+End Module

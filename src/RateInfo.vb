@@ -1,0 +1,3 @@
+Module RateInfo
+    Friend Text As String
+End Module

@@ -1,0 +1,3 @@
+Module ReadingStats
+    Friend TotalSteps As Integer
+End Module

@@ -1,0 +1,3 @@
+Module RecordingState
+    Friend IsRecording As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ReloadState
+    Friend IsSkipped As Boolean
+End Module

@@ -1,0 +1,5 @@
+Module RenderFlags
+    Friend IsClipping As Boolean
+    Friend NeedsRedraw As Boolean
+    Friend Resizing As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module RenderOptions
+    Friend DrawFullArea As Boolean
+End Module

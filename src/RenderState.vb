@@ -1,0 +1,4 @@
+Module RenderState
+    Friend IsPainting As Boolean
+    Friend ScaleStyles As TextRenderModule.ScaleStyle()
+End Module

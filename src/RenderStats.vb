@@ -1,0 +1,3 @@
+Module RenderStats
+    Friend GlyphCount As Integer
+End Module

@@ -1,0 +1,3 @@
+Module RendererState
+    Friend IsReady As Boolean
+End Module

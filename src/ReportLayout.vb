@@ -1,0 +1,5 @@
+Module ReportLayout
+    Friend CurrentRow As Integer
+    Friend RowHeights As Single()
+    Friend SelectedItem As Integer
+End Module

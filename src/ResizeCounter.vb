@@ -1,0 +1,3 @@
+Module ResizeCounter
+    Friend Count As Integer
+End Module

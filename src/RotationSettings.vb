@@ -1,0 +1,3 @@
+Module RotationSettings
+    Friend MaxAngle As Single
+End Module

@@ -1,0 +1,3 @@
+Module RowTable
+    Friend TargetShiftX As Integer
+End Module

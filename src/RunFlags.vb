@@ -1,0 +1,3 @@
+Module RunFlags
+    Friend IsCancelled As Boolean
+End Module

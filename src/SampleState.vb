@@ -1,0 +1,3 @@
+Module SampleState
+    Friend CurrentSample As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ScaleItems
+    Friend Items As TextRenderModule.ScaleStyle()
+End Module

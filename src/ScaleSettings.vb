@@ -1,0 +1,3 @@
+Module ScaleSettings
+    Friend PageScale As Single
+End Module

@@ -1,0 +1,3 @@
+Module ScaleState
+    Friend Factor As Single
+End Module

@@ -1,0 +1,3 @@
+Module ScaleTable
+    Friend Scales As TextRenderModule.ScaleStyle()
+End Module

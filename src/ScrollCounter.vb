@@ -1,0 +1,3 @@
+Module ScrollCounter
+    Friend Value As Integer
+End Module

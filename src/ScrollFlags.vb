@@ -1,0 +1,3 @@
+Module ScrollFlags
+    Friend IsScrolling As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ScrollHistory
+    Friend PreviousVerticalValue As Integer
+End Module

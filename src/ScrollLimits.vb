@@ -1,0 +1,3 @@
+Module ScrollLimits
+    Friend Minimum As Integer
+End Module

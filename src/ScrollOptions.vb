@@ -1,0 +1,3 @@
+Module ScrollOptions
+    Friend Inclusive As Boolean
+End Module

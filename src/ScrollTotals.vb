@@ -1,0 +1,3 @@
+Module ScrollTotals
+    Friend Sum As Integer
+End Module

@@ -1,0 +1,3 @@
+Module SearchState
+    Friend IsSearching As Boolean
+End Module

@@ -1,0 +1,3 @@
+Friend NotInheritable Class SecondForeground
+    Friend Shared Color As Color
+End Class

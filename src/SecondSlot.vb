@@ -1,0 +1,3 @@
+Module SecondSlot
+    Friend Active As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module SectionChecksums
+    Friend Values As Short()
+End Module

@@ -1,0 +1,3 @@
+Module SectionKinds
+    Friend Values As Integer()
+End Module

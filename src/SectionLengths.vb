@@ -1,0 +1,3 @@
+Module SectionLengths
+    Friend Values As Integer()
+End Module

@@ -1,0 +1,4 @@
+Module SectionTable
+    Friend Active As Boolean
+    Friend HeaderSizes As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module SegmentTable
+    Friend Lengths(1999) As Integer
+End Module

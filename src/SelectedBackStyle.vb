@@ -1,0 +1,3 @@
+Module SelectedBackStyle
+    Friend Value As Color
+End Module

@@ -1,0 +1,3 @@
+Module SelectedForeStyle
+    Friend Value As Color
+End Module

@@ -1,0 +1,4 @@
+Module SelectionAnchor
+    Friend [End] As Integer
+    Friend Start As Integer
+End Module

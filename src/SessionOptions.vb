@@ -1,0 +1,3 @@
+Module SessionOptions
+    Friend AutoStart As Boolean
+End Module

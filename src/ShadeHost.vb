@@ -1,0 +1,3 @@
+Module ShadeHost
+    Friend ShadeForm As Form
+End Module

@@ -1,0 +1,3 @@
+Module ShadowLayer
+    Friend Image As Bitmap
+End Module

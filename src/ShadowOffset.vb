@@ -1,0 +1,3 @@
+Module ShadowOffset
+    Friend X As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ShapeTable
+    Friend Kinds As Integer()
+End Module

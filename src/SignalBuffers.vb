@@ -1,0 +1,4 @@
+Module SignalBuffers
+    Friend SampleCount As Integer
+    Friend TempX As Single()
+End Module

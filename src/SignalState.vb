@@ -1,0 +1,3 @@
+Module SignalState
+    Friend NoiseLevel As Single
+End Module

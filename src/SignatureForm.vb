@@ -1,0 +1,6 @@
+Friend Class SignatureForm
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Module SignatureHost
+    Friend RsaProvider As System.Security.Cryptography.RSACryptoServiceProvider
+    Friend SignatureWindow As SignatureForm
+End Module

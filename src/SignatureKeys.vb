@@ -1,0 +1,3 @@
+Module SignatureKeys
+    Friend RsaProvider As System.Security.Cryptography.RSACryptoServiceProvider
+End Module

@@ -1,0 +1,3 @@
+Module SizeConfig
+    Friend RequestedHeight As Integer
+End Module

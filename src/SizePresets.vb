@@ -1,0 +1,3 @@
+Module SizePresets
+    Friend Standard As Size
+End Module

@@ -1,0 +1,3 @@
+Module SizeState
+    Friend CurrentHeight As Integer
+End Module

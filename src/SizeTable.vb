@@ -1,0 +1,3 @@
+Module SizeTable
+    Friend FontSizes As Single()
+End Module

@@ -1,0 +1,3 @@
+Module SlideStore
+    Friend Records As TextRenderModule.CursorState()
+End Module

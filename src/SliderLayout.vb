@@ -1,0 +1,4 @@
+Module SliderLayout
+    Friend Bounds As Rectangle
+    Friend IsDragging As Boolean
+End Module

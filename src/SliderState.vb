@@ -1,0 +1,3 @@
+Module SliderState
+    Friend IsDragging As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module SliderValues
+    Friend Labels(16) As String
+End Module

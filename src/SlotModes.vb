@@ -1,0 +1,3 @@
+Module SlotModes
+    Friend Modes(8) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module SlotStates
+    Friend States(8) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module SoundIndex
+    Friend KeyBlocks As Short()
+End Module

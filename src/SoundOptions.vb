@@ -1,0 +1,3 @@
+Module SoundOptions
+    Friend HoverSounds As Boolean
+End Module

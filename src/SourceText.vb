@@ -1,0 +1,3 @@
+Module SourceText
+    Friend LineCount As Integer
+End Module

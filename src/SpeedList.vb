@@ -1,0 +1,3 @@
+Module SpeedList
+    Friend Speeds As Single()
+End Module

@@ -1,0 +1,3 @@
+Module SpeedSetting
+    Friend Value As Single
+End Module

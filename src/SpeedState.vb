@@ -1,0 +1,3 @@
+Module SpeedState
+    Friend Index As Integer
+End Module

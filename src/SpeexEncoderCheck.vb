@@ -1,0 +1,3 @@
+Module SpeexEncoderCheck
+    Friend IsValid As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module SpeexEncoderLock
+    Friend Stream As IO.FileStream
+End Module

@@ -1,0 +1,3 @@
+Module SplashState
+    Friend IsVisible As Boolean
+End Module

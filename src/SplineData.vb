@@ -1,0 +1,3 @@
+Module SplineData
+    Friend PointCount As Integer
+End Module

@@ -1,0 +1,4 @@
+Module SplineSlopesY
+    Friend FirstSlope As Integer
+    Friend TempY As Single()
+End Module

@@ -1,0 +1,3 @@
+Module StartupMarker
+    Friend MarkerFileName As String
+End Module

@@ -1,0 +1,4 @@
+Module StartupState
+    Friend IsFirstLoad As Boolean
+    Friend Ready As Boolean
+End Module

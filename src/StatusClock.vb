@@ -1,0 +1,3 @@
+Module StatusClock
+    Friend LastTicks As Long
+End Module

@@ -1,0 +1,3 @@
+Module StatusCodes
+    Friend Current As Integer
+End Module

@@ -1,0 +1,3 @@
+Module StatusHost
+    Friend Panel As Panel
+End Module

@@ -1,0 +1,3 @@
+Module StatusLayout
+    Friend Bounds As Rectangle
+End Module

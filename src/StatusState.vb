@@ -1,0 +1,3 @@
+Module StatusState
+    Friend MessageShown As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module StepCounter
+    Friend Count As Integer
+End Module

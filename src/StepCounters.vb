@@ -1,0 +1,3 @@
+Module StepCounters
+    Friend StepCount As Integer
+End Module

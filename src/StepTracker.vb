@@ -1,0 +1,3 @@
+Module StepTracker
+    Friend StepValue As Single
+End Module

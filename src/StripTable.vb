@@ -1,0 +1,3 @@
+Module StripTable
+    Friend Positions As Integer()
+End Module

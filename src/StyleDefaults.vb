@@ -1,0 +1,3 @@
+Module StyleDefaults
+    Friend Emphasis As Integer
+End Module

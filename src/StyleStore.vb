@@ -1,0 +1,3 @@
+Module StyleStore
+    Friend Styles As TextRenderModule.TextStyle()
+End Module

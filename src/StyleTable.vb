@@ -1,0 +1,3 @@
+Module StyleTable
+    Friend Count As Integer
+End Module

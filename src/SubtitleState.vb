@@ -1,0 +1,3 @@
+Module SubtitleState
+    Friend IsVisible As Boolean
+End Module

@@ -1,0 +1,4 @@
+Module TableDefaults
+    Friend Columns As TextRenderModule.BrushStyle()
+    Friend StopRequested As Boolean
+End Module

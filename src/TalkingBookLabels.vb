@@ -1,0 +1,3 @@
+Module TalkingBookLabels
+    Friend CancelCaption As String
+End Module

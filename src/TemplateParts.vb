@@ -1,0 +1,3 @@
+Module TemplateParts
+    Friend Separator As String
+End Module

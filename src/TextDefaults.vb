@@ -1,0 +1,3 @@
+Module TextDefaults
+    Friend BaseText As String
+End Module

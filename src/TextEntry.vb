@@ -1,0 +1,4 @@
+Module TextEntry
+    Friend SelectedIndex As Integer
+    Friend Text As String
+End Module

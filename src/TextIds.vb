@@ -1,0 +1,3 @@
+Module TextIds
+    Friend LoadFailed As Integer
+End Module

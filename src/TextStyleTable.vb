@@ -1,0 +1,3 @@
+Module TextStyleTable
+    Friend Styles As TextRenderModule.TextStyle()
+End Module

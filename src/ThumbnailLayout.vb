@@ -1,0 +1,4 @@
+Module ThumbnailLayout
+    Friend Bounds As Rectangle
+    Friend SelectedIndex As Integer
+End Module

@@ -1,0 +1,4 @@
+Module TickState
+    Friend Ticks As Single
+    Friend Value As Integer
+End Module

@@ -1,0 +1,3 @@
+Module Ticker
+    Friend Level As Single
+End Module

@@ -1,0 +1,4 @@
+Module TimerState2
+    Friend MarkerOffsetY As Integer
+    Friend ShiftY As Integer
+End Module

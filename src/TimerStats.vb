@@ -1,0 +1,3 @@
+Module TimerStats
+    Friend Ticks As Single
+End Module

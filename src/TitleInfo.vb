@@ -1,0 +1,3 @@
+Module TitleInfo
+    Friend Caption As String
+End Module

@@ -1,0 +1,3 @@
+Module TitleLayout
+    Friend Bounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module TitleList
+    Friend Titles As String()
+End Module

@@ -1,0 +1,3 @@
+Module TitleOptions
+    Friend ShowVersion As Boolean
+End Module

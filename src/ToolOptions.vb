@@ -1,0 +1,3 @@
+Module ToolOptions
+    Friend Width As Integer
+End Module

@@ -1,0 +1,4 @@
+Module ToolTipDefaults
+    Friend Canvas As Graphics
+    Friend NormalForeColor As Color
+End Module

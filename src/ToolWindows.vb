@@ -1,0 +1,3 @@
+Module ToolWindows
+    Friend PaletteWindow As PaletteForm
+End Module

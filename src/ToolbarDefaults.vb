@@ -1,0 +1,4 @@
+Module ToolbarDefaults
+    Friend DrawnCount As Integer
+    Friend Offsets As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module ToolbarLayout
+    Friend Bounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module ToolbarSizes
+    Friend ButtonSize As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ToolbarStrings
+    Friend ScrolledTotal As Integer
+End Module

@@ -1,0 +1,3 @@
+Module TooltipState
+    Friend IsShown As Boolean
+End Module

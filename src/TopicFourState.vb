@@ -1,0 +1,3 @@
+Module TopicFourState
+    Friend Selected As Boolean
+End Module

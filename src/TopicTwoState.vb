@@ -1,0 +1,3 @@
+Module TopicTwoState
+    Friend Selected As Boolean
+End Module

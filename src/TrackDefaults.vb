@@ -1,0 +1,3 @@
+Module TrackDefaults
+    Friend ForeColor As Color
+End Module

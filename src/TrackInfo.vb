@@ -1,0 +1,3 @@
+Module TrackInfo
+    Friend Number As Integer
+End Module

@@ -1,0 +1,3 @@
+Module TrackNumbers
+    Friend Numbers As Integer()
+End Module

@@ -1,0 +1,3 @@
+Module TrackOffsets
+    Friend Offsets As Integer()
+End Module

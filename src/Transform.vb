@@ -1,0 +1,3 @@
+Module Transform
+    Friend Zoom As Single
+End Module

@@ -1,0 +1,3 @@
+Module TransformState
+    Friend FirstMatrix As Drawing2D.Matrix
+End Module

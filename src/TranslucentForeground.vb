@@ -1,0 +1,3 @@
+Friend NotInheritable Class TranslucentForeground
+    Friend Shared Color As Color
+End Class

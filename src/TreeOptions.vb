@@ -1,0 +1,3 @@
+Module TreeOptions
+    Friend ShowResult As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module TreeSelectionState
+    Friend HasSelection As Boolean
+End Module

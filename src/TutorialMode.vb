@@ -1,0 +1,3 @@
+Module TutorialMode
+    Friend IsAlternate As Boolean
+End Module

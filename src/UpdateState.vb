@@ -1,0 +1,5 @@
+Module UpdateState
+    Friend IsLocked As Boolean
+    Friend IsPending As Boolean
+    Friend IsSuspended As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module UsageCounter
+    Friend Count As Integer
+End Module

@@ -1,0 +1,3 @@
+Module UsageCounters
+    Friend LinkBuilds As Integer
+End Module

@@ -1,0 +1,3 @@
+Module ValidationState
+    Friend Messages(50) As String
+End Module

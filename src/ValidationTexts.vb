@@ -1,0 +1,3 @@
+Module ValidationTexts
+    Friend PrimaryWarning As String
+End Module

@@ -1,0 +1,3 @@
+Module VersionInfo
+    Friend Text As String
+End Module

@@ -1,0 +1,5 @@
+Module VersionPaths2
+    Friend IsVersionLocked As Boolean
+    Friend ScaleTable As Single()
+    Friend ThresholdLevels(8) As Integer
+End Module

@@ -1,0 +1,3 @@
+Module VersionTable
+    Friend Revision As Integer
+End Module

@@ -1,0 +1,3 @@
+Module VerticalScroll
+    Friend Value As Integer
+End Module

@@ -1,0 +1,3 @@
+Module VideoCatalog
+    Friend FileCount As Integer
+End Module

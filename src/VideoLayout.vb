@@ -1,0 +1,4 @@
+Module VideoLayout
+    Friend Bounds As Rectangle
+    Friend SelectedIndex As Integer
+End Module

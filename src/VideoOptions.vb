@@ -1,0 +1,3 @@
+Module VideoOptions
+    Friend ShowVideoPane As Boolean
+End Module

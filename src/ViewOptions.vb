@@ -1,0 +1,4 @@
+Module ViewOptions
+    Friend IsDocked As Boolean
+    Friend ShowNotes As Boolean
+End Module

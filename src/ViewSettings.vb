@@ -1,0 +1,3 @@
+Module ViewSettings
+    Friend AutoCollapse As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module ViewerHost
+    Friend Viewer As MainForm
+End Module

@@ -1,0 +1,4 @@
+Module ViewportState
+    Friend ResetCount As Integer
+    Friend VisibleBounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module VolumeList
+    Friend Volumes As Single()
+End Module

@@ -1,0 +1,3 @@
+Module VolumeState
+    Friend AppliedVolume As Integer
+End Module

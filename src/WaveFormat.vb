@@ -1,0 +1,3 @@
+Module WaveFormat
+    Friend IsValid As Boolean
+End Module

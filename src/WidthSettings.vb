@@ -1,0 +1,3 @@
+Module WidthSettings
+    Friend MaxWidth As Integer
+End Module

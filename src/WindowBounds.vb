@@ -1,0 +1,3 @@
+Module WindowBounds
+    Friend SavedBounds As Rectangle
+End Module

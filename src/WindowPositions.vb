@@ -1,0 +1,3 @@
+Module WindowPositions
+    Friend HelpBounds As Rectangle
+End Module

@@ -1,0 +1,3 @@
+Module WindowedView
+    Friend IsWindowed As Boolean
+End Module

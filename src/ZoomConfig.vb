@@ -1,0 +1,3 @@
+Module ZoomConfig
+    Friend RequestedZoom As Single
+End Module

@@ -1,0 +1,6 @@
+Module ZoomSettings
+    Friend Factor As Single
+    Friend MaxZoom As Single
+    Friend ScaleFactor As Single
+    Friend StepSize As Single
+End Module

@@ -1,0 +1,6 @@
+Friend Class frmWebBrowser
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+End Class
