@@ -70,7 +70,7 @@ Module RunLengthScaler
                         i += 1
                         lengths(i) = CInt(Fix(segmentLength + 0.5) + 1)
 
-                        ' The closing return is recorded with zero length, so its entry is 1.
+                        ' The closing return starts from zero, so its entry is the return distance plus 1.
                         segmentLength = 0
                         ReturnMeter.AddReturnLength(blockIndex, segmentLength)
                         i += 1
@@ -151,16 +151,16 @@ Module RegionRenderer
         End If
         If visible Then
             If drawBackground Then
-                CellGeometry.GetBounds(2, itemIndex, cellBounds)
+                CellGeometry.GetCellRectangle(2, itemIndex, cellBounds)
             End If
         End If
-        CellLayout.GetCellRect(2, itemIndex, cellRect)
+        DisplayRoutines.GetCellBounds(2, itemIndex, cellRect)
         If visible Then
             If drawBackground Then
-                RectAdjuster.Adjust(1, cellRect)
+                RectangleHelpers.Deflate(1, cellRect)
                 ' The background is drawn only outside the adjusted cell rectangle.
                 ClipRegionHelpers.Graphics2.SetClip(cellRect, CombineMode.Exclude)
-                RectAdjuster.Adjust(2, cellRect)
+                RectangleHelpers.Deflate(2, cellRect)
                 If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
                     ItemPainter.DrawColoredRect(itemIndex, cellBounds, cellRect)
                     If ClipRegionHelpers.clipEnabled Then

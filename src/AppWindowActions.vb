@@ -59,7 +59,7 @@ Module AppWindowActions
     Friend Sub AccumulateElapsedTime(ByRef TotalTime As Long)
         ' The index check keeps ItemIndex within 0 to ItemCount - 1 before ItemPositions is read.
         If DepthCounter.IsPlaying AndAlso SecureStreamState.IsEncrypting AndAlso ClipRegionHelpers.ItemCount > 0 AndAlso ClipRegionHelpers.ItemIndex <= ClipRegionHelpers.ItemCount - 1 AndAlso CurrentPageHandle <> Integer.MinValue Then
-            TimingState.ScreenGrabForm.ShowItem(ClipRegionHelpers.ItemPositions(ClipRegionHelpers.ItemIndex), DisplayMode)
+            TimingState.ScreenGrabForm.ShowItem(ClipRegionHelpers.ItemPositions(ClipRegionHelpers.ItemIndex), ClipRegionHelpers.DisplayMode)
             BannerSettings.NeedsRefresh = True
         End If
         If SpeechWindow IsNot Nothing AndAlso SpeechWindow.IsActive Then
@@ -70,7 +70,7 @@ Module AppWindowActions
         End If
         Dim Elapsed As Long
         Dim CurrentTime As Long
-        ReadCurrentTime(CurrentTime)
+        TickSource.ReadTicks(CurrentTime)
         ' CInt throws if the difference is outside the Integer range.
         Elapsed = CInt(CurrentTime - StartTime)
         TotalTime = TotalTime + Elapsed
@@ -91,7 +91,7 @@ Module AppWindowActions
     End Sub
 
     Friend Sub ApplyRateSetting()
-        TimingState.ScreenGrabForm.WindowsMediaPlayer1.settings.rate = PlaybackSettings.Rate
+        TimingState.ScreenGrabForm.MediaPlayer.settings.rate = PlaybackSettings.Rate
     End Sub
 
     Friend Sub ReadTableOfContents(ByRef EntryCount As Integer, ByRef EntryTitles() As String, ByRef EntryFiles() As String, ByRef MarkCounts() As Short, ByRef EntryOffsets() As Integer, ByRef FirstValues() As Short, ByRef SecondValues() As Short, ByRef ThirdValues() As Short, ByRef FourthValues() As Short, ByRef TotalValues() As Short, ByRef HasTable As Boolean, ByRef Success As Boolean)
@@ -136,12 +136,12 @@ Module AppWindowActions
             ' The seven heading records (text, Int32, Single) and the two colours are discarded.
             ' They must still be read so the reader stays aligned on the entry count.
             For Counter = 0 To 6
-                ReadTextField(Reader, Heading)
+                StringIO.ReadString(Reader, Heading)
                 SkippedValue = Reader.ReadInt32()
                 SkippedSingle = Reader.ReadSingle()
             Next
-            ColorIO.ReadColour(Reader, TextColour)
-            ColorIO.ReadColour(Reader, BackColour)
+            ColorIO.ReadColor(Reader, TextColour)
+            ColorIO.ReadColor(Reader, BackColour)
             EntryCount = Reader.ReadInt32()
             ' Counts outside 0–1000 raise error 4004 and take the error path. A count of 0 gives
             ' empty arrays.
@@ -159,8 +159,8 @@ Module AppWindowActions
             ReDim FourthValues(Entries - 1)
             ReDim TotalValues(Entries - 1)
             For Counter = 0 To Entries - 1
-                ReadTextField(Reader, EntryTitles(Counter))
-                ReadTextField(Reader, EntryFiles(Counter))
+                StringIO.ReadString(Reader, EntryTitles(Counter))
+                StringIO.ReadString(Reader, EntryFiles(Counter))
                 MarkCounts(Counter) = Reader.ReadInt16()
                 ' The mark values are read only to move past them.
                 For MarkIndex = 0 To MarkCounts(Counter) - 1
@@ -212,7 +212,7 @@ ErrorRecover:
         ViewerUtilities.CloseStreamAndReader(BlockStream, Reader)
         GoTo ExitFailed
 ErrorHandler:
-        LogError()
+        ErrorLog.Record()
         ' Resume clears the error state before recovery runs. The arrays and EntryCount may
         ' already be partly filled when Success is False.
         Resume ErrorRecover

@@ -1,4 +1,5 @@
 Module ArchiveSettings
+    Friend Instance As New SliderSetting
     Friend ArchiveFlags As Integer
     Friend ArchiveVersion As Integer
     Friend ArchivedItemCount As Integer

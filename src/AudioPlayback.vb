@@ -67,9 +67,9 @@ Friend Module AudioPlayback
             startPosition = 0
         End If
 
-        WaveLoader.LoadBlocks(waveFile, headerSize, blockSize, frameSize, buffer)
-        SampleDecoder.SetMode(decodeMode)
-        StreamDecryptor.Open(buffer)
+        ResourceFile.ReadBlock(waveFile, headerSize, blockSize, frameSize, buffer)
+        ThreadHelper.SelectKey(decodeMode)
+        StreamDecoder.Attach(buffer)
 
         reader = New BinaryReader(CryptoState.CipherStream)
         buffer.Position = startPosition
@@ -87,7 +87,7 @@ Friend Module AudioPlayback
             SectionFormat.ReadHeader(reader)
         End If
 
-        PlaybackView.Refresh()
+        ReaderCleanup.Release()
         PageCacheTools.Rebuild()
 
         reader = Nothing

@@ -151,7 +151,7 @@ Module AudioPlayerHelpers
             playPath = Writer.CopyToTempWav(soundPath)
         End If
 
-        TimingState.MainWindow.Player.URL = PlaybackState.CurrentFile
+        TimingState.MainWindow.MediaPlayer.URL = PlaybackState.CurrentFile
         SplashState.IsVisible = True
 
         ImageEffects.ApplyTransition(1, AudioChannels.Effects)

@@ -235,7 +235,7 @@ Friend Module AudioUtilities
 
             Case 1 '***** OGG encoding *****
 
-                oggEncoderPath = PathTools.GetAppFile(0, TalkingBookTools.OggEncoderFileName())
+                oggEncoderPath = AppPaths.Combine(0, TalkingBookTools.OggEncoderFileName())
 
                 'Open
                 If OggEncoderLock.Stream Is Nothing Then
@@ -280,7 +280,7 @@ Friend Module AudioUtilities
                 GoTo Failed
 
             Case 2 '***** SPEEX encoding *****
-                speexEncoderPath = PathTools.GetAppFile(0, PenFactory.SpeexEncoderFileName())
+                speexEncoderPath = AppPaths.Combine(0, PenFactory.SpeexEncoderFileName())
 
                 'Open
                 If SpeexEncoderLock.Stream Is Nothing Then
@@ -346,13 +346,13 @@ Err1:
         TextDrawing.CloseStream(encodedStream)
         MenuModule.CloseStreams(wavStream, writer)
         ExportStatus.Reset()
-        PageCacheTools.Release()
+        PageCacheTools.ClearCache()
         FileTools.SafeDelete(wavPath)
         FileTools.SafeDelete(encodedPath)
         GoTo Finish
 
 Err0:
-        ErrorLog.ReportError()
+        ErrorLog.Record()
         ' Resume, not GoTo, ends the error handler so the On Error Resume Next in Err1 takes
         ' effect. That lets every cleanup step run even if one fails.
         Resume Err1
@@ -375,7 +375,7 @@ Err0:
             ' AutoScrollPosition reads back negative offsets but is set with positive ones.
             ' Subtracting Y adds the current scroll to Preview.Top, which gives the preview's
             ' position in the content so the panel scrolls it to the top.
-            .ContentPanel.AutoScrollPosition = New Point(0, .Preview.Top - .ContentPanel.AutoScrollPosition.Y)
+            .ToolPanel.AutoScrollPosition = New Point(0, .Preview.Top - .ToolPanel.AutoScrollPosition.Y)
 
         End With
 

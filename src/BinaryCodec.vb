@@ -71,7 +71,7 @@ Module BinaryCodec
         ClipRegionHelpers.Graphics2.PixelOffsetMode = TileStyles.Styles(styleIndex).PixelOffset
         TransformSettings.GetTransform(1, styleIndex, mirrorX, mirrorY, rotated, rotation, transformed)
         If transformed Then
-            ClipRegionHelpers.Graphics2.Transform = MediaPlaybackHelpers.CreateTransform(1, 0, bounds, mirrorX, mirrorY, rotated, rotation)
+            ClipRegionHelpers.Graphics2.Transform = MediaPlaybackHelpers.BuildTransformMatrix(1, 0, bounds, mirrorX, mirrorY, rotated, rotation)
         End If
         keyAlpha = TileStyles.Styles(styleIndex).KeyColor.A
         Dim opacity As Single = TileStyles.Styles(styleIndex).Opacity

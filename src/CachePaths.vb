@@ -1,3 +1,3 @@
 Module CachePaths
-    Friend Targets As String()
+    Friend Targets(9) As String
 End Module

@@ -89,7 +89,7 @@ CLEAN_UP:
 MANAGE_ERROR:
         ' Every error leads through reporting and cleanup to succeeded = False, so callers never
         ' see a raised error.
-        ErrorReporter.ReportError()
+        ErrorLog.Record()
         Resume CLEAN_UP
 
     End Sub
@@ -193,18 +193,18 @@ MANAGE_ERROR:
             style.Y = reader.ReadInt16()
             style.Width = reader.ReadInt16()
             style.Height = reader.ReadInt16()
-            TextIO.ReadText(reader, style.Title)
-            TextIO.ReadText(reader, style.SubTitle)
+            StringIO.ReadString(reader, style.Title)
+            StringIO.ReadString(reader, style.SubTitle)
             style.ShowTitle = reader.ReadByte() <> 0
             style.ShowSubTitle = reader.ReadByte() <> 0
             style.BorderWidth = reader.ReadInt16()
             ColorIO.ReadColor(reader, style.BorderColor)
             ColorIO.ReadColor(reader, style.FillColor)
             style.Style = reader.ReadByte()
-            TextIO.ReadText(reader, style.Format)
+            StringIO.ReadString(reader, style.Format)
             style.Decimals = reader.ReadInt16()
             style.TextAlign = reader.ReadInt16()
-            TextIO.ReadText(reader, style.Suffix)
+            StringIO.ReadString(reader, style.Suffix)
             style.MinValue = reader.ReadInt16()
             style.MaxValue = reader.ReadInt16()
             MeasurementSet.Labels(i) = style
@@ -267,24 +267,24 @@ MANAGE_ERROR:
         If (flags And 2) <> 0 Then
 
             If leftSide Then
-                LeftAxis.GetLineWidth(fontIndex, ClipRegionHelpers.StyleSizes(styleIndex), lineWidth, 8.0!)
+                WindowUtilities.ScaleAndClamp(fontIndex, ClipRegionHelpers.StyleSizes(styleIndex), lineWidth, 8.0!)
                 lineColor = ClipRegionHelpers.StyleColors(styleIndex)
             End If
             ' If both sides are True, the right side runs second and its width and colour win. If
             ' neither is True, width and colour stay 0.
             If rightSide Then
-                RightAxis.GetLineWidth(fontIndex, ClipRegionHelpers.StyleSizes(styleIndex), lineWidth, 8.0!)
+                ChartHelpers.ComputeSectionSize(fontIndex, ClipRegionHelpers.StyleSizes(styleIndex), lineWidth, 8.0!)
                 lineColor = ClipRegionHelpers.StyleColors(styleIndex)
             End If
 
         Else
 
             If leftSide Then
-                LeftAxis.GetLineWidth(fontIndex, FontCatalog.Fonts(fontIndex).Height, lineWidth, 8.0!)
+                WindowUtilities.ScaleAndClamp(fontIndex, FontCatalog.Fonts(fontIndex).Height, lineWidth, 8.0!)
                 lineColor = FontCatalog.Fonts(fontIndex).Color
             End If
             If rightSide Then
-                RightAxis.GetLineWidth(fontIndex, ListCache.Items(fontIndex).Height, lineWidth, 8.0!)
+                ChartHelpers.ComputeSectionSize(fontIndex, ListCache.Items(fontIndex).Height, lineWidth, 8.0!)
                 lineColor = ListCache.Items(fontIndex).Color
             End If
 
@@ -338,7 +338,7 @@ MANAGE_ERROR:
         Counters.Ticks = tickCount + 1
         ' currentPosition is in seconds, and CInt rounds to the nearest whole second with ties to
         ' even. For example, 12.5 becomes 12 and 13.5 becomes 14.
-        seconds = CInt(TimingState.PlayerForm.Player.Ctlcontrols.currentPosition)
+        seconds = CInt(TimingState.PlayerForm.MediaPlayer.Ctlcontrols.currentPosition)
         wholeSeconds = CInt(seconds)
         position = MediaPlaybackHelpers.ScaleByThousandth(wholeSeconds, PlaybackState.StartOffset)
 

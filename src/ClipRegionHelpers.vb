@@ -298,7 +298,7 @@ Module ClipRegionHelpers
 	Friend ItemDescriptions() As String
 	Friend ItemCategories() As String
 	Friend ItemUnits() As String
-	Friend ItemNotes() As String
+	Friend ItemNotes(50) As String
 	Friend ItemLinks() As String
 	Friend ItemTotal As Integer
 	Friend MarkerIds() As Integer
@@ -846,7 +846,7 @@ Module ClipRegionHelpers
 	Friend MaxLevel As Integer
 	Friend EffectType As Integer
 	Friend EditMode As Integer
-	Friend EditorWindow As Form
+	Friend EditorWindow As PageEditorForm
 	Friend DialogLeft As Integer
 	Friend DialogTop As Integer
 	Friend LastMouseX As Integer
@@ -1086,4 +1086,46 @@ Module ClipRegionHelpers
 	''' of 0.1, so 1.0F is at index 8 and 2.0F at index 18.
 	''' </summary>
 	Friend ZoomLevels() As Single = {0.25F, 0.3F, 0.4F, 0.5F, 0.6F, 0.7F, 0.8F, 0.9F, 1.0F, 1.1F, 1.2F, 1.3F, 1.4F, 1.5F, 1.6F, 1.7F, 1.8F, 1.9F, 2.0F}
+	Friend Sequence As StepSequenceTable
+	Friend Envelope As EnvelopeTable
+	Friend Outline As OutlinePointSet
+	Friend GlyphOutline As OutlinePointSet
+	Friend Current As CurrentPointSet
+
+	''' <summary>
+	''' Blocks and steps are read 1-based; BlockStart and BlockEnd hold step indexes. StepX and
+	''' StepY are each step's position, which the segment lengths are measured from.
+	''' </summary>
+	Friend Structure StepSequenceTable
+		Friend BlockType() As Integer
+		Friend BlockStart() As Integer
+		Friend BlockEnd() As Integer
+		Friend StepKind() As Integer
+		Friend StepFlags() As Integer
+		Friend StepX() As Single
+		Friend StepY() As Single
+	End Structure
+
+	''' <summary>
+	''' Segments (Kinds, StartIndex, EndIndex) index into the point arrays.
+	''' </summary>
+	Friend Structure EnvelopeTable
+		Friend Kinds() As Integer
+		Friend StartIndex() As Integer
+		Friend EndIndex() As Integer
+		Friend PointX() As Single
+		Friend PointY() As Single
+		Friend PointStyles() As Integer
+		Friend PointFlags() As Integer
+	End Structure
+
+	Friend Structure OutlinePointSet
+		Friend XPoints() As Single
+		Friend YPoints() As Single
+	End Structure
+
+	Friend Structure CurrentPointSet
+		Friend PointsX() As Single
+		Friend PointsY() As Single
+	End Structure
 End Module

@@ -4,7 +4,7 @@ Module ColorBuffers
     Friend ForeColors As Color()
     Friend Icons As Form
     Friend IsInitialized As Boolean
-    Friend MainWindow As Form
+    Friend MainWindow As MainForm
     Friend MarkerForm As Form
     Friend Mode As Integer
     Friend ReloadRequested As Boolean

@@ -27,7 +27,7 @@ Module CommandTiming
             SearchHelpers.OpenWindow(TimingState.SettingsForm)
         End If
         If command = 15 Then
-            ViewRenderer.ShowWindow(ShapeLibraryPaths.LibraryForm)
+            SearchHelpers.OpenWindow(ShapeLibraryPaths.LibraryForm)
         End If
     End Sub
 End Module

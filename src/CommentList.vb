@@ -1,3 +1,3 @@
 Module CommentList
-    Friend Comments As String()
+    Friend Comments(50) As String
 End Module

@@ -22,7 +22,7 @@ Module ConfigurationHelper
         End If
 
         'check the library of the current entry
-        libraryValue = ChartDefaults.Entries(CellValue.CellText).LibraryIndex
+        libraryValue = ChartDefaults.Pages(CellValue.CellText).LibraryIndex
         If libraryValue <> ShapeLibraryPaths.CurrentLibrary Then
 
             LibraryLoader.SelectLibrary(libraryValue)
@@ -107,7 +107,7 @@ Module ConfigurationHelper
             record.Y = reader.ReadInt16
             record.Width = reader.ReadInt16
             record.Height = reader.ReadInt16
-            BinaryText.ReadString(reader, record.Content)
+            StringIO.ReadString(reader, record.Content)
             record.Delay = reader.ReadInt32
             record.Limit = reader.ReadInt32
             SlideStore.Records(recordLoop) = record
@@ -150,22 +150,22 @@ Module ConfigurationHelper
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipTops, itemCount)
         ShapeArrays.ResizeShapes(ClipRegionHelpers.ClipShapes, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipRights, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipNames, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipCaptions, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipFonts, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipImages, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipSounds, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipNames, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipCaptions, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipFonts, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipImages, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipSounds, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipBottoms, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipColors, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipBackColors, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipLinks, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipNotes, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipLinks, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipNotes, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipStyles, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipTags, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipTitles, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipPaths, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipKeys, itemCount)
-        TalkingBookTools.ResizeValues(ClipRegionHelpers.ClipLabels, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipTags, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipTitles, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipPaths, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipKeys, itemCount)
+        TalkingBookTools.MakeListOfPhoneticWords(ClipRegionHelpers.ClipLabels, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipOrders, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipGroups, itemCount)
         FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ClipPageIds, pageCount)

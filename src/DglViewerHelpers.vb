@@ -37,7 +37,7 @@ Module DglViewerHelpers
                         isVisible = False
                 End Select
                 visibleFlags(index) = isVisible
-                CellGeometry.GetObjectBounds(objectType, objectIndex, bounds(index))
+                CellGeometry.GetCellRectangle(objectType, objectIndex, bounds(index))
             Next
             ' Only entries 1 to startIndex are rebuilt, and entries above keep their regions.
             ' startIndex must not exceed ObjectCount, because bounds and visibleFlags stop there.
@@ -208,6 +208,21 @@ Module DglViewerHelpers
         TimingState.ViewerForm.HideMenu()
     End Sub
 
+    ''' <summary>
+    ''' layoutMode 4 is full screen (view mode 2). Any other layout leaves full screen for the
+    ''' window, kept maximized if it was (view modes 3 and 4).
+    ''' </summary>
+    Friend Sub UpdateViewMode(ByVal layoutMode As Integer)
+        Dim viewMode As Integer = 4
+        If layoutMode = 4 Then
+            viewMode = 2
+        ElseIf WindowState2.IsMaximizedView Then
+            viewMode = 3
+        End If
+        ChangeView(viewMode)
+        SetViewMode(viewMode)
+    End Sub
+
     Friend Sub GetFontHeight(ByVal fontKind As Integer, ByVal fontSize As Single, ByVal styleFlags As Integer, ByRef fontHeight As Integer)
         Dim measureFont As System.Drawing.Font
         Dim fontName As String
@@ -249,7 +264,7 @@ Module DglViewerHelpers
         isEmbeddedPageRead = False
         Dim fileStream As New System.IO.FileStream(fileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)  'Open as binary shared
         Dim headerReader As New System.IO.BinaryReader(fileStream)
-        Call HeaderTools.ReadFormatInfo(headerReader, VersionPaths2.VersionSuffixes, formatKind, formatVersion)
+        Call HeaderChecker.CheckHeader(headerReader, VersionPaths2.VersionSuffixes, formatKind, formatVersion)
         ' The reader is dropped, not closed, because closing a BinaryReader also closes
         ' fileStream, which the chunk and page reads still use.
         headerReader = Nothing
@@ -307,17 +322,17 @@ Module DglViewerHelpers
 
             fileStream.Close()
             fileStream = Nothing
-            Call ErrorState.ClearLastError()
+            Call ErrorState.Clear()
             Exit Sub
         End If
 CloseFile:
         fileStream.Close()
         fileStream = Nothing
-        Call ErrorState.ClearLastError()
+        Call ErrorState.Clear()
         Exit Sub
 
 Done:
-        Call ErrorState.ClearLastError()
+        Call ErrorState.Clear()
         Exit Sub
 
 ' Cleanup also resets the document state and page cache, so a failed read discards what was
@@ -332,7 +347,7 @@ CleanUp:
         GoTo Done
 
 ErrorHandler:
-        Call ErrorLog.RecordError()
+        Call ErrorLog.Record()
         Resume CleanUp
     End Sub
 

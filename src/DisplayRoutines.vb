@@ -419,7 +419,7 @@ Module DisplayRoutines
         ' The cache is cleared before the layout refresh, so the refresh rebuilds from current
         ' data.
         ViewerCache.Clear()
-        TimingState.Viewer.RefreshLayout(True)
+        WindowHelpers.RefreshLayout()
         ' The preview window is optional and is refreshed only while it exists.
         If WindowState2.PreviewWindow IsNot Nothing Then
             WindowState2.PreviewWindow.RefreshPreview()

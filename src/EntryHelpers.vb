@@ -56,7 +56,7 @@ Module EntryHelpers
         holes = Nothing
 
         If Not uncovered.IsEmpty(DrawContext.Target) Then
-            brush = New SolidBrush(TimingState.MainWindow.Canvas.BackColor)
+            brush = New SolidBrush(TimingState.MainWindow.CanvasPanel.BackColor)
             DrawContext.Target.FillRectangle(brush, area)
             brush.Dispose()
             brush = Nothing

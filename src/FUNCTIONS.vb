@@ -33,6 +33,10 @@ ByVal weights As Single(), ByRef result As String)
         Return CInt(baseValue * Math.Pow(2.0, sngOctaves * scale))
     End Function
 
+    Friend Sub AddRegion(ByRef region As Region, ByVal rect As Rectangle)
+        region.Union(rect)
+    End Sub
+
     Friend Sub BuildClipRegion(ByVal mouseX As Integer, ByVal pageIndex As Integer, ByRef clipRegion As Region)
         ' Builds a small rounded marker from three overlapping rectangles:
         Dim pntSource As New Rectangle(3, 1, 3, 7)
@@ -184,7 +188,7 @@ Cleanup:
 Recover:
         On Error Resume Next
         ErrorState.Clear()
-        PageCacheTools.ReleaseCache()
+        PageCacheTools.ClearCache()
         PictureLoader.CloseStream(stmData)
         GoTo Fallback
 ErrorHandler:
@@ -281,10 +285,10 @@ ErrorHandler:
             ToolWindows.PaletteWindow.Owner = TimingState.MainWindow
             ToolWindows.PaletteWindow.Show()
             If ClipRegionHelpers.ActiveMode <> 3 Then
-                TimingState.MainWindow.DefaultFocusControl.Select()
+                TimingState.MainWindow.ConfirmButton.Select()
             End If
             If ClipRegionHelpers.ActiveMode = 3 Then
-                TimingState.MainWindow.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
+                TimingState.MainWindow.SectionTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
             End If
         End If
 
@@ -302,7 +306,7 @@ ErrorHandler:
             End With
 
             For I = 1 To ClipRegionHelpers.FieldCount
-                With TimingState.MainWindow.FieldTextBoxes(I)
+                With TimingState.MainWindow.SectionTextBoxes(I)
                     .Bounds = ClipRegionHelpers.FieldBounds(I)
                     .Font = fntField
                     .BringToFront()
@@ -310,7 +314,7 @@ ErrorHandler:
                     .ReadOnly = ClipRegionHelpers.FieldAccess(I) = 2
                     .Visible = True
                 End With
-                With TimingState.MainWindow.FieldButtons(I)
+                With TimingState.MainWindow.Buttons(I)
                     .Bounds = ClipRegionHelpers.ButtonBounds(I)
                     .BackColor = RichTextDefaults.Styles(intStyle).LegendColor
                     .ForeColor = RichTextDefaults.Styles(intStyle).HighlightColor
@@ -331,7 +335,7 @@ ErrorHandler:
                 SignatureHost.SignatureWindow.Show()
             End If
 
-            TimingState.MainWindow.FieldTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
+            TimingState.MainWindow.SectionTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()
         End If
 
         Rules.Apply()
@@ -340,7 +344,7 @@ ErrorHandler:
             .ScrollPanel.AutoScrollPosition = New Point(0, .ContentAnchor.Top - .ScrollPanel.AutoScrollPosition.Y)
         End With
 
-        TimingState.MainWindow.RefreshStatus()
+        AudioPlayback.RefreshStatus()
     End Sub
 
 End Module

@@ -25,7 +25,7 @@ Module FileLoaderHelpers
         Dim stream As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
         Dim reader As New BinaryReader(stream)
         ' The whole file length is handed to the parser.
-        Call AudioUtilities.ParseStream(stream, reader, False, False, 0, CInt(stream.Length), 0, 0, 0, 0, 0, 0, 2, success, errorText)
+        Call AudioUtilities.ExportAudio(stream, reader, False, False, 0, CInt(stream.Length), 0, 0, 0, 0, 0, 0, 2, success, errorText)
 
         reader.Close()
         stream.Close()
@@ -55,7 +55,7 @@ ReadFailed:
     End Sub
 
     Friend Sub StopPlayback()
-        TimingState.MainWindow.Player.Ctlcontrols.stop()
+        TimingState.MainWindow.MediaPlayer.Ctlcontrols.stop()
     End Sub
 
     Friend Sub StartTimer()

@@ -1,3 +1,3 @@
 Module FormHost
-    Friend Editor As Form
+    Friend Editor As MainForm
 End Module

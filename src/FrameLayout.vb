@@ -11,7 +11,7 @@ Module FrameLayout
 		PaintBuffer.Reset()
 		Palette.Load()
 		If Not skipDrawing Then
-			Background.Draw()
+			CanvasState.CanvasGraphics.Clear(ThemeColors.Background)
 			StartupProgress.Report(8, 1)
 			PixelBuffer.Allocate(ClipRegionHelpers.PixelCount)
 			StartupProgress.Report(8, 2)

@@ -44,7 +44,7 @@ Module Gui
         With ProjectInfo.ToolBarHost
             ' AutoScrollPosition reads back negative but is set positive, so subtracting Y turns
             ' Preview's visible top into an absolute offset that scrolls it to the top.
-            .ContentPanel.AutoScrollPosition = New System.Drawing.Point(0, .Preview.Top - .ContentPanel.AutoScrollPosition.Y)
+            .ToolPanel.AutoScrollPosition = New System.Drawing.Point(0, .Preview.Top - .ToolPanel.AutoScrollPosition.Y)
         End With
 
         If DrawTileImage.IsActive Then ConfigurationHelper.ApplyOptions(CellValue.CellText - 1, True)

@@ -140,8 +140,8 @@ Module ImageHelper
                         ' Each part starts from a fresh copy of the draw area, so one region's
                         ' intersection never narrows the next.
                         partRegion.Intersect(ClipRegionHelpers.Regions(regionIndex))
-                        If partRegion.IsEmpty(RegionGraphics.Measure) = False Then
-                            RegionRenderer.DrawRegion(regionIndex, partRegion)
+                        If partRegion.IsEmpty(CanvasState.Canvas) = False Then
+                            RegionRenderer.RenderRegion(regionIndex, partRegion)
                         End If
                         ' Regions hold GDI+ handles, so each one is disposed inside the loop
                         ' instead of piling up once per region per frame.
@@ -167,8 +167,8 @@ Module ImageHelper
                         ' the loop.
                         partRegion = clippedRegion.Clone()
                         partRegion.Intersect(ClipRegionHelpers.Regions(regionIndex))
-                        If partRegion.IsEmpty(RegionGraphics.Measure) = False Then
-                            RegionRenderer.DrawRegion(regionIndex, partRegion)
+                        If partRegion.IsEmpty(CanvasState.Canvas) = False Then
+                            RegionRenderer.RenderRegion(regionIndex, partRegion)
                         End If
                         partRegion.Dispose()
                         partRegion = Nothing
@@ -195,7 +195,7 @@ Module ImageHelper
         End If
 
         ' are there records left to draw in this range?
-        moreToDraw = RangeProgress.NextRecord > RangeLimits.LastRecord
+        moreToDraw = RangeProgress.NextRecord <= RangeLimits.LastRecord
 
     End Sub
 
@@ -231,9 +231,9 @@ Module ImageHelper
             ' READ THE FILE NAME LENGTH
             NameTable.NameLengths(fileIndex) = reader.ReadByte
             ' READ THE FILE NAME
-            BinaryText.ReadString(reader, LayoutDefaults.VideoFileNames(fileIndex))
+            StringIO.ReadString(reader, LayoutDefaults.VideoFileNames(fileIndex))
             ' READ THE FILE AUDIO NAME
-            BinaryText.ReadString(reader, ClosingCounter.AudioFileNames(fileIndex))
+            StringIO.ReadString(reader, ClosingCounter.AudioFileNames(fileIndex))
             ' READ THE OFFSET
             FontDefaults.Offsets(fileIndex) = reader.ReadInt32
         Next

@@ -133,7 +133,7 @@ outOfRange:
 		Else
 			slot = -1
 			For i = 1 To 9
-				If FileCache.SourcePaths(i).Length = 0 Then
+				If String.IsNullOrEmpty(FileCache.SourcePaths(i)) Then
 					slot = i
 					Exit For
 				End If
@@ -173,7 +173,7 @@ resumePoint:
 		On Error Resume Next
 		GoTo cancel
 errorHandler:
-		ErrorReporter.ReportError()
+		ErrorLog.Record()
 		Resume resumePoint
 	End Sub
 
@@ -271,8 +271,8 @@ errorHandler:
 				style.Wrap = reader.ReadByte() <> 0
 				style.Mode = reader.ReadInt16()
 			End If
-			StreamIO.ReadString(reader, style.Title)
-			StreamIO.ReadString(reader, style.SubTitle)
+			StringIO.ReadString(reader, style.Title)
+			StringIO.ReadString(reader, style.SubTitle)
 			style.ShowTitle = reader.ReadByte() <> 0
 			style.ShowSubTitle = reader.ReadByte() <> 0
 			style.ShowBorder = reader.ReadByte() <> 0
@@ -294,7 +294,7 @@ errorHandler:
 			' Before version 15 a link was one string: it becomes text and tooltip, with type 9
 			' when it is not empty and 0 otherwise.
 			If version <= 14 Then
-				StreamIO.ReadString(reader, link)
+				StringIO.ReadString(reader, link)
 				If link.Length = 0 Then
 					linkType = 0
 				Else
@@ -308,12 +308,12 @@ errorHandler:
 			End If
 			If version >= 15 Then
 				style.Status = reader.ReadByte()
-				StreamIO.ReadString(reader, style.Name)
-				StreamIO.ReadString(reader, style.Caption)
-				StreamIO.ReadString(reader, style.Text)
-				StreamIO.ReadString(reader, style.Arguments)
+				StringIO.ReadString(reader, style.Name)
+				StringIO.ReadString(reader, style.Caption)
+				StringIO.ReadString(reader, style.Text)
+				StringIO.ReadString(reader, style.Arguments)
 			End If
-			StreamIO.ReadString(reader, style.ClassName)
+			StringIO.ReadString(reader, style.ClassName)
 			style.Option1 = reader.ReadInt16()
 			style.Option2 = reader.ReadInt16()
 			FontStyleTable.FontEntries(i) = style

@@ -101,7 +101,7 @@ Module LSD_Module1
     ''' the rebuilt labels and thumbnails.
     ''' </summary>
     Sub RebuildAll()
-        PageCacheTools.Clear()
+        PageCacheTools.ClearCache()
         CellPainter.Reset()
         LabelCache.Rebuild()
         MainViewHost.Current.ResetScroll()
@@ -190,7 +190,7 @@ Module LSD_Module1
 
         item = ClipRegionHelpers.ItemIndexes(index)
         hasFrame = ItemStore.Items(item).HasFrame
-        CellGeometry.GetRect(3, item, cellRect)
+        CellGeometry.GetCellRectangle(3, item, cellRect)
         BoundsHelper.GetBounds(3, item, bounds)
         left = bounds.Left
         width = bounds.Width
@@ -242,7 +242,7 @@ Module LSD_Module1
                     PageCacheTools.DrawPage(imageRect, ClipRegionHelpers.SlotPages(slot))
                 End If
                 If kind = 0 Then
-                    ImageHelper.DrawImage(imageRect, ClipRegionHelpers.SlotImages(slot))
+                    ImageHelper.DrawImageFitted(imageRect, ClipRegionHelpers.SlotImages(slot))
                 End If
                 CellPainter.FillCaption(BannerSettings.DividerColor, captionRect)
                 ClipRegionHelpers.Graphics2.SetClip(savedClip, CombineMode.Replace)
@@ -344,8 +344,8 @@ Module LSD_Module1
                 If version = 1 Or version = 3 Then
 
                     If idx = 1 Then
-                        ReadMyStrng(BR, arr.Keys(p_enum))
-                        ReadMyStrng(BR, arr.Separator)
+                        StringIO.ReadString(BR, arr.Keys(p_enum))
+                        StringIO.ReadString(BR, arr.Separator)
                         arr.Sorted = BR.ReadByte()
                         arr.Reversed = BR.ReadByte()
                         arr.HighlightIndex = BR.ReadInt16()
@@ -355,7 +355,7 @@ Module LSD_Module1
                 End If
 
                 If version = 1 And idx > 1 Then
-                    ReadMyStrng(BR, arr.Keys(p_enum))
+                    StringIO.ReadString(BR, arr.Keys(p_enum))
                 End If
 
                 If version = 3 And idx = 2 Then
@@ -370,10 +370,10 @@ Module LSD_Module1
                 End If
 
                 If version = 1 Or version = 2 Then
-                    ReadMyStrng(BR, arr.Captions(p_enum))
+                    StringIO.ReadString(BR, arr.Captions(p_enum))
                 End If
 
-                ReadMyStrng(BR, arr.Tooltips(p_enum))
+                StringIO.ReadString(BR, arr.Tooltips(p_enum))
                 arr.ColorIndexes(p_enum) = BR.ReadInt16()
                 arr.ImageIndexes(p_enum) = BR.ReadInt16()
             End If

@@ -25,9 +25,9 @@ Module LibraryData
 
             folderNode = New TreeNode
             'read string
-            BinaryText.ReadString(reader, nodeText)
+            StringIO.ReadString(reader, nodeText)
             folderNode.Text = nodeText & StrDup(15, " "c)
-            BinaryText.ReadString(reader, nodeText)
+            StringIO.ReadString(reader, nodeText)
             folderNode.Tag = nodeText
 
             Dim parentLevel As Short = reader.ReadInt16

@@ -5,12 +5,12 @@ Partial Friend Class MainForm
 	
 	Friend ActiveSection As Integer
 	Friend ClickCount As Integer
-	Friend SectionEnabled() As Boolean
+	Friend SectionEnabled(4) As Boolean
 	Friend HoldTime As Integer
-	Friend TrackStarted() As Boolean
+	Friend TrackStarted(4) As Boolean
 	Friend Const MaxSection As Integer = 10
-	Friend PausedFlags() As Boolean
-	Friend PlaybackRates() As Double
+	Friend PausedFlags(4) As Boolean
+	Friend PlaybackRates(4) As Double
 	Friend PlayingLoop As Boolean
 	Friend PaddingSize As Integer
 	Friend BottomMargin As Integer
@@ -21,9 +21,6 @@ Partial Friend Class MainForm
 	Friend Players() As AxWMPLib.AxWindowsMediaPlayer 'Windows Media Player objects
 	Private PendingFlags As Integer
 	
-	Friend WithEvents OkButton As System.Windows.Forms.Button
-	Friend WithEvents ButtonPressed As System.Windows.Forms.Button
-	Friend WithEvents ControlPanel As System.Windows.Forms.Panel
 	
 	Friend Const MaxTracks As Integer = 32
 	
@@ -458,7 +455,7 @@ Partial Friend Class MainForm
 		
 	End Sub
 	
-	Friend Sub OnFormResize(ByVal Sender As Object, ByVal e As System.EventArgs) Handles SectionControl1.GotFocus, SectionControl2.GotFocus, SectionControl3.GotFocus, SectionControl4.GotFocus, SectionControl5.GotFocus, SectionControl6.GotFocus, SectionControl7.GotFocus, SectionControl8.GotFocus, SectionControl9.GotFocus, SectionControl10.GotFocus, SectionControl11.GotFocus, SectionControl12.GotFocus, SectionControl13.GotFocus, SectionControl14.GotFocus, SectionControl15.GotFocus, SectionControl16.GotFocus, SectionControl17.GotFocus, SectionControl18.GotFocus, SectionControl19.GotFocus, SectionControl20.GotFocus
+	Friend Sub OnFormResize(ByVal Sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.GotFocus, NameTextBox.GotFocus, EmailTextBox.GotFocus, PhoneTextBox.GotFocus, AddressTextBox.GotFocus, CityTextBox.GotFocus, InputTextBox.GotFocus, SearchTextBox2.GotFocus, CommentTextBox.GotFocus, ZipTextBox.GotFocus, ButtonNine.GotFocus, SubmitButton2.GotFocus, ButtonOne.GotFocus, ButtonTwo.GotFocus, ButtonEight.GotFocus, ButtonSeven.GotFocus, ButtonSix.GotFocus, ButtonFive.GotFocus, ButtonFour.GotFocus, ButtonThree.GotFocus
 		
 		If BufferConfig.IsLocked Then Exit Sub
 		

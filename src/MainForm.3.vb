@@ -47,7 +47,7 @@ Partial Friend Class MainForm
 
         If LayoutState.Mode = 3 Then
             CanvasPanel2.Visible = True
-            DescriptionBox.Visible = True
+            NotesTextBox.Visible = True
             ContentPanel2.Visible = True
             PageScrollBar.Visible = True
             ContentPanel4.Visible = ImageTileSet.HasTiles Or DepthCounter.ShowFooter
@@ -68,7 +68,7 @@ Partial Friend Class MainForm
         Dim selectionStart As Integer
 
         'Select the whole sentence the current word belongs to
-        With DescriptionBox
+        With NotesTextBox
             wordNumber = CellValue.CellText
             selectionStart = ChartDefaults.Words(wordNumber).Start
             ' The last word has no successor, so its selection runs to the end of the text.
@@ -160,12 +160,12 @@ Partial Friend Class MainForm
             ' Keeps the text box between 80 and 300 pixels tall, whatever the client height.
             If textHeight < 80 Then textHeight = 80
             If textHeight > 300 Then textHeight = 300
-            DescriptionBox.Bounds = New Rectangle(textLeft, textTop, textWidth, textHeight)
+            NotesTextBox.Bounds = New Rectangle(textLeft, textTop, textWidth, textHeight)
 
-            textLeft = DescriptionBox.Right + 2
+            textLeft = NotesTextBox.Right + 2
             ' This 9-pixel inset is matched by the 9 subtracted below, so the scroll bar stops 9
             ' pixels above the text box's bottom edge.
-            textTop = DescriptionBox.Top + 9
+            textTop = NotesTextBox.Top + 9
             With ContentPanel2
                 .Bounds = New Rectangle(textLeft, textTop, scrollWidth, .Height)
             End With
@@ -174,7 +174,7 @@ Partial Friend Class MainForm
                 ' Centers the scroll bar horizontally under ContentPanel2.
                 textLeft = ContentPanel2.Left + (ContentPanel2.Width - .Width) \ 2
                 textTop = ContentPanel2.Bottom + 2
-                textHeight = DescriptionBox.Bottom - textTop - 9
+                textHeight = NotesTextBox.Bottom - textTop - 9
                 .Bounds = New Rectangle(textLeft, textTop, .Width, textHeight)
             End With
 
@@ -193,7 +193,7 @@ Partial Friend Class MainForm
     Friend Sub HandleMouseMove(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
     End Sub
 
-    Friend Sub HandleFocusLost(ByVal sender As Object, ByVal e As System.EventArgs)
+    Friend Sub HandleFocusLost(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
         ' IsBusy is cleared on every focus loss. Focus is restored only when no tile is being
         ' drawn and the form is not closing.
         PlaybackState.Current.IsBusy = False
@@ -318,7 +318,7 @@ Partial Friend Class MainForm
         Rules.Apply(1, 9, 9)
     End Sub
 
-    Friend Sub Control_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles PageScrollBar.KeyDown, ToolButton1.KeyDown, ToolButton2.KeyDown, ToolButton3.KeyDown, ToolButton4.KeyDown, ToolButton5.KeyDown, ToolButton6.KeyDown, ToolButton7.KeyDown, ToolButton8.KeyDown, ToolButton9.KeyDown, ToolButton10.KeyDown
+    Friend Sub Control_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles PageScrollBar.KeyDown, SearchTextBox.KeyDown, NameTextBox.KeyDown, EmailTextBox.KeyDown, PhoneTextBox.KeyDown, AddressTextBox.KeyDown, CityTextBox.KeyDown, InputTextBox.KeyDown, SearchTextBox2.KeyDown, CommentTextBox.KeyDown, ZipTextBox.KeyDown
         ' Swallows keys on these controls while any player is playing.
         If IsAnyPlaying() Then
             e.Handled = True
@@ -421,7 +421,7 @@ Partial Friend Class MainForm
     Friend Sub CenterOnButton(ByVal target As System.Windows.Forms.Button)
     End Sub
 
-    Friend Sub Control_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolButton1.MouseLeave, ToolButton2.MouseLeave, ToolButton3.MouseLeave, ToolButton4.MouseLeave, ToolButton5.MouseLeave, ToolButton11.MouseLeave, ToolButton6.MouseLeave, ToolButton7.MouseLeave, ToolButton8.MouseLeave, ToolButton9.MouseLeave, ToolButton12.MouseLeave, ToolButton13.MouseLeave, ToolButton14.MouseLeave, ToolButton15.MouseLeave, ToolButton16.MouseLeave, ToolButton17.MouseLeave, ToolButton18.MouseLeave, ToolButton19.MouseLeave, ToolButton10.MouseLeave, ToolButton20.MouseLeave, saveButton.MouseLeave, CancelButton2.MouseLeave, OpenButton.MouseLeave, helpButton.MouseLeave, resetButton.MouseLeave, BottomPane.MouseLeave, StatusPane.MouseLeave, footerButton.MouseLeave, submitButton.MouseLeave
+    Friend Sub Control_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.MouseLeave, NameTextBox.MouseLeave, EmailTextBox.MouseLeave, PhoneTextBox.MouseLeave, AddressTextBox.MouseLeave, ButtonNine.MouseLeave, CityTextBox.MouseLeave, InputTextBox.MouseLeave, SearchTextBox2.MouseLeave, CommentTextBox.MouseLeave, SubmitButton2.MouseLeave, ButtonOne.MouseLeave, ButtonTwo.MouseLeave, ButtonEight.MouseLeave, ButtonSeven.MouseLeave, ButtonSix.MouseLeave, ButtonFive.MouseLeave, ButtonFour.MouseLeave, ZipTextBox.MouseLeave, ButtonThree.MouseLeave, saveButton.MouseLeave, CancelButton2.MouseLeave, OpenButton.MouseLeave, helpButton.MouseLeave, resetButton.MouseLeave, BottomPane.MouseLeave, StatusPane.MouseLeave, footerButton.MouseLeave, submitButton.MouseLeave
         ResetHover()
         HighlightControl(CType(sender, System.Windows.Forms.Control))
     End Sub

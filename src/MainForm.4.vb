@@ -21,7 +21,7 @@ Partial Friend Class MainForm
                 .Parent = SidePanel
             End If
             If parentIndex = 5 Then
-                .Parent = HeaderPanel
+                .Parent = ContentPanel3
             End If
 
             If copyLayout = True Then .Bounds = sourceButton.Bounds
@@ -47,7 +47,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub OnButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Friend Sub OnButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click, CloseButton.Click
 
         If IsAnyPlaying() Then Exit Sub
 
@@ -172,13 +172,13 @@ Partial Friend Class MainForm
 
         ArrangeControls()
 
-        DescriptionBox.Text = ""
-        DescriptionBox.BackColor = PreviewSettings2.BackgroundColor
-        DescriptionBox.ForeColor = ThemeColors.TextColor
-        DescriptionBox.ReadOnly = True
-        DescriptionBox.HideSelection = False
+        NotesTextBox.Text = ""
+        NotesTextBox.BackColor = PreviewSettings2.BackgroundColor
+        NotesTextBox.ForeColor = ThemeColors.TextColor
+        NotesTextBox.ReadOnly = True
+        NotesTextBox.HideSelection = False
 
-        DescriptionBox.BringToFront()
+        NotesTextBox.BringToFront()
 
         CanvasPanel2.BringToFront()
 
@@ -218,7 +218,7 @@ Partial Friend Class MainForm
             ctl.TabStop = True
         Next
 
-        DescriptionBox.TabStop = False
+        NotesTextBox.TabStop = False
         For Each ctl As System.Windows.Forms.Control In viewport.Controls
             ctl.TabStop = True
         Next
@@ -239,7 +239,7 @@ Partial Friend Class MainForm
 
         PageScrollBar.Value = TableData.ScrollValue
 
-        UpdateCaptions()
+        UpdateCaptions(True, True, True, False)
         UpdateButtons()
 
         'Assign start-up values
@@ -264,7 +264,7 @@ Partial Friend Class MainForm
             If ClipRegionHelpers.SlotTypes(ctr_qkl) <> -1 AndAlso SlotActive(ctr_qkl) Then
 
                 If Not SectionEnabled(ctr_qkl) Then
-                    Clock.GetTicks(ctr_state)
+                    HighResTimer.QueryCounter(ctr_state)
                     If ctr_state - LastActionTime < 2000 Then
                         allowed = False
                     End If
@@ -286,7 +286,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub HandleClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Friend Sub HandleClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         ClosingGuard.Enter()
 
@@ -332,7 +332,7 @@ Partial Friend Class MainForm
         End If
 
         If LayoutOptions.Arrangement = 3 Then
-            AdjustHeight(textbox_height_calculated)
+            AdjustHeight()
         End If
 
         border_difference_x = Me.Width - Me.ClientRectangle.Width
@@ -352,7 +352,7 @@ Partial Friend Class MainForm
             form_offset = ClipboardState.Anchor
 
             client_size = New System.Drawing.Size(defaultsize.Width - border_difference_x, defaultsize.Height - border_difference_y)
-            AnchorMath.MapPoint(client_size, NewControlSize, new_window_location)
+            LayoutHelper.CenterInClient(client_size, NewControlSize, new_window_location)
 
             offset_x = new_window_location.X - form_offset.X
             offset_y = new_window_location.Y - form_offset.Y
@@ -414,7 +414,7 @@ Partial Friend Class MainForm
             label_height = LabelMetrics.Height
         End If
 
-        DescriptionBox.Height = label_height
+        NotesTextBox.Height = label_height
 
     End Sub
 
@@ -452,7 +452,7 @@ Partial Friend Class MainForm
 
         Me.Players = New AxWMPLib.AxWindowsMediaPlayer() {Nothing, PrimaryPlayer, SecondaryPlayer, PreviewPlayer, BackupPlayer}
 
-        Me.Groups = New ControlGroup() {Nothing, layout, CommandPanel2, CommandPanel3, CommandPanel1}
+        Me.Groups = New ControlGroup() {Nothing, CommandPanel4, CommandPanel2, CommandPanel3, CommandPanel1}
 
     End Sub
 
@@ -503,7 +503,7 @@ Partial Friend Class MainForm
             FindIndexByType(typeFilter, x, y, result, target)
             If result <> 0 Then Exit Sub
 
-            FindButtonAt(typeFilter, x, y, result, target)
+            HitTestRegion(typeFilter, x, y, result, target)
             If result <> 0 Then
                 If result <> 11 Then Exit Sub
                 FindPanelAt(typeFilter, x, y, result, target)

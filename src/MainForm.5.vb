@@ -1,14 +1,6 @@
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-	Friend WithEvents ContainerPanel As System.Windows.Forms.Panel
-	Friend WithEvents PauseResumeButton As System.Windows.Forms.Button
-	Friend WithEvents RewindPauseButton As System.Windows.Forms.Button
-	Friend WithEvents GhostButton1 As System.Windows.Forms.Button
-	Friend WithEvents GhostButton2 As System.Windows.Forms.Button
-	Friend WithEvents ResumePlayForDeafButton As System.Windows.Forms.Button
-	Friend WithEvents DrawForDeafButton As System.Windows.Forms.Button
-	Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
 	Friend WithEvents CommandPanel4 As ControlGroup
 	Friend Shadows WithEvents DefaultSize As ActionControl
 
@@ -16,31 +8,31 @@ Partial Friend Class MainForm
 
 	Friend LastTicks As Long
 	Friend Panels() As Panel
-	Friend MediaUrls() As String
+	Friend MediaUrls(4) As String
 	Friend LastSysCommand As Integer
 	Friend NeedsRefresh As Boolean
 	Friend IsBusy As Boolean
-	Friend SlotEnabled() As Boolean
+	Friend SlotEnabled(4) As Boolean
 	Friend CurrentCaption As String
 	Friend SavedCursor As Cursor
 	Friend IsRefreshing As Boolean
 	Friend IsLoaded As Boolean
 	Friend IsRebuilding As Boolean
-	Friend SlotTexts() As String
+	Friend SlotTexts(5) As String
 	Friend Groups() As ControlGroup
-	Friend SlotKinds() As Integer
-	Friend SlotActive() As Boolean
-	Friend SlotFiles() As String
-	Friend SlotReady() As Boolean
-	Friend SlotRates() As Double
-	Friend SlotStarts() As Double
-	Friend SlotEnds() As Double
-	Friend SlotLooping() As Boolean
-	Friend SlotPaused() As Boolean
-	Friend SlotSpeed() As Double
-	Friend SeekScales() As Double
-	Friend TrackStarts() As Double
-	Friend TrackEnds() As Double
+	Friend SlotKinds(4) As Integer
+	Friend SlotActive(4) As Boolean
+	Friend SlotFiles(4) As String
+	Friend SlotReady(4) As Boolean
+	Friend SlotRates(4) As Double
+	Friend SlotStarts(4) As Double
+	Friend SlotEnds(4) As Double
+	Friend SlotLooping(4) As Boolean
+	Friend SlotPaused(4) As Boolean
+	Friend SlotSpeed(4) As Double
+	Friend SeekScales(4) As Double
+	Friend TrackStarts(4) As Double
+	Friend TrackEnds(4) As Double
 	Friend ShowPending As Boolean
 	Friend WaitStage As Integer
 	Friend RestoreOnActivate As Boolean
@@ -51,7 +43,7 @@ Partial Friend Class MainForm
 	Friend LoopSlot As Integer
 #End Region
 
-	Friend Sub RebuildPanels(ByVal sender As Object, ByVal e As System.EventArgs)
+	Friend Sub RebuildPanels(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 		Dim pageCount As Integer
 		Dim factor As Single
@@ -74,7 +66,7 @@ Partial Friend Class MainForm
 			Next
 		Loop While ContainerPanel.Controls.Count > 0
 		ClearSlots()
-		ResetSlots()
+		ResetSlots(1, 1)
 
 		Call AddButtonSlot(DefaultSize, "ButtonRipresentaGruppetto", CancelButton, 3, True)
 		DefaultSize.Visible = True
@@ -142,7 +134,7 @@ Partial Friend Class MainForm
 				If kind = 1 Then
 					isAlternate = CellTable.Cells(cellIndex).IsAlternate
 					If Not isAlternate Then
-						CellGeometry.GetBounds(3, cellIndex, bounds)
+						CellGeometry.GetCellRectangle(3, cellIndex, bounds)
 					End If
 					If isAlternate Then
 						AlternateGeometry.GetBounds(3, cellIndex, bounds)
@@ -308,7 +300,7 @@ Partial Friend Class MainForm
 				CurrentCaption = SecondaryCaption.Build()
 			End If
 
-			TickClock.Read(LastTicks)
+			HighResTimer.QueryCounter(LastTicks)
 			ShowCaption()
 		End If
 
@@ -393,7 +385,7 @@ Partial Friend Class MainForm
 
 	End Sub
 
-	Friend Sub OnIdleTick(ByVal sender As Object, ByVal e As System.EventArgs)
+	Friend Sub OnIdleTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PollTimer.Tick
 
 		Dim counter As Integer = DeviceSettings.LastElapsed
 		Dim factor As Single = ResizeTracker.Ratio
@@ -482,7 +474,7 @@ Partial Friend Class MainForm
 				If Not AudioInterop.OverlayForm.Size = Me.Size Then
 					UpdateFrame()
 					ResizeToFit(1, 1)
-					RefreshLayout(True)
+					WindowHelpers.RefreshLayout()
 					Me.Invalidate()
 
 					If ViewOptions.IsDocked Then

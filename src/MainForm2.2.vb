@@ -40,7 +40,7 @@ Partial Friend Class MainForm2
             ' originalHeight must be nonzero, or CInt throws OverflowException.
             ChildXOffset = CInt(Weight * clientWidth / originalWidth)
             ChildYOffsetBottom = CInt(Indent * clientHeight / originalHeight)
-            ChildWidth = CInt(BaseChildWidth * clientWidth / originalWidth)
+            ChildWidth = CInt(FooterRightMargin * clientWidth / originalWidth)
             ChildHeight = CInt(ColumnCount * clientHeight / originalHeight)
             ' Takes what is left of the width after the offset and the child, so 600 - 60 - 300
             ' gives 240. It goes negative if the scaled parts overrun the client area.
@@ -52,7 +52,7 @@ Partial Friend Class MainForm2
         RowHeight = CInt(ChildWidthRatio * clientWidth / originalWidth)
         ChildHeightRatio = CInt(ScrollOffset * clientHeight / originalHeight)
         PanelWidth = CInt(Elevation * clientWidth / originalWidth)
-        PanelHeight = CInt(BasePanelHeight * clientHeight / originalHeight)
+        PanelHeight = CInt(BodyBottomMargin * clientHeight / originalHeight)
         PageCount = clientWidth - RowHeight - PanelWidth
         PanelBottom = clientHeight - ChildHeightRatio - PanelHeight
     End Sub
@@ -65,11 +65,11 @@ Partial Friend Class MainForm2
         PrintLayout.CopyCount = copies + 1
         ' Throws InvalidCastException if the sender is not a Control.
         Dim clicked As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
-        ' Set before MoveFocus, which receives it as an argument.
+        ' Set before UpdateHighlight, which receives it as an argument.
         CurrentControl = clicked
-        FocusHelper.MoveFocus(1, clicked, LastControl, CurrentControl)
+        HighlightHelper.UpdateHighlight(1, clicked, LastControl, CurrentControl)
         DeactivateHelper.SetActive(False)
-        UsageLog.Record(Me.Name & "-" & clicked.Name)
+        StatusHelper.SetContext(Me.Name & "-" & clicked.Name)
     End Sub
 
     Friend Sub UpdateCounter()

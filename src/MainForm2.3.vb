@@ -35,7 +35,7 @@ Partial Friend Class MainForm2
         If canvas Is CanvasGraphics Then
             markerLeft = Weight
             markerTop = Indent
-            markerWidth = CanvasWidth
+            markerWidth = FooterWidth
             markerHeight = ClientAreaValid
         End If
 
@@ -94,7 +94,7 @@ Partial Friend Class MainForm2
 
         Dim caption As String
         caption = System.IO.Path.GetFileNameWithoutExtension(ScaleTracker.CurrentFile) & vbCrLf &
-            vwwwvwvvvwvwvv.vwvvwvvvwvwvwwv & vbCrLf & TooltipText & Space(1) & CellValue.CellText.ToString()
+            ExportState.PageTitle & vbCrLf & TooltipText & Space(1) & CellValue.CellText.ToString()
         Dim fontSize As Single
         If canvas Is Graphics Then
             fontSize = 7
@@ -245,15 +245,15 @@ Partial Friend Class MainForm2
 
     End Sub
 
-    Friend Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles FramePicker.Click
-        Call wwwvvwwvwvvvvw()
+    Friend Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomButton.Click
+        Call CenterPreview()
         Call ComputeScaledBounds()
 
-        Call wvvwwwwvvvvwvww(1)
+        Call RedrawPreview(1)
     End Sub
 
     Friend Sub OnFirstPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SizeComboBox.DropDown, FontComboBox.DropDown, ColorComboBox.DropDown, StyleComboBox.DropDown
-        Call vwvwwwvwwvwvwvw()
+        Call ReleaseToolbarButton()
     End Sub
 
     Friend Sub AdvancePageCount()
@@ -286,11 +286,11 @@ Partial Friend Class MainForm2
         ' Integer division centers the page in the free area. AvailableWidth 600, OffsetX 400 and
         ' ChildWidthRatio 10 give x = 110. A page larger than the area gives a value before the
         ' origin.
-        x = ChildWidthRatio + ((AvailableWidth - OffsetX) \ 2)
-        y = ScrollOffset + ((AvailableHeight - ColumnCount2) \ 2)
+        x = ChildWidthRatio + ((BodyWidth - OffsetX) \ 2)
+        y = ScrollOffset + ((BodyHeight - ColumnCount2) \ 2)
     End Sub
 
-    Friend Sub OnPageMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ItemPicker.MouseDown, WidgetPicker.MouseDown, LayoutPicker.MouseDown, EdgePicker.MouseDown
+    Friend Sub OnPageMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TopButton.MouseDown, MiddleButton.MouseDown, ChildPanel.MouseDown, LeftButton.MouseDown, FooterButton.MouseDown, RightButton.MouseDown
         ' CType throws InvalidCastException if a sender is not a Button.
         ToolbarButton = CType(sender, Button)
         SaveButton = CType(sender, Button)
@@ -316,7 +316,7 @@ Partial Friend Class MainForm2
             ' Calculate some handy locations and drawing parameters
             labelFont = RulerPanel.Font
             panelHeight = PagePanel.ClientRectangle.Height
-            Call vwwwvvwvvwwwv(OriginalBounds.Height, label)
+            Call FormatValue(OriginalBounds.Height, label)
 
             If Not IsMetric Then
                 label &= LayoutMode
@@ -368,7 +368,7 @@ Partial Friend Class MainForm2
 
             .RotateTransform(270)
 
-            Call wvwvwwwwvwwvwv.vwvwvwvvvwvwwv(e.Graphics, label, _
+            Call e.Graphics.DrawString(label, _
                 labelFont, New System.Drawing.SolidBrush(System.Drawing.Color.Black), 0, 0)
 
         End With
@@ -392,7 +392,7 @@ Partial Friend Class MainForm2
         PreviewGroup.Text = SourceUrl & unitSuffix
         MarginGroup.Text = FileName & unitSuffix
 
-        Call vvwvvwwwvwwwv()
+        Call ShowValues()
         PagePanel.Invalidate()
         PagePanel.Update()
         RulerPanel.Invalidate()
@@ -418,7 +418,7 @@ Partial Friend Class MainForm2
         ' Page coordinates are scaled to overlay pixels. "/" divides as Double, and CInt rounds to
         ' the nearest value, ties to even. PageLeft 100 on an 850-wide page in a 425-px panel
         ' gives 50. A zero page width or height makes CInt throw OverflowException.
-        SlotIndex = CInt((PageLeft * clientWidth) / boundsWidth)
+        SlotIndex = CInt((PreviewLeft * clientWidth) / boundsWidth)
         Offset = CInt((TotalPages * clientHeight) / boundsHeight)
         DisplayWidth = CInt((OffsetX * clientWidth) / boundsWidth)
         PageOffset = CInt((ColumnCount2 * clientHeight) / boundsHeight)
@@ -444,12 +444,12 @@ Partial Friend Class MainForm2
         marginRegion = New Region(OriginalBounds)
         If Not isLandscape Then
             printableArea = New Rectangle(RowHeight, ChildHeightRatio, PageCount, _
-                PrintableHeight + ChildYOffset)
+                PanelBottom + ChildYOffset)
         End If
 
         If isLandscape Then
             printableArea = New Rectangle(RowHeight, ChildHeightRatio, _
-                PageCount + ChildXOffsetRight, PrintableHeight)
+                PageCount + ChildXOffsetRight, PanelBottom)
         End If
 
         ' The hatched region is the full page bounds minus the printable area.
@@ -464,7 +464,7 @@ Partial Friend Class MainForm2
         Graphics.DrawImage(BackgroundImage, SlotIndex, Offset)
 
         Dim dashPen As Pen
-        dashPen = New Pen(wvwwvvvwvwvwvvw.wvwwwwvwwvwvw)
+        dashPen = New Pen(Color.Black)
         dashPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Custom
         With dashPen
             ' 4 drawn, 2 skipped, in multiples of the pen width.
@@ -475,7 +475,7 @@ Partial Friend Class MainForm2
         pageArea = New Rectangle(SlotIndex, Offset, _
             DisplayWidth, PageOffset)
 
-        wvvvwvvvvwwwvvw.vvwwvwvvwwwvvv(Graphics, dashPen, pageArea)
+        Graphics.DrawRectangle(dashPen, pageArea)
         dashPen.Dispose()
         dashPen = Nothing
 
@@ -487,7 +487,7 @@ Partial Friend Class MainForm2
 
 #End Region
 
-    Friend Sub ClearDragFlag()
+    Friend Sub ClearDragFlag() Handles OverlayPanel.MouseUp
         If IsReadOnly = True Then
             IsReadOnly = False
         End If
@@ -508,17 +508,17 @@ Partial Friend Class MainForm2
         CreateBackBuffer()
         LayoutPreview()
         LayoutControls()
-        ComputeScaledSize(AvailableWidth, AvailableHeight, ScaledWidth, Opacity)
+        ComputeScaledSize(BodyWidth, BodyHeight, ScaledWidth, Opacity)
 
         ' The computed size becomes the page size only when the caller asks for it.
         If applyScaledSize = True Then
             OffsetX = ScaledWidth
             ColumnCount2 = Opacity
-            wwwvvwwvwvvvvw()
+            CenterPreview()
         End If
 
         ClampAndMove(0, 0)
-        vwwvwvwwvvvvwvv.wwvvwwvwwvvwvvw()
+        RefreshUnitLabels()
 
         UpdateButtonStates()
 
@@ -535,7 +535,7 @@ ReportError:
         On Error Resume Next
 
         Dim message As String
-        message = wvwwvwvvvwvwww.wwvwvvvvwwvvvw(CategoryName, True)
+        message = ErrorMessages.Compose(CategoryName, True)
 
         Dim style As MsgBoxStyle
         ' The flags add up to 5 and 48, which are RetryCancel with the Exclamation icon, so the
@@ -558,7 +558,7 @@ ReportError:
 ' Any error raised after On Error GoTo comes here. Resume ReportError clears the error and jumps
 ' to the prompt, where Resume Next stops the prompt code from trapping again.
 ErrorHandler:
-        vwwvvwwvvwvvvvw.vwvvvvwwvwvwww()
+        ErrorLog.Record()
 
         Resume ReportError
 
@@ -597,7 +597,7 @@ ErrorHandler:
     Friend Sub ApplyPrinterMargins()
         Dim isSamePrinter As Boolean
         Dim defaultDocument As New System.Drawing.Printing.PrintDocument
-        wvvvwvwvwwvvvw()
+        CalculatePrintMetrics()
         ' A new PrintDocument reads the default printer. This checks whether the form still uses
         ' that printer and paper kind; And evaluates both sides.
         isSamePrinter = (Document.PrinterSettings.PrinterName = defaultDocument.PrinterSettings.PrinterName) And _
@@ -628,7 +628,7 @@ ErrorHandler:
         End If
         ' IsReadOnly is a Boolean, so exactly one branch runs per move.
         If IsReadOnly = True Then
-            vwvvwvvwvvvww(e.Button, e.X, e.Y)
+            DragPage(e.Button, e.X, e.Y)
         End If
     End Sub
 

@@ -290,7 +290,7 @@ ErrorHandler:
                 ' is set with them.
                 If hit Then
                     OverlayPanel.Cursor = Cursors.SizeAll
-                    CurrentPage = HorizontalOffset
+                    CurrentPage = PreviewLeft
                     Priority = TotalPages
                     SortOrder = mouseX
                     RowCount2 = pageIndex
@@ -305,10 +305,10 @@ ErrorHandler:
     ''' <summary>
     ''' This runs on mouse-up of RightButton and FooterButton and ends the repeating step.
     ''' </summary>
-    Friend Sub OnCanvasMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RightButton.MouseUp, FooterButton.MouseUp
+    Friend Sub OnCanvasMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TopButton.MouseUp, MiddleButton.MouseUp, ChildPanel.MouseUp, LeftButton.MouseUp, RightButton.MouseUp, FooterButton.MouseUp
         PreviewSettings.MoveCount += 1
         ScaleTracker.Amount += 1.0F
-        StopRepeat()
+        ReleaseToolbarButton()
     End Sub
 
     Friend Sub LayoutPreview()
@@ -369,7 +369,7 @@ ErrorHandler:
     End Sub
 
     Friend Sub PanPreview(ByVal deltaX As Integer, ByVal deltaY As Integer)
-        HorizontalOffset += deltaX
+        PreviewLeft += deltaX
         TotalPages += deltaY
         ' Offsets are clamped before the scaled bounds are computed and the preview redrawn, so
         ' both use the clamped values.
@@ -521,8 +521,8 @@ ErrorHandler:
         Dim lostControl As Control = CType(Sender, Control)
         ' CurrentControl is cleared before tracking, so the tracker gets Nothing for it.
         CurrentControl = Nothing
-        FocusTracker.Track(2, lostControl, LastControl, CurrentControl)
-        HintDisplay.Refresh()
+        HighlightHelper.UpdateHighlight(2, lostControl, LastControl, CurrentControl)
+        FocusHelper.Reset()
     End Sub
 
     Friend Sub OnCanvasScroll(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BottomButton.MouseDown
@@ -554,7 +554,7 @@ ErrorHandler:
     End Sub
 
     Friend Sub RefreshPreview()
-        PreviewHost.Viewer.Reload()
+        IconOverlay.Instance.HideIcon()
     End Sub
 
     ''' <summary>

@@ -9,25 +9,25 @@ Partial Class MainForm2
 			' Handles are drawn only on the parent that is being painted, so other containers
 			' never show them.
 			If CurrentControl.Parent Is cnt Then
-				HandlePainter.DrawHandles(1, gr, CurrentControl, CurrentControl)
+				FocusPainter.Draw(1, gr, CurrentControl, CurrentControl)
 			End If
 		End If
 		If Not LastControl Is Nothing Then
 			If LastControl.Parent Is cnt Then
-				HandlePainter.DrawHandles(2, gr, LastControl, CurrentControl)
+				FocusPainter.Draw(2, gr, LastControl, CurrentControl)
 			End If
 		End If
 	End Sub
 #End Region
 
 #Region "Droppers"
-	Friend Sub StartRepeatTimer()
+	Friend Sub StartRepeatTimer() Handles RefreshTimer.Tick
 		' The timer is stopped before panning so no tick can fire mid-step. It is only restarted
 		' while SaveButton stays enabled.
 		Me.RefreshTimer.Enabled = False
 		RepeatPan(True)
 		If Not Me.SaveButton.Enabled Then
-			StopRepeat()
+			ReleaseToolbarButton()
 			Exit Sub
 		End If
 
@@ -103,7 +103,7 @@ Partial Class MainForm2
 		If Not ctl.Enabled Then
 			index += 1
 		End If
-		HelpViewer.Current.ShowTopic(ctl, 1, False, 47, index)
+		IconOverlay.Instance.ShowIcon(ctl, 1, False, 47, index)
 	End Sub
 
 	Friend Sub HandleMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OverlayPanel.MouseDown
@@ -116,18 +116,18 @@ Partial Class MainForm2
 		Dim dpiX As Integer
 		Dim dpiY As Integer
 		Dim hdc As IntPtr
-		Dim g As Graphics = Document.PrinterSettings.CreateMeasurementGraphics()
+		Dim g As Graphics = GraphicsApi.CreateMeasurementGraphics(Document.PrinterSettings)
 		dpiX = CInt(g.DpiX)
 		dpiY = CInt(g.DpiY)
 		' DPI is read before GetHdc because GDI+ calls on this Graphics fail while its device
 		' context is held, until ReleaseHdc below.
 		hdc = g.GetHdc()
-		PhysicalWidth = GetDeviceCaps(hdc, PhysicalWidthCap)
-		PhysicalHeight = GetDeviceCaps(hdc, FooterHeight)
-		PhysicalOffsetX = GetDeviceCaps(hdc, PhysicalOffsetXCap)
-		PhysicalOffsetY = GetDeviceCaps(hdc, PhysicalOffsetYCap)
-		PrintableWidth = GetDeviceCaps(hdc, 8)
-		PrintableHeight = GetDeviceCaps(hdc, 10)
+		PhysicalWidth = GraphicsApi.GetDeviceCaps(hdc, PhysicalWidthCap)
+		PhysicalHeight = GraphicsApi.GetDeviceCaps(hdc, FooterHeight)
+		PhysicalOffsetX = GraphicsApi.GetDeviceCaps(hdc, PhysicalOffsetXCap)
+		PhysicalOffsetY = GraphicsApi.GetDeviceCaps(hdc, PhysicalOffsetYCap)
+		PrintableWidth = GraphicsApi.GetDeviceCaps(hdc, 8)
+		PrintableHeight = GraphicsApi.GetDeviceCaps(hdc, 10)
 		' The far-side margin is what remains after the printable area and the near offset: a
 		' 5100-wide page with 4800 printable and offset 150 leaves 150 device units.
 		ItemCount = PhysicalWidth - PrintableWidth - PhysicalOffsetX
@@ -163,8 +163,8 @@ Partial Class MainForm2
 		canEdit = IsPrinting And Not IsDirty And notLocked
 		canLeft = PreviewLeft > ChildWidthRatio And notLocked
 		canUp = TotalPages > ScrollOffset And notLocked
-		canRight = PreviewLeft + OffsetX - 1 < ChildWidthRatio + AreaWidth - 1 And notLocked
-		Dim canDown As Boolean = TotalPages + ColumnCount2 - 1 < ScrollOffset + AreaHeight - 1 And notLocked
+		canRight = PreviewLeft + OffsetX - 1 < ChildWidthRatio + BodyWidth - 1 And notLocked
+		Dim canDown As Boolean = TotalPages + ColumnCount2 - 1 < ScrollOffset + BodyHeight - 1 And notLocked
 		CenterPage(centerX, centerY)
 		offCenter = Not (PreviewLeft = centerX) Or Not (TotalPages = centerY) And notLocked
 		Dim canShrink As Boolean = OffsetX > MaximumZoom And ColumnCount2 > MinimumExtent And notLocked
@@ -222,7 +222,7 @@ Partial Class MainForm2
 				End If
 			End If
 		Next
-		ClearSelection()
+		IconOverlay.Instance.HideIcon()
 	End Sub
 
 	Friend Sub HandleGroupBoxMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
@@ -244,8 +244,8 @@ Partial Class MainForm2
 			nh = MinimumExtent
 		End If
 
-		If nw > MaximumWidth OrElse nh > Opacity Then
-			nw = MaximumWidth
+		If nw > ScaledWidth OrElse nh > Opacity Then
+			nw = ScaledWidth
 			nh = Opacity
 		End If
 
@@ -258,7 +258,7 @@ Partial Class MainForm2
 		PreviewLeft += (mx - OffsetX) \ 2
 		TotalPages += (my - ColumnCount2) \ 2
 
-		PositionPreview()
+		ClampOffsets()
 		ComputeScaledBounds()
 		RedrawPreview(2)
 	End Sub
@@ -266,7 +266,7 @@ Partial Class MainForm2
 
 #Region "Loading"
 	Friend Sub OnLoadButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		AppState.Initialize()
+		ViewerUtilities.AccumulateOffset()
 		Dim cancelled As Boolean
 		' The form stays disabled with a wait cursor while loading.
 		Me.Enabled = False
@@ -372,7 +372,7 @@ Abandoned:
 Recover:
 		On Error Resume Next
 		Me.TertiaryComboBox.Items.Clear()
-		z = PrinterHelper.GetPrinterList(CategoryName, True)
+		z = ErrorMessages.Compose(CategoryName, True)
 		d = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
 		m = MsgBox(z, d, Nothing)
 		' Both answers abandon loading with IsPrintReady cleared. PrinterStep records which answer
@@ -403,7 +403,7 @@ Failed:
 			PageImage = New Bitmap(w, h)
 			PageGraphics = Graphics.FromImage(PageImage)
 			PageGraphics.Clear(Color.White)
-			PageRenderer.Render(PageImage, PageGraphics, 4)
+			PreviewRenderer.RenderPreview(PageImage, PageGraphics, 4)
 		End If
 		If RenderMode = 2 Then
 			PageImage = New Bitmap(OffsetX, ColumnCount2)
@@ -412,7 +412,7 @@ Failed:
 			x = PreviewLeft - PageScale
 			y = TotalPages - ScaleFactor
 			CanvasGraphics.TranslateTransform(x, y)
-			PageRenderer.Render(PageImage, CanvasGraphics, 4)
+			PreviewRenderer.RenderPreview(PageImage, CanvasGraphics, 4)
 		End If
 	End Sub
 
@@ -424,7 +424,7 @@ Failed:
 		Dim clip As Region
 		Dim i As Integer
 		Dim j As Integer
-		For i = 1 To ChartDefaults.Charts(CellValue.CellText).SeriesCount
+		For i = 1 To ChartDefaults.Pages(CellValue.CellText).SeriesCount
 			SeriesPainter.ClearSeries(i)
 		Next
 		RegionPainter.Prepare(5, ClipRegionHelpers.CurrentStyle)
@@ -438,7 +438,7 @@ Failed:
 					' with no match among 1..MinimumExtent is not filled.
 					clip = ClipRegionHelpers.Regions(i).Clone()
 					If Not clip.IsEmpty(ClipRegionHelpers.Graphics2) Then
-						RegionFiller.Fill(i, clip)
+						RegionRenderer.RenderRegion(i, clip)
 					End If
 					clip.Dispose()
 					clip = Nothing

@@ -40,7 +40,7 @@ Partial Friend Class MainForm2
             BufferSizes.WriteBufferSize = RowCount
             FileTypeExtensions.ColorIndex = ColorIndex
             ListCache.DefaultZoom = DefaultZoom
-            Counters2.LastPageIndex = LastPageIndex
+            Counters2.LastPageIndex = PreviewLeft
             PagingSettings.TotalPages = TotalPages
             OffsetSettings.OffsetX = OffsetX
             DrawingSettings.ColumnCount = ColumnCount2
@@ -102,7 +102,7 @@ Partial Friend Class MainForm2
                 RowCount = BufferSizes.WriteBufferSize
                 ColorIndex = FileTypeExtensions.ColorIndex
                 DefaultZoom = ListCache.DefaultZoom
-                LastPageIndex = Counters2.LastPageIndex
+                PreviewLeft = Counters2.LastPageIndex
                 TotalPages = PagingSettings.TotalPages
                 OffsetX = OffsetSettings.OffsetX
                 ColumnCount2 = DrawingSettings.ColumnCount
@@ -174,7 +174,7 @@ Partial Friend Class MainForm2
             ' second and third positions.
             LastControl = enteredControl
 
-            ControlHighlighter.Highlight(3, enteredControl, LastControl, CurrentControl)
+            HighlightHelper.UpdateHighlight(3, enteredControl, LastControl, CurrentControl)
 
             DeactivateHelper.UpdateState(False)
 
@@ -188,12 +188,12 @@ Partial Friend Class MainForm2
     ''' bounds and preview are recomputed.
     ''' </summary>
     Friend Sub MovePage(ByVal deltaX As Integer, ByVal deltaY As Integer)
-        LastPageIndex = CurrentPage + deltaX
+        PreviewLeft = CurrentPage + deltaX
         TotalPages = Priority + deltaY
 
-        ValidateOffsets()
+        ClampOffsets()
         ComputeScaledBounds()
-        UpdatePreview(1)
+        RedrawPreview(1)
     End Sub
 #End Region
 
@@ -351,6 +351,191 @@ Partial Friend Class MainForm2
 
         SetBusyState(2)
 
+    End Sub
+
+#End Region
+
+#Region "Setup, preview and printing"
+
+    ''' <summary>
+    ''' Lists the printers, builds the document from the default printer, then applies the choices
+    ''' saved by an earlier OK. cancel is True when any step gives up.
+    ''' </summary>
+    Friend Sub PreparePrinting(ByRef cancel As Boolean)
+        MinimumExtent = CInt(MaximumZoom * 0.8F)
+        FastStepX = HoverDelay * 4 \ 3
+        MaxCopies = 99
+        RulerWidth = PagePanel.Width
+        RulerHeight = RulerPanel.Height
+        MaxPreviewWidth = QuaternaryPanel.ClientSize.Width - RulerWidth - 8
+        MaxPreviewHeight = QuaternaryPanel.ClientSize.Height - RulerHeight - 8
+        BorderWidth = CellValue.CellText
+        PageTotal = PageNavigation.PageTotal
+
+        LoadInstalledPrinters(cancel)
+        If cancel Then Exit Sub
+        InitializeDocument(cancel)
+        If cancel Then Exit Sub
+        If TimingState.PrinterName <> "" Then
+            SetBusyState(1)
+            OptionsReady = False
+            RestoreDocumentSettings()
+            ApplyPrinterSettings(True, True, True, cancel)
+            If cancel Then Exit Sub
+            LoadPrinterSettings(False, cancel)
+            If cancel Then Exit Sub
+            SetBusyState(2)
+        End If
+        IsPrintReady = True
+    End Sub
+
+    Friend Sub ResetDocument()
+        DisposePreviewBuffer()
+        DisposePageBuffer()
+        If Document IsNot Nothing Then
+            Document.Dispose()
+            Document = Nothing
+        End If
+    End Sub
+
+    Friend Sub ClosePreviewWindow()
+        If OpenForms.PreviewWindow IsNot Nothing Then
+            OpenForms.PreviewWindow.Close()
+            OpenForms.PreviewWindow.Dispose()
+            OpenForms.PreviewWindow = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' OK keeps the choices for the next time the dialog opens. close stays False while the
+    ''' printer cannot be used, so the dialog stays open.
+    ''' </summary>
+    Friend Sub CheckPrinting(ByRef close As Boolean)
+        If Not Document.PrinterSettings.IsValid Then
+            MsgBox(TextMeasurer.FormatText(ThemeName, Document.PrinterSettings.PrinterName, False), MsgBoxStyle.Exclamation)
+            close = False
+            Exit Sub
+        End If
+        CopyDocumentSettings()
+        close = True
+    End Sub
+
+    ''' <summary>
+    ''' After a failed reload nothing of this session is kept.
+    ''' </summary>
+    Friend Sub DiscardChanges()
+        IsPrintReady = False
+        ClosePreviewWindow()
+    End Sub
+
+    ''' <summary>
+    ''' The copies choice goes to the document and to the caption of the Print button.
+    ''' </summary>
+    Friend Sub UpdateLayout()
+        If MaxWidth > 0 Then Document.PrinterSettings.Copies = CShort(MaxWidth)
+        UpdatePrintButtonText()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the page image inside the body of the page, the limits UpdateButtonStates tests.
+    ''' </summary>
+    Friend Sub ClampOffsets()
+        If PreviewLeft + OffsetX > ChildWidthRatio + BodyWidth Then PreviewLeft = ChildWidthRatio + BodyWidth - OffsetX
+        If TotalPages + ColumnCount2 > ScrollOffset + BodyHeight Then TotalPages = ScrollOffset + BodyHeight - ColumnCount2
+        If PreviewLeft < ChildWidthRatio Then PreviewLeft = ChildWidthRatio
+        If TotalPages < ScrollOffset Then TotalPages = ScrollOffset
+    End Sub
+
+    Friend Sub CenterPreview()
+        CenterPage(PreviewLeft, TotalPages)
+    End Sub
+
+    ''' <summary>
+    ''' mode 1 moves the page image; mode 2 also renders it again at its new size.
+    ''' </summary>
+    Friend Sub RedrawPreview(ByVal mode As Integer)
+        If mode = 2 OrElse BackgroundImage Is Nothing Then
+            DisposePreviewBuffer()
+            If DisplayWidth > 0 AndAlso PageOffset > 0 Then CreatePreviewBuffer()
+        End If
+        If BackgroundImage IsNot Nothing Then PaintPreview()
+        ShowValues()
+        UpdateButtonStates()
+    End Sub
+
+    Friend Sub OnOverlayPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles OverlayPanel.Paint
+        If Canvas IsNot Nothing Then e.Graphics.DrawImage(Canvas, 0, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Moves the page by the mouse travel since the press, from overlay pixels to page units.
+    ''' </summary>
+    Friend Sub DragPage(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
+        If button <> MouseButtons.Left Then
+            ClearDragFlag()
+            Exit Sub
+        End If
+        MovePage(CInt((x - SortOrder) * OriginalBounds.Width / OverlayPanel.ClientSize.Width), CInt((y - RowCount2) * OriginalBounds.Height / OverlayPanel.ClientSize.Height))
+    End Sub
+
+    ''' <summary>
+    ''' value is in hundredths of an inch; it is shown in inches or centimetres as the region uses.
+    ''' </summary>
+    Friend Sub FormatValue(ByVal value As Single, ByRef text As String)
+        If IsMetric Then
+            text = (value * 0.0254F).ToString("0.00")
+        Else
+            text = (value / 100.0F).ToString("0.00")
+        End If
+    End Sub
+
+    Friend Sub ShowValues()
+        ShowValue(PreviewLeft, UnitLabel)
+        ShowValue(TotalPages, NoteLabel)
+        ShowValue(OffsetX, ValueLabel)
+        ShowValue(ColumnCount2, CountLabel)
+    End Sub
+
+    Friend Sub OnPrinterSelected(ByVal sender As Object, ByVal e As EventArgs) Handles TertiaryComboBox.SelectedIndexChanged, PrimaryComboBox.SelectedIndexChanged, QuaternaryComboBox.SelectedIndexChanged, SecondaryComboBox.SelectedIndexChanged
+        Dim failed As Boolean
+        Dim index As Integer = CType(sender, ComboBox).SelectedIndex
+        ' The lists raise this while ApplyPrinterSettings fills them; only a choice of the user counts.
+        If Not (IsAutoSized AndAlso OptionsReady) OrElse index < 0 Then Exit Sub
+        SetBusyState(1)
+        With Document
+            If sender Is TertiaryComboBox Then
+                .PrinterSettings.PrinterName = TertiaryComboBox.Items(index).ToString
+                ApplyPrinterSettings(False, True, True, failed)
+            End If
+            If sender Is PrimaryComboBox Then .DefaultPageSettings.PaperSize = .PrinterSettings.PaperSizes(index)
+            If sender Is QuaternaryComboBox Then .DefaultPageSettings.PaperSource = .PrinterSettings.PaperSources(index)
+            If sender Is SecondaryComboBox Then .DefaultPageSettings.PrinterResolution = .PrinterSettings.PrinterResolutions(ResolutionIndexes(index))
+        End With
+        If Not failed AndAlso (sender Is TertiaryComboBox OrElse sender Is PrimaryComboBox) Then LoadPrinterSettings(True, failed)
+        If failed Then
+            DiscardChanges()
+            Close()
+            Exit Sub
+        End If
+        SetBusyState(2)
+    End Sub
+
+    ''' <summary>
+    ''' Prints the page as the preview shows it: the page image at its place less the offsets of
+    ''' the printer, then the footer.
+    ''' </summary>
+    Friend Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Document.PrintPage
+        PrintPageIndex += 1
+        CanvasGraphics = e.Graphics
+        RenderMode = 2
+        RenderPreviewImage()
+        CanvasGraphics.ResetTransform()
+        CanvasGraphics.TranslateTransform(-PageScale, -ScaleFactor)
+        DrawPageMarker(CanvasGraphics)
+        CanvasGraphics.ResetTransform()
+        DisposePageBuffer()
+        CanvasGraphics = Nothing
+        e.HasMorePages = False
     End Sub
 
 #End Region

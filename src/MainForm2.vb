@@ -4,13 +4,6 @@ Option Explicit On
 Partial Friend Class MainForm2
 	Inherits System.Windows.Forms.Form
 
-	Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
-	Friend WithEvents PageComboBox As System.Windows.Forms.ComboBox
-	Friend WithEvents OkButton As System.Windows.Forms.Button
-	Friend WithEvents PrintButton As System.Windows.Forms.Button
-	Friend WithEvents ApplyButton As System.Windows.Forms.Button
-	Friend WithEvents PreviewGroup As System.Windows.Forms.GroupBox
-	Private components As System.ComponentModel.IContainer
 	''' <summary>
 	''' disposing is False when the finalizer calls this. Only the managed components are released
 	''' in that case, because they may already have been finalized.
@@ -152,8 +145,6 @@ Partial Friend Class MainForm2
 	Friend Elevation As Integer
 	Friend FontFamilyName As String = "2a438"
 	Friend ChildWidthRatio As Integer
-	Friend AreaWidth As Integer
-	Friend AreaHeight As Integer
 	Friend BodyBottomMargin As Integer
 	Friend BodyWidth As Integer
 	Friend BodyHeight As Integer
@@ -163,7 +154,6 @@ Partial Friend Class MainForm2
 	''' </summary>
 	Friend Graphics As System.Drawing.Graphics
 	Friend Const MaximumZoom As Integer = 100
-	Friend MaximumWidth As Integer
 	Friend MinimumExtent As Integer
 	Friend MaxCopies As Integer
 	Friend MaxPreviewWidth As Integer
@@ -252,11 +242,10 @@ Partial Friend Class MainForm2
 	Friend Const ThumbnailWidth As Integer = 50
 	Friend Const CaptionHeight As Integer = 26
 	Friend TotalPages As Integer
-	Friend HorizontalOffset As Integer
 	Friend SelectionEnd As Integer
 	Friend FormatName As String = "0028600aac7f80"
 	Friend Const GridLineWidth As Integer = 2
-	Friend Const PreviewLeft As Integer = 112
+	Friend PreviewLeft As Integer
 	Friend Const ContentWidth As Integer = 110
 	Friend IsPrintReady As Boolean
 	Friend Const PageWidth As Integer = 827

@@ -1,3 +1,3 @@
 Module MainForms
-    Friend Viewer As Form
+    Friend Viewer As MainForm
 End Module

@@ -1,3 +1,3 @@
 Module MainViewHost
-    Friend Current As Form
+    Friend Current As MainForm
 End Module

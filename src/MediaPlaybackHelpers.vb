@@ -110,11 +110,11 @@ Module MediaPlaybackHelpers
 		ScaleTracker.LastFileName = ""
 
 		EditorState.IsModified = False
-		AudioPlayerHelpers.StopAudio()
+		AudioPlayerHelpers.CloseMedia()
 		WindowState2.IsMaximized = False
 		ProjectInfo.Current.Reset()
 		CellRenderer.ClearCache()
-		SelectionManager.SetSelection(-1)
+		SelectionTools.SetSelection(-1)
 		UndoHistory.Clear()
 		If redrawScreen Then ScreenHelper.Surface.Redraw()
 
@@ -125,7 +125,7 @@ Module MediaPlaybackHelpers
 		Dim top, width As Single
 		Dim left As Single
 		Dim height As Single
-		ShapeLayout.GetBounds(kind, index, left, top, width, height)
+		CellGeometry.GetCellBounds(kind, index, left, top, width, height)
 		centerX = left + width / 2
 		Dim centerY As Single = top + height / 2
 		GetRectCenter = New System.Drawing.PointF(centerX, centerY)
@@ -162,7 +162,7 @@ Module MediaPlaybackHelpers
 			width = bounds.Width
 			height = bounds.Height
 		End If
-		If kind = 21 Then ShapeLayout.GetBounds(kind, index, left, top, width, height)
+		If kind = 21 Then CellGeometry.GetCellBounds(kind, index, left, top, width, height)
 
 		rotated = rotate And Not (angle = 0)
 
@@ -242,7 +242,7 @@ Module MediaPlaybackHelpers
 			borderWidth = form.Width - form.ClientRectangle.Width
 			borderHeight = form.Height - form.ClientRectangle.Height
 
-			FormSizing.FitClientSize(borderWidth, borderHeight, New System.Drawing.Size(500, 400), clientSize)
+			WindowSizing.AddBorders(borderWidth, borderHeight, New System.Drawing.Size(500, 400), clientSize)
 		End With
 	End Sub
 

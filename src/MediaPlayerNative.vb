@@ -17,7 +17,7 @@ Module MediaPlayerNative
     Friend Declare Ansi Function mciSendCommandPlay Lib "winmm.dll" Alias "mciSendCommandA" (ByVal deviceId As Integer, ByVal myMessage As Integer, ByVal Param1 As Integer, ByRef Param2 As RecordModule.KeyModeLimit) As Integer
     Friend IsOpen As Boolean
     Friend PlayerHost As ToolBarHostForm
-    Friend EditorForm As Form
-    Friend QualityForm As Form
-    Friend ViewerWindow As Form
+    Friend EditorForm As MainForm
+    Friend QualityForm As OptionsForm
+    Friend ViewerWindow As MainForm
 End Module

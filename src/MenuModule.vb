@@ -58,7 +58,7 @@ Module MenuModule
 			DeactivateHelper.ApplyState(False, False)
 			' The scan stops at the first item that CheckItem reports as found. If FirstItem is
 			' greater than LastItem, found stays False.
-			For item = ChartDefaults.Series(pageIndex).FirstItem To ChartDefaults.Series(pageIndex).LastItem
+			For item = ChartDefaults.Pages(pageIndex).FirstItem To ChartDefaults.Pages(pageIndex).LastItem
 				ItemChecker.CheckItem(item, found)
 				If found Then Exit For
 			Next item
@@ -206,7 +206,7 @@ scoreboarderr2:
 		Dim bounds As Rectangle
 		Dim clip As Rectangle
 		Dim cell As Integer = ClipRegionHelpers.CellIds(index)
-		CellGeometry.GetBounds(4, cell, bounds)
+		CellGeometry.GetCellRectangle(4, cell, bounds)
 		CellLayout.GetClipRect(4, cell, clip)
 		RectHelpers.Adjust(1, clip)
 		ClipRegionHelpers.Graphics2.SetClip(clip, System.Drawing.Drawing2D.CombineMode.Exclude)
@@ -235,12 +235,12 @@ scoreboarderr2:
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.CellTop, newSize)
 		newSize = itemCount
 		FileLoader.ExpandFloats(ClipRegionHelpers.ItemScales, newSize)
-		ScreenUtilities.ResizeRects(ClipRegionHelpers.ItemBounds, newSize)
+		ScreenUtilities.ResizeRectangles(ClipRegionHelpers.ItemBounds, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ItemColors, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ItemStyles, newSize)
 		newSize = pageCount
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.PageNumbers, newSize)
-		ScreenUtilities.ResizeRects(ClipRegionHelpers.PageBounds, newSize)
+		ScreenUtilities.ResizeRectangles(ClipRegionHelpers.PageBounds, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.PageFlags, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.PageOrder, newSize)
 		newSize = shapeCount
@@ -249,18 +249,18 @@ scoreboarderr2:
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeTop, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeWidth, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeHeight, newSize)
-		ScreenUtilities.ResizeRects(ClipRegionHelpers.ShapeBounds, newSize)
+		ScreenUtilities.ResizeRectangles(ClipRegionHelpers.ShapeBounds, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeColors, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeBorders, newSize)
-		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeFills, newSize)
-		AudioPlayback.ResizeSounds(ClipRegionHelpers.ShapeSounds, newSize)
+		ReDim Preserve ClipRegionHelpers.ShapeFills(newSize)
+		TextArrays.ResizeTexts(ClipRegionHelpers.ShapeSounds, newSize)
 		TextArrays.ResizeTexts(ClipRegionHelpers.ShapeTexts, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeLinks, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeGroups, newSize)
 		ImageArrays.ResizeImages(ClipRegionHelpers.ShapeImages, newSize)
 		FontArrays.ResizeFonts(ClipRegionHelpers.ShapeFonts, newSize)
 		ImageArrays.ResizeImages(ClipRegionHelpers.ShapeMasks, newSize)
-		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.ShapeAngles, newSize)
+		FileLoader.ExpandFloats(ClipRegionHelpers.ShapeAngles, newSize)
 		newSize = layerCount
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.LayerIds, newSize)
 		FileLoaderHelpers.ResizeArray(ClipRegionHelpers.LayerFlags, newSize)

@@ -24,6 +24,8 @@ Partial Friend Class MeterPanel
 	Friend BackBuffer As Bitmap
 	Friend Caption As String
 	Friend TrackBounds As Rectangle
+	Friend Const KnobWidth As Integer = 10
+	Friend Const KnobHeight As Integer = 14
 
 	''' <summary>
 	''' Mouse-up and AdvanceState both end a drag through ResetPendingState.
@@ -146,22 +148,53 @@ Partial Friend Class MeterPanel
 		Dim minValue, maxValue As Integer
 		Dim kind As Integer = Track.MeterKind
 		If kind = 22 OrElse kind = 24 OrElse kind = EFFECTMETER Then
-			CurrentValue = TalkingBookTools.PositionToValue(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 0, 100)
+			CurrentValue = TalkingBookTools.Bar_Fraction(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 0, 100)
 		End If
 		If kind = 23 Then
 			minValue = 1
 			maxValue = PageNavigation.PageTotal
-			CurrentValue = TalkingBookTools.PositionToValue(MouseX, TrackBounds.Left, TrackBounds.Right - 1, minValue, maxValue)
+			CurrentValue = TalkingBookTools.Bar_Fraction(MouseX, TrackBounds.Left, TrackBounds.Right - 1, minValue, maxValue)
 		End If
 		If kind = SCALEMETER Then
-			CurrentValue = TalkingBookTools.PositionToValue(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, 19)
+			CurrentValue = TalkingBookTools.Bar_Fraction(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, 19)
 		End If
 		If kind = ZOOMMETER Then
-			CurrentValue = TalkingBookTools.PositionToValue(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, 21)
+			CurrentValue = TalkingBookTools.Bar_Fraction(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, 21)
 		End If
 		If kind = POSITIONMETER Then
-			CurrentValue = TalkingBookTools.PositionToValue(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, MediaTimes.Duration)
+			CurrentValue = TalkingBookTools.Bar_Fraction(MouseX, TrackBounds.Left, TrackBounds.Right - 1, 1, MediaTimes.Duration)
 		End If
+	End Sub
+
+	''' <summary>
+	''' The track is a 4 px bar at the top-left (10,20) of Track, 10 px short of each side so the
+	''' knob, centred on the value, stays inside.
+	''' </summary>
+	Friend Sub UpdateTrackBounds()
+		TrackBounds = New Rectangle(10, 20, Track.ClientRectangle.Width - 20, 4)
+	End Sub
+
+	''' <summary>
+	''' The inverse of UpdateValueFromMouse: the knob is centred on the track pixel of
+	''' CurrentValue, over the track's middle. A range of one value puts it at the track's left.
+	''' </summary>
+	Friend Sub UpdateKnobBounds()
+		Dim minValue As Integer = 1
+		Dim maxValue As Integer = 1
+		Dim x As Integer = TrackBounds.Left
+		Dim kind As Integer = Track.MeterKind
+		If kind = 22 OrElse kind = 24 OrElse kind = EFFECTMETER Then
+			minValue = 0
+			maxValue = 100
+		End If
+		If kind = 23 Then maxValue = PageNavigation.PageTotal
+		If kind = SCALEMETER Then maxValue = 19
+		If kind = ZOOMMETER Then maxValue = 21
+		If kind = POSITIONMETER Then maxValue = MediaTimes.Duration
+		If maxValue > minValue Then
+			x = TalkingBookTools.Bar_Fraction(CurrentValue, minValue, maxValue, TrackBounds.Left, TrackBounds.Right - 1)
+		End If
+		KnobBounds = New Rectangle(x - KnobWidth \ 2, TrackBounds.Top + TrackBounds.Height \ 2 - KnobHeight \ 2, KnobWidth, KnobHeight)
 	End Sub
 
 	Friend Sub HandleMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Track.MouseMove

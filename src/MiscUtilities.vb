@@ -479,7 +479,7 @@ Module MiscUtilities
 
         StatusBarHelper.RefreshText()
 
-        PageCacheTools.Reset()
+        PageCacheTools.ClearCache()
 
         TrackListHelper.Refresh()
 

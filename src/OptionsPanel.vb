@@ -1,3 +1,3 @@
 Module OptionsPanel
-    Friend Instance As Form
+    Friend Instance As OptionsForm
 End Module

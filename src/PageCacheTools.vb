@@ -10,6 +10,22 @@ Module PageCacheTools
 		End If
 	End Sub
 
+	''' <summary>
+	''' Empties the 15 cache slots and disposes their images.
+	''' </summary>
+	Friend Sub ClearCache()
+		Dim i As Integer
+		For i = 1 To 15
+			ImageCache.FileNames(i) = ""
+			ImageCache.UseCounts(i) = 0
+			ImageCache.Captions(i) = ""
+			If ImageCache.Images(i) IsNot Nothing Then
+				ImageCache.Images(i).Dispose()
+				ImageCache.Images(i) = Nothing
+			End If
+		Next i
+	End Sub
+
 	Friend Sub StartSession()
 		DocumentExportOptions.ExportedPages = DocumentExportOptions.ExportedPages + 1
 		If SessionOptions.AutoStart Then
@@ -107,8 +123,8 @@ Module PageCacheTools
 		Dim top As Single
 		Dim pivotY As Single
 		Dim bottom As Single
-		LayoutBounds.GetBounds(pageIndex, itemIndex, left, top, right, bottom)
-		Orientation.GetTransform(pageIndex, itemIndex, flipHorizontal, flipVertical, swapAxes, quarterTurns, rotate)
+		CellBounds.GetCellBounds(pageIndex, itemIndex, left, top, right, bottom)
+		LabelStore.GetCellOptions(pageIndex, itemIndex, flipHorizontal, flipVertical, swapAxes, quarterTurns, rotate)
 		CellGeometry.LoadStyle(FontCatalog.Items(itemIndex), style)
 		' StyleId 0 means the style is reset, not applied from the item's values.
 		If useDefaultStyle Then
@@ -117,17 +133,17 @@ Module PageCacheTools
 		If Not useDefaultStyle Then
 			StyleHelpers.ApplyStyle(style, FontCatalog.Items(itemIndex).PrimaryValue, FontCatalog.Items(itemIndex).SecondaryValue)
 		End If
-		ClipArea.SetRegion(left, top, right, bottom)
+		ClipArea.SetBounds(left, top, right, bottom)
 		Dim spanX As Single
 		If rotate Then
-			GeometryMath.GetCenter(left, top, right, bottom, pivotX, pivotY, spanX, spanY)
+			BoundsMath.GetCenter(left, top, right, bottom, pivotX, pivotY, spanX, spanY)
 			ScoreUpdater.RotatePoints(pivotX, pivotY, spanX, spanY, flipHorizontal, flipVertical, swapAxes, quarterTurns, ClipRegionHelpers.Current.PointsX, ClipRegionHelpers.Current.PointsY)
 		End If
-		LayoutBounds.Commit()
+		CellBounds.ResetBounds()
 		PageRenderer.DrawCell(pageIndex, itemIndex, 1)
-		OverlayRenderer.Flush()
+		StatusDisplay.UpdateStatus()
 		ScoreUpdater.ResetScale(itemIndex)
-		SelectionRenderer.Update(True, False, itemIndex)
+		ViewRefresher.RefreshView(True, False, itemIndex)
 	End Sub
 
 	Friend Sub UpdateTick()

@@ -3,6 +3,20 @@ Partial Friend Class PagedToolbarForm
 
 #Region " Windows Form Designer generated code "
 
+    Friend Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PagedToolbarForm))
@@ -37,6 +51,8 @@ Partial Friend Class PagedToolbarForm
         Me.HoverLabelC = New System.Windows.Forms.Label
         Me.HoverLabelA = New System.Windows.Forms.Label
         Me.HoverLabelB = New System.Windows.Forms.Label
+        Me.BlinkTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.openDialog = New System.Windows.Forms.OpenFileDialog
         Me.ContentPanel.SuspendLayout()
         Me.SecondPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -393,6 +409,10 @@ Partial Friend Class PagedToolbarForm
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = ""
+        AddHandler Me.Load, AddressOf Me.PrepareForm
+        AddHandler Me.Resize, AddressOf Me.HandleResize
+        AddHandler Me.KeyDown, AddressOf Me.ProcessFormKeyDown
+        AddHandler Me.HoverLabelC.Paint, AddressOf Me.DrawPreviewImage
         Me.ContentPanel.ResumeLayout(False)
         Me.SecondPanel.ResumeLayout(False)
         Me.ResumeLayout(False)

@@ -4,7 +4,7 @@ Partial Friend Class PagedToolbarForm
     Friend Sub UpdatePageScrollBar()
         Dim xcont As Integer
         Dim scrHt, horzmax, horzvis As Integer
-        scrHt = pageHost.ClientRectangle.Height
+        scrHt = ContentPanel.ClientRectangle.Height
         If pageCount = 0 Then
             xcont = 0
             horzmax = 0
@@ -16,7 +16,7 @@ Partial Friend Class PagedToolbarForm
             ' held at zero.
             If horzmax < xcont Then horzmax = xcont
         End If
-        horzvis = pageHost.ClientRectangle.Height \ rowHeight * rowHeight
+        horzvis = ContentPanel.ClientRectangle.Height \ rowHeight * rowHeight
         If horzvis < rowHeight Then horzvis = rowHeight
         ' This runs after the row-height floor and wins over it. With no rows horzmax is 0, so
         ' horzvis becomes 1 and Maximum 0, leaving the bar with no travel.
@@ -69,11 +69,11 @@ Partial Friend Class PagedToolbarForm
         End Select
         If bMod = True Then
             If LayerMode.IsActive Then
-                MoveSelection(e.KeyCode)
+                HandleNavigationKey(e.KeyCode)
                 e.Handled = True
             End If
             If BitmapCache.ObjectMoveActive Then
-                MoveSelection(e.KeyCode)
+                HandleNavigationKey(e.KeyCode)
                 e.Handled = True
             End If
         End If
@@ -91,7 +91,7 @@ Partial Friend Class PagedToolbarForm
     End Sub
 
     Friend Sub ProcessFormKeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs)
-        ShortcutHandler.Current.ProcessKey(e)
+        MonitorKeyboardForSecurity.Instance.TestKeyForWindowsSecurity(e)
         ' Shortcuts get the key first, and a handled shortcut stops all further processing here.
         If e.Handled Then Exit Sub
         Dim KeyCode As Keys = e.KeyCode
@@ -102,25 +102,25 @@ Partial Friend Class PagedToolbarForm
             End If
         End If
 
-        If focusedControl Is closeButton Then
+        If focusedControl Is ThirdButton Then
             If KeyCode = Keys.Enter Then
-                closeButton.PerformClick()
+                ThirdButton.PerformClick()
                 e.Handled = True
             End If
         End If
-        If focusedControl Is applyButton Then
+        If focusedControl Is FourthButton Then
             If KeyCode = Keys.Enter Then
-                applyButton.PerformClick()
+                FourthButton.PerformClick()
                 e.Handled = True
             End If
         End If
-        ' B toggles a bookmark whichever control has focus.
+        ' B sends the browser home, whichever control has focus, while the browser exists.
         If e.KeyCode = Keys.B Then
-            If BookmarkManager.Current IsNot Nothing Then BookmarkManager.Current.ToggleBookmark()
+            If frmWebBrowser.WebBrowser1 IsNot Nothing Then frmWebBrowser.WebBrowser1.GoHome()
         End If
     End Sub
 
-    Friend Sub ToolBar_KeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs) Handles MainToolBar.KeyDown, SecondaryToolBar.KeyDown
+    Friend Sub ToolBar_KeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs) Handles MainToolBar.KeyDown, SecondaryToolBar.KeyDown, ThirdToolBar.KeyDown, FourthToolBar.KeyDown
         DeactivateHelper.SetActive(False)
         Dim toolb As ToolBar = CType(Sender, ToolBar)
         If e.KeyCode = Keys.Enter Then
@@ -138,7 +138,7 @@ Partial Friend Class PagedToolbarForm
                 If MainToolBarButton.Pushed = False Then
                     MainToolBarButton.Pushed = True
                     SetModeItems(True, False, True, True)
-                    LayerMoveActions.SetMode(True, True)
+                    AudioUtilities.CollapseOrExpand(True, True)
                 End If
             End If
             If toolb Is thirdToolBar Then
@@ -193,7 +193,7 @@ Partial Friend Class PagedToolbarForm
         Dim tops, ixTmp As Integer
         Dim ixStartSelObjMove As Integer
         tops = PrimaryScrollBar.Value
-        ixBtm = PrimaryScrollBar.Value + pageHost.ClientRectangle.Height - 1
+        ixBtm = PrimaryScrollBar.Value + ContentPanel.ClientRectangle.Height - 1
         ' Rows are 1-based. With Value 45, rowHeight 20 and a page 100 high, rows 3 to 8 are
         ' drawn, and the first starts at (3 - 1) * 20 - 45 = -5, partly above the page.
         ixTop = tops \ rowHeight + 1
@@ -235,11 +235,11 @@ Partial Friend Class PagedToolbarForm
         SetCaptionImage(ix, bMode, FirstCaptionLabel)
         bMode = LayerMode.IsActive
         LookupImageIndex(ClipRegionHelpers.LayerImageName, ix)
-        SetCaptionImage(ix, bMode, secondCaption)
+        SetCaptionImage(ix, bMode, SecondCaptionLabel)
         PaintLabelB.Invalidate()
         bMode = BitmapCache.ObjectMoveActive
         LookupImageIndex(ClipRegionHelpers.ObjectImageName, ix)
-        SetCaptionImage(ix, bMode, mouseLeftCount)
+        SetCaptionImage(ix, bMode, ThirdCaptionLabel)
         PaintLabelC.Invalidate()
         bMode = HandToolMode.IsActive
         LookupImageIndex(ClipRegionHelpers.HandImageName, ix)
@@ -262,7 +262,7 @@ Partial Friend Class PagedToolbarForm
         replacementControl = New ActionControl
         replacementControl.Visible = False
         replacementControl.Parent = Me
-        With applyButton
+        With FourthButton
             RefPoint.X = .Bounds.Left + .Bounds.Width \ 2
             RefPoint.Y = .Bounds.Top + .Bounds.Height \ 2
         End With
@@ -291,10 +291,10 @@ Partial Friend Class PagedToolbarForm
         ' A focused page scroll bar is recorded as the page host, so the page itself counts as
         ' focused.
         If contrl Is PrimaryScrollBar Then
-            contrl = pageHost
+            contrl = ContentPanel
         End If
         focusedControl = contrl
-        FocusHelpers.TrackFocus(1, contrl, focusTracker, focusedControl)
+        HighlightHelper.UpdateHighlight(1, contrl, focusTracker, focusedControl)
         DeactivateHelper.SetActive(True)
         ' The status context is the form name and the control name joined by a hyphen.
         StatusHelpers.ShowContext(Me.Name & "-" & contrl.Name)
@@ -302,7 +302,7 @@ Partial Friend Class PagedToolbarForm
 
     Friend Sub UpdateRowHeight()
         Dim textHeight As Integer
-        DglViewerHelpers.MeasureTextHeight(1, SizeTable.FontSizes(zoomIndex), 0, textHeight)
+        DglViewerHelpers.GetFontHeight(1, SizeTable.FontSizes(zoomIndex), 0, textHeight)
         ' Three pixels above and four below the text. A text height of 13 gives rows 20 high.
         rowHeight = 3 + textHeight + 4
     End Sub
@@ -328,7 +328,7 @@ Partial Friend Class PagedToolbarForm
         isLoaded = True
         ' Control_GotFocus ignores focus changes until this flag is cleared.
         bInLyrMoveOrCopy = False
-        HandleLayoutChanged(Nothing, New EventArgs())
+        HandleResize(Nothing, New EventArgs())
     End Sub
 
     Friend Sub DrawMarker()
@@ -363,14 +363,14 @@ Partial Friend Class PagedToolbarForm
         FirstCaptionLabel.Enabled = bModals
         bModals = ModeSettings.ModeEnabled(42)
         MainToolBarButton.Enabled = bModals
-        secondCaption.Enabled = bModals
+        SecondCaptionLabel.Enabled = bModals
         bModals = ModeSettings.ModeEnabled(43)
         ThirdToolBarButton.Enabled = bModals
-        mouseLeftCount.Enabled = bModals
+        ThirdCaptionLabel.Enabled = bModals
         bModals = ModeSettings.ModeEnabled(44)
         FourthToolBarButton.Enabled = bModals
         FourthCaptionLabel.Enabled = bModals
-        pageHost.Enabled = True
+        ContentPanel.Enabled = True
         PrimaryScrollBar.Enabled = True
         SecondaryScrollBar.Enabled = True
         StatusLabel.Enabled = True
@@ -406,7 +406,7 @@ Partial Friend Class PagedToolbarForm
         RefreshTimer.Enabled = True
     End Sub
 
-    Friend Sub ToolBar_ButtonClick(ByVal Sender As Object, ByVal e As ToolBarButtonClickEventArgs) Handles MainToolBar.ButtonClick, SecondaryToolBar.ButtonClick
+    Friend Sub ToolBar_ButtonClick(ByVal Sender As Object, ByVal e As ToolBarButtonClickEventArgs) Handles MainToolBar.ButtonClick, SecondaryToolBar.ButtonClick, ThirdToolBar.ButtonClick, FourthToolBar.ButtonClick
         DeactivateHelper.SetActive(False)
         CloseMenus()
         ' The hover image is restored before the mode changes, so the button does not keep its
@@ -432,7 +432,7 @@ Partial Friend Class PagedToolbarForm
         If e.Button Is MainToolBarButton Then
             If MainToolBarButton.Pushed Then
                 SetModeItems(True, False, True, True)
-                LayerMoveActions.SetMode(False, True)
+                AudioUtilities.CollapseOrExpand(False, True)
             End If
             If MainToolBarButton.Pushed = False Then
                 MainToolBarButton.Pushed = True
@@ -461,5 +461,47 @@ Partial Friend Class PagedToolbarForm
                 Exit Sub
             End If
         End If
+    End Sub
+
+    Friend Sub SetModeItems(ByVal releaseSecondary As Boolean, ByVal releaseMain As Boolean, ByVal releaseThird As Boolean, ByVal releaseFourth As Boolean)
+        ' The False argument marks the mode being entered; the other mode buttons are released.
+        If releaseSecondary Then SecondaryToolBarButton.Pushed = False
+        If releaseMain Then MainToolBarButton.Pushed = False
+        If releaseThird Then ThirdToolBarButton.Pushed = False
+        If releaseFourth Then FourthToolBarButton.Pushed = False
+        UpdateButtonImage(SecondaryToolBarButton, 0)
+        UpdateButtonImage(MainToolBarButton, 3)
+        UpdateButtonImage(ThirdToolBarButton, 6)
+        UpdateButtonImage(FourthToolBarButton, 9)
+    End Sub
+
+    Friend Sub InitGraphics()
+        pageGraphics = ContentPanel.CreateGraphics()
+    End Sub
+
+    Friend Sub ComputeItemHeight()
+        UpdateRowHeight()
+        itemHeight = rowHeight
+    End Sub
+
+    Friend Sub FillRow(ByVal rowColor As Color, ByVal bounds As Rectangle)
+        Dim rowBrush As New SolidBrush(rowColor)
+        pageGraphics.FillRectangle(rowBrush, bounds)
+        rowBrush.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Rows are 1-based, as in DrawPage. A point below the last row gives -1.
+    ''' </summary>
+    Friend Sub HitTestItem(ByVal mouseX As Integer, ByVal mouseY As Integer, ByRef hitIndex As Integer)
+        Dim row As Integer = (mouseY + PrimaryScrollBar.Value) \ itemHeight + 1
+        hitIndex = -1
+        If mouseY >= 0 AndAlso row <= pageCount Then hitIndex = row
+    End Sub
+
+    Friend Sub StartBlinking()
+        ' The blink runs at the 300 ms step of the form's other timers.
+        BlinkTimer.Interval = 300
+        BlinkTimer.Enabled = True
     End Sub
 End Class

@@ -27,6 +27,24 @@ Partial Friend Class PagedToolbarForm
 		
 	End Sub
 	
+	''' <summary>
+	''' focusTracker holds the hovered control. HighlightHelper repaints the frame area of the
+	''' control that gains (3) or loses (4) the hover.
+	''' </summary>
+	Friend Sub ShowControlHover(ByVal ctl As System.Windows.Forms.Control)
+		If ctl Is focusTracker Then Exit Sub
+		ClearControlHover()
+		focusTracker = ctl
+		HighlightHelper.UpdateHighlight(3, ctl, focusTracker, focusedControl)
+	End Sub
+	
+	Friend Sub ClearControlHover()
+		If focusTracker Is Nothing Then Exit Sub
+		Dim ctl As System.Windows.Forms.Control = focusTracker
+		focusTracker = Nothing
+		HighlightHelper.UpdateHighlight(4, ctl, focusTracker, focusedControl)
+	End Sub
+	
 	Friend Sub StartAnimationTimer()
 		
 		Dim refreshCount As Integer = DisplaySettings.RefreshCount
@@ -110,25 +128,25 @@ Partial Friend Class PagedToolbarForm
 		Dim centerY As Integer
 		Dim ratio As Single = SecureStreamState.ProgressRatio
 		
-		centerMarker = New ActionControl
-		centerMarker.Visible = False
+		replacementControl = New ActionControl
+		replacementControl.Visible = False
 		
-		centerMarker.Parent = Me
-		markerBounds = bottomButton.Bounds
+		replacementControl.Parent = Me
+		markerBounds = ThirdButton.Bounds
 		
 		centerX = markerBounds.Left + markerBounds.Width \ 2
 		centerY = markerBounds.Top + markerBounds.Height \ 2
 		
 		center = New System.Drawing.Point(centerX, centerY)
-		' A 1x1 marker at the centre of bottomButton. It takes SecondaryButton's anchor and tab
+		' A 1x1 marker at the centre of ThirdButton. It takes SecondaryButton's anchor and tab
 		' index, so it must be created before that button is disposed.
-		centerMarker.Bounds = New System.Drawing.Rectangle(center, New System.Drawing.Size(1, 1))
+		replacementControl.Bounds = New System.Drawing.Rectangle(center, New System.Drawing.Size(1, 1))
 		
-		centerMarker.Anchor = SecondaryButton.Anchor
-		centerMarker.TabIndex = SecondaryButton.TabIndex
+		replacementControl.Anchor = SecondaryButton.Anchor
+		replacementControl.TabIndex = SecondaryButton.TabIndex
 		' Sent to the back so the marker never covers other controls.
-		centerMarker.SendToBack()
-		centerMarker.Visible = True
+		replacementControl.SendToBack()
+		replacementControl.Visible = True
 		
 		SecondaryButton.Dispose()
 		SecondaryButton = Nothing
@@ -164,7 +182,7 @@ Partial Friend Class PagedToolbarForm
 		
 		Dim topPixel As Integer = PrimaryScrollBar.Value
 		
-		bottomPixel = PrimaryScrollBar.Value + pageHost.ClientRectangle.Height - 1
+		bottomPixel = PrimaryScrollBar.Value + ContentPanel.ClientRectangle.Height - 1
 		
 		' Rows are 1-based. With itemHeight 20 and a scroll value of 45, the first visible row is
 		' 45 \ 20 + 1 = 3.
@@ -219,7 +237,7 @@ Partial Friend Class PagedToolbarForm
 		' so its last pixel comes into view.
 		lastPixel = ((targetIndex - 1) * itemHeight) + (itemHeight - 1)
 		
-		If lastPixel > PrimaryScrollBar.Value + pageHost.ClientRectangle.Height - 1 Then
+		If lastPixel > PrimaryScrollBar.Value + ContentPanel.ClientRectangle.Height - 1 Then
 			
 			With PrimaryScrollBar
 				newValue = .Value + itemHeight
@@ -281,8 +299,8 @@ Partial Friend Class PagedToolbarForm
 			' Centred under its caption. Example: caption Left 100, Width 80 and toolbar Width 40
 			' give Left 100 + 20 = 120.
 			SecondaryToolBar.Left = FirstCaptionLabel.Left + (FirstCaptionLabel.Width - SecondaryToolBar.Width) \ 2
-			MainToolBar.Left = secondCaption.Left + (secondCaption.Width - MainToolBar.Width) \ 2
-			thirdToolBar.Left = thirdCaption.Left + (thirdCaption.Width - thirdToolBar.Width) \ 2
+			MainToolBar.Left = SecondCaptionLabel.Left + (SecondCaptionLabel.Width - MainToolBar.Width) \ 2
+			thirdToolBar.Left = ThirdCaptionLabel.Left + (ThirdCaptionLabel.Width - thirdToolBar.Width) \ 2
 			fourthToolBar.Left = FourthCaptionLabel.Left + (FourthCaptionLabel.Width - fourthToolBar.Width) \ 2
 			
 		End With
@@ -355,12 +373,12 @@ Partial Friend Class PagedToolbarForm
 		
 		SelectItem(True, itemIds(targetIndex), False, False)
 		
-		pointX = pageHost.ClientRectangle.Width \ 2
+		pointX = ContentPanel.ClientRectangle.Width \ 2
 		' This is the target row's centre in client coordinates. Example with itemHeight 20, row 3
 		' and scroll 15: 40 - 15 + 10 = 35.
 		pointY = (targetIndex - 1) * itemHeight - PrimaryScrollBar.Value + itemHeight \ 2
 		
-		With pageHost
+		With ContentPanel
 			screenPoint = .PointToScreen(New System.Drawing.Point(pointX, pointY))
 			' If the pointer is already on the target, it is moved one pixel away and back, so
 			' Windows still posts a mouse move. At x = 0 it moves right, otherwise left, so it
@@ -607,9 +625,9 @@ Partial Friend Class PagedToolbarForm
 			Dim ctl As System.Windows.Forms.Control
 			Dim index As Integer
 			If .ControlBox = False Then
-				' Shrinks the form so the space under bottomButton equals the gap between pageHost
-				' and bottomButton.
-				heightDelta = .ClientSize.Height - (bottomButton.Bottom + bottomButton.Top - pageHost.Bottom)
+				' Shrinks the form so the space under ThirdButton equals the gap between ContentPanel
+				' and ThirdButton.
+				heightDelta = .ClientSize.Height - (ThirdButton.Bottom + ThirdButton.Top - ContentPanel.Bottom)
 				
 				.Height = .Height - heightDelta
 			End If
@@ -640,8 +658,8 @@ Partial Friend Class PagedToolbarForm
 			
 			'clear all button text
 			FirstCaptionLabel.Text = ""
-			secondCaption.Text = ""
-			thirdCaption.Text = ""
+			SecondCaptionLabel.Text = ""
+			ThirdCaptionLabel.Text = ""
 			FourthCaptionLabel.Text = ""
 			
 			'put here because i liked it more
@@ -676,7 +694,7 @@ Partial Friend Class PagedToolbarForm
 			child.TabStop = True
 		Next child
 		
-		For Each child In pageHost.Controls
+		For Each child In ContentPanel.Controls
 			child.TabStop = True
 		Next child
 		
@@ -687,8 +705,8 @@ Partial Friend Class PagedToolbarForm
 		fourthToolBar.Anchor = System.Windows.Forms.AnchorStyles.Top
 		
 		FirstCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
-		secondCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
-		thirdCaption.Anchor = System.Windows.Forms.AnchorStyles.Top
+		SecondCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
+		ThirdCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
 		FourthCaptionLabel.Anchor = System.Windows.Forms.AnchorStyles.Top
 		
 		PaintLabelA.Anchor = System.Windows.Forms.AnchorStyles.Top
@@ -706,12 +724,12 @@ Partial Friend Class PagedToolbarForm
 		HoverLabelA.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
 		
 		'buttons
-		topButton.Anchor = System.Windows.Forms.AnchorStyles.Top
-		pageHost.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+		FourthButton.Anchor = System.Windows.Forms.AnchorStyles.Top
+		ContentPanel.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
 		
-		bottomButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-		secondBottomButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-		centerMarker.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+		ThirdButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+		SecondaryButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+		replacementControl.Anchor = System.Windows.Forms.AnchorStyles.Bottom
 		
 		'Downloads the Form to have the newset sizes.
 		'this will be the standard and default resizing
@@ -734,17 +752,17 @@ Partial Friend Class PagedToolbarForm
 		
 		If SecondSlot.Active = True Then
 			MainToolBarButton.Pushed = True
-			AudioUtilities.TogglePanel(True, False)
+			AudioUtilities.CollapseOrExpand(True, False)
 		End If
 		
 		If BitmapCache.Active = True Then
 			thirdToolBarButton.Pushed = True
-			VideoActions.TogglePanel(True, False)
+			ObjectMoveActions.SetMode(True, False)
 		End If
 		
 		If FourthSlot.Active = True Then
 			fourthToolBarButton.Pushed = True
-			PhotoActions.TogglePanel(True, False)
+			HandToolActions.SetMode(True, False)
 		End If
 		
 	End Sub
@@ -760,9 +778,9 @@ Partial Friend Class PagedToolbarForm
 		
 		Counter.PageCount = windowCount + scaleValue
 		
-		RefreshItems()
+		UpdatePageScrollBar()
 		
-		RefreshView()
+		DrawPage()
 		
 	End Sub
 	
@@ -795,7 +813,7 @@ Partial Friend Class PagedToolbarForm
 				AudioInterop.SelectedPath = ""
 				Exit Sub
 			End If
-			RefreshView()
+			DrawPage()
 		End If
 	End Sub
 	

@@ -32,15 +32,26 @@ Partial Friend Class PagedToolbarForm
     Friend WithEvents HoverLabelB As System.Windows.Forms.Label
     Friend WithEvents HoverLabelC As System.Windows.Forms.Label
     Friend WithEvents BlinkTimer As System.Windows.Forms.Timer
+    Friend WithEvents ToolBarImages As System.Windows.Forms.ImageList
+    Friend WithEvents FirstCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents ThirdCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents FourthCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents ThirdToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents ThirdToolBarButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents FourthToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents FourthToolBarButton As System.Windows.Forms.ToolBarButton
+    Friend openDialog As System.Windows.Forms.OpenFileDialog
+    Private components As System.ComponentModel.IContainer
     Friend MarkerSize As Integer
     Friend PageCount As Integer
     Friend RowHeight As Integer
     Friend ItemHeight As Integer
     Friend KeyStepFloor As Integer
-    Friend RowStep As Integer
-    Friend SmallExtent As Integer
-    Friend StatusLabelSize As Integer
-    Friend MiddleButtonHeight As Integer
+    Friend RowStep As Integer = 24
+    Friend SmallExtent As Integer = 18
+    Friend StatusLabelSize As Integer = 18
+    Friend MiddleButtonHeight As Integer = 30
     Friend RowText As String
     Friend RowLink As String
     Friend PageGraphics As Graphics
@@ -51,7 +62,7 @@ Partial Friend Class PagedToolbarForm
     Friend ReadyDetail As String
     Friend AllReadyText As String
     Friend BlinkOn As String
-    Friend BottomButtonHeight As Integer
+    Friend BottomButtonHeight As Integer = 30
     Friend ActiveToolBar As System.Windows.Forms.ToolBar
     Friend BlinkButton As System.Windows.Forms.ToolBarButton
     Friend BlinkImageIndex As Integer

@@ -193,8 +193,8 @@ Module PictureLoader
                 End If
                 If fillMode = 2 Then
                     pen.Repeat = reader.ReadByte()
-                    IOHelpers.ReadString(reader, pen.Label)
-                    IOHelpers.ReadString(reader, pen.Format)
+                    StringIO.ReadString(reader, pen.Label)
+                    StringIO.ReadString(reader, pen.Format)
                 End If
             End If
 
@@ -213,7 +213,7 @@ Module PictureLoader
             ' Up to version 14 a single action string was stored. A non-empty string becomes
             ' action kind 9, with the string in both file fields.
             If fileVersion <= 14 Then
-                IOHelpers.ReadString(reader, legacyAction)
+                StringIO.ReadString(reader, legacyAction)
                 If legacyAction.Length = 0 Then
                     actionKind = 0
                 Else
@@ -227,13 +227,13 @@ Module PictureLoader
             End If
             If fileVersion >= 15 Then
                 pen.Status = reader.ReadByte()
-                IOHelpers.ReadString(reader, pen.Name)
-                IOHelpers.ReadString(reader, pen.Caption)
-                IOHelpers.ReadString(reader, pen.Text)
-                IOHelpers.ReadString(reader, pen.Arguments)
+                StringIO.ReadString(reader, pen.Name)
+                StringIO.ReadString(reader, pen.Caption)
+                StringIO.ReadString(reader, pen.Text)
+                StringIO.ReadString(reader, pen.Arguments)
             End If
 
-            IOHelpers.ReadString(reader, pen.ClassName)
+            StringIO.ReadString(reader, pen.ClassName)
             pen.Option1 = reader.ReadInt16()
             pen.Option2 = reader.ReadInt16()
 
@@ -429,7 +429,7 @@ Finish:
 HandleError:
         On Error Resume Next
 
-        ErrorState.Reset()
+        ErrorState.Clear()
 
         PageCacheTools.Release()
 
@@ -442,7 +442,7 @@ HandleError:
         GoTo LoadFailed
 
 ErrorHandler:
-        ErrorTrap.Capture()
+        ErrorLog.RecordError()
         Resume HandleError
 
     End Sub

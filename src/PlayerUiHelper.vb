@@ -94,7 +94,7 @@ Friend Module PlayerUiHelper
 				Dim partRegion As New System.Drawing.Region(visibleArea)
 				partRegion.Intersect(ClipRegionHelpers.Regions(regionIndex))
 				If Not partRegion.IsEmpty(CanvasState.Canvas) Then
-					RegionPainter.PaintRegion(regionIndex, partRegion)
+					RegionPainter.PaintCell(regionIndex, partRegion)
 				End If
 				partRegion.Dispose()
 				partRegion = Nothing
@@ -121,7 +121,7 @@ Friend Module PlayerUiHelper
 				ConfigurationHelper.SetActivePage(0)
 			End If
 			LayerState.ClearLayers()
-			ItemLayout.ResetLayout()
+			PageCacheTools.ResetLayout()
 			UndoBuffer.Clear()
 			ZoomState.Reset()
 			PanState.Reset()
@@ -158,7 +158,7 @@ Friend Module PlayerUiHelper
 		Frame.SetBorderWidth(2)
 		activeTool = ClipRegionHelpers.ActiveTool
 		activeItem = ClipRegionHelpers.ActiveItem
-		ItemLookup.FindItem(activeTool, hasItem, hasBackup)
+		KindInfo.Classify(activeTool, hasItem, hasBackup)
 		' If both flags are set, the backup entry's values are applied last and win. HalfWidth
 		' truncates, so width 15 gives 7.
 		If hasItem Then
@@ -168,7 +168,7 @@ Friend Module PlayerUiHelper
 			ShapeFileFormat.FillColor = FontCatalog.Fonts(activeItem).FillColor
 		End If
 		If hasBackup Then
-			ItemLayout.ScaleBackupItem(activeItem, ListCache.Entries(activeItem).Width, ClipRegionHelpers.ItemWidth, 0)
+			WindowUtilities.ScaleAndClamp(activeItem, ListCache.Entries(activeItem).Width, ClipRegionHelpers.ItemWidth, 0)
 			AudioInterop.HalfWidth = ClipRegionHelpers.ItemWidth \ 2
 			BackupSettings.BorderColor = ListCache.Entries(activeItem).BorderColor
 			ShapeFileFormat.FillColor = ListCache.Entries(activeItem).FillColor
@@ -191,7 +191,7 @@ Friend Module PlayerUiHelper
 		With ProjectInfo.ToolBarHost
 			' AutoScrollPosition reads back negative but must be set positive. Scrolled 100 with
 			' Preview.Top 20, this sets 120 and brings the preview to the top.
-			.ContentPanel.AutoScrollPosition = New Point(0, .Preview.Top - .ContentPanel.AutoScrollPosition.Y)
+			.ToolPanel.AutoScrollPosition = New Point(0, .Preview.Top - .ToolPanel.AutoScrollPosition.Y)
 		End With
 
 		If DrawTileImage.IsTiled Then

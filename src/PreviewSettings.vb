@@ -1,4 +1,5 @@
 Module PreviewSettings
+    Friend Instance As New SliderSetting
     Friend DisplaySize As Size
     Friend EventCount As Integer
     Friend FrameTop As Integer

@@ -1,5 +1,5 @@
 Module PrintLayout
-    Friend ActivePrinterSetup As Form
+    Friend ActivePrinterSetup As MainForm2
     Friend CopyCount As Integer
     Friend IsDuplexEnabled As Boolean
     Friend Margin As Integer

@@ -10,7 +10,7 @@ Module ProjectInfo
     Friend ProjectList(8) As String
     Friend AboutWindow As Form
     Friend FormSize As Size
-    Friend HostForm As Form
-    Friend MainView As Form
+    Friend HostForm As MainForm
+    Friend MainView As MainForm
     Friend Viewer As Form
 End Module

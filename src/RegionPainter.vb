@@ -15,12 +15,12 @@ Module RegionPainter
         Dim cellId As Integer = ClipRegionHelpers.SelectedIds(cellIndex)
         mode = ToolbarStrings.Entries(cellId).Mode
         kind = ToolbarStrings.Entries(cellId).Kind
-        CellGeometry.GetOuterBounds(5, cellId, outerBounds)
-        CellBounds.GetInnerBounds(5, cellId, innerBounds)
-        BorderInsets.Adjust(1, innerBounds)
+        CellGeometry.GetCellRectangle(5, cellId, outerBounds)
+        DisplayRoutines.GetCellBounds(5, cellId, innerBounds)
+        RectangleHelpers.Deflate(1, innerBounds)
         ' Excluding the inner rectangle limits the frame drawing to the border ring outside it.
         ClipRegionHelpers.Graphics2.SetClip(innerBounds, CombineMode.Exclude)
-        BorderInsets.Adjust(2, innerBounds)
+        RectangleHelpers.Deflate(2, innerBounds)
         'Draw the frame
         If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
             FrameDrawing.DrawFrame(outerBounds)
@@ -252,8 +252,8 @@ Module RegionPainter
                 parentKind = FontCatalog.Items(id).ParentKind
                 parentId = FontCatalog.Items(id).ParentId
             ElseIf kind = 24 Then
-                parentKind = ShapeFileFormat.Items(id).ParentKind
-                parentId = ShapeFileFormat.Items(id).ParentId
+                parentKind = ShapeFileFormat.Shapes(id).ParentKind
+                parentId = ShapeFileFormat.Shapes(id).ParentId
             End If
             For j = 1 To ClipRegionHelpers.SelectedCount
                 If ClipRegionHelpers.SelectedKinds(j) = parentKind AndAlso ClipRegionHelpers.SelectedIds(j) = parentId Then
@@ -396,6 +396,11 @@ Module RegionPainter
                     End If
                 End If
         End Select
+    End Sub
+    Friend Sub FillRegion(ByVal fillColor As Color, ByVal targetRegion As Region)
+        Dim brush As New SolidBrush(fillColor)
+        ClipRegionHelpers.Graphics2.FillRegion(brush, targetRegion)
+        brush.Dispose()
     End Sub
     Friend Sub IncrementCounter(ByVal values() As Integer, ByVal weights() As Single, ByRef text As String)
         Counter.PageCount += 1

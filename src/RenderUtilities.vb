@@ -82,7 +82,7 @@ Friend Module RenderUtilities
         ' Mode 1 scales the stored offset by the size-table entry. Mode 2 takes it as an absolute
         ' value and only divides it by zoom.
         If intWidth = 1 Then
-            sngOffsetX = FontCatalog.SizeTable(intHeight).Scale
+            sngOffsetX = FontCatalog.Sizes(intHeight).Scale
             offsetX = sngPosX * sngOffsetX / DisplaySettings.ZoomFactor
             offsetY = sngPosY * sngOffsetX / DisplaySettings.ZoomFactor
         End If

@@ -45,7 +45,7 @@ Friend Class RtfOptionsForm
     Friend Sub OnControlFocused(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.GotFocus, OptionOne.GotFocus, OptionTwo.GotFocus, OptionThree.GotFocus, ApplyLayout.GotFocus
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         FocusedControl = ctl
-        ButtonStyler.UpdateState(1, ctl, HoveredControl, FocusedControl)
+        HighlightHelper.UpdateHighlight(1, ctl, HoveredControl, FocusedControl)
         DeactivateHelper.SetActive(False)
         StatusHelper.SetContext(Me.Name & "-" & ctl.Name)
     End Sub
@@ -64,14 +64,14 @@ Friend Class RtfOptionsForm
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         ' Hover is cleared before the style update so it sees no hovered control.
         HoveredControl = Nothing
-        ButtonStyler.UpdateState(4, ctl, HoveredControl, FocusedControl)
+        HighlightHelper.UpdateHighlight(4, ctl, HoveredControl, FocusedControl)
         AppWindowActions.ResetHover()
     End Sub
 
     Friend Sub OnControlMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, ApplyLayout.MouseEnter
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         HoveredControl = ctl
-        ButtonStyler.UpdateState(3, ctl, HoveredControl, FocusedControl)
+        HighlightHelper.UpdateHighlight(3, ctl, HoveredControl, FocusedControl)
         DeactivateHelper.SetActive(False)
         HoverHelper.Notify()
     End Sub
@@ -110,7 +110,7 @@ Friend Class RtfOptionsForm
     Friend Sub OnControlLostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.LostFocus, OptionOne.LostFocus, OptionTwo.LostFocus, OptionThree.LostFocus, ApplyLayout.LostFocus
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         FocusedControl = Nothing
-        ButtonStyler.UpdateState(2, ctl, HoveredControl, FocusedControl)
+        HighlightHelper.UpdateHighlight(2, ctl, HoveredControl, FocusedControl)
         FocusHelper.ClearFocus()
     End Sub
 
@@ -161,10 +161,10 @@ Friend Class RtfOptionsForm
         ' Only controls whose parent is the painted container are framed. The option buttons
         ' belong to OptionsGroup, so they are not framed by the form's paint.
         If FocusedControl IsNot Nothing AndAlso FocusedControl.Parent Is container Then
-            FrameDrawer.DrawFrame(1, g, FocusedControl, FocusedControl)
+            FocusPainter.Draw(1, g, FocusedControl, FocusedControl)
         End If
         If HoveredControl IsNot Nothing AndAlso HoveredControl.Parent Is container Then
-            FrameDrawer.DrawFrame(2, g, HoveredControl, FocusedControl)
+            FocusPainter.Draw(2, g, HoveredControl, FocusedControl)
         End If
     End Sub
 
@@ -224,7 +224,7 @@ Friend Class RtfOptionsForm
         ' This starts the window left of the main window at the same top. A main left of 800 with
         ' width 540 gives 260.
         WindowPositions.HelpBounds.Location = New System.Drawing.Point(TimingState.MainBounds.Left - Me.Width, TimingState.MainBounds.Top)
-        NameUtils.PlaceWindow(2, 4, Me, WindowPositions.HelpBounds)
+        NameUtils.PlaceForm(2, 4, Me, WindowPositions.HelpBounds)
         ' All four buttons share one group, so a later True flag unchecks an earlier one. With no
         ' flag set, nothing is checked and the box stays empty.
         If FileTypeExtensions.FileExtensions Then

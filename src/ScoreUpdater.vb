@@ -227,9 +227,9 @@ Friend Module ScoreUpdater
         If (sameCell) Then
             ' Clone so that Exclude works on a copy and the stored slot region keeps its shape.
             clip = ClipRegionHelpers.SlotRegions(slot).Clone()
-            MarginHelpers.AdjustBounds(1, area)
+            RectangleHelpers.Deflate(1, area)
             clip.Exclude(area)
-            MarginHelpers.AdjustBounds(2, area)
+            RectangleHelpers.Deflate(2, area)
         End If
         If Not (sameCell) Then
             TextDrawing.MeasureBounds(ClipRegionHelpers.ItemText(selectedIndex), LayoutOptions.Margin, textBounds)

@@ -1,7 +1,7 @@
 Module ScreenHelper
     Friend MainForm As MainForm
     Friend MainWindow As MainForm
-    Friend TargetForm As Form
+    Friend TargetForm As MainForm
     Friend TitleLabel As Label
     Friend ViewerForm As MainForm
 End Module

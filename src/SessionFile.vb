@@ -32,17 +32,17 @@ Friend Class SessionFile
     Friend Sub ReadItems(ByVal reader As BinaryReader)
         Dim count As Integer = reader.ReadInt32()
         For i As Integer = 1 To count
-            BinaryTextReader.ReadText(reader, ItemTexts.Titles(i))
-            BinaryTextReader.ReadText(reader, SelectionBounds.Captions(i))
-            BinaryTextReader.ReadText(reader, ClipRegionHelpers.ItemNotes(i))
+            StringIO.ReadString(reader, ItemTexts.Titles(i))
+            StringIO.ReadString(reader, SelectionBounds.Captions(i))
+            StringIO.ReadString(reader, ClipRegionHelpers.ItemNotes(i))
             ItemDurations.Durations(i) = reader.ReadInt32()
-            BinaryTextReader.ReadText(reader, TextStyles.StyleNames(i))
+            StringIO.ReadString(reader, TextStyles.StyleNames(i))
             FontSettings.FontSizes(i) = reader.ReadInt32()
             ItemColors.ColorValues(i) = reader.ReadInt32()
             ItemFlags.FlagValues(i) = reader.ReadInt32()
             ItemPositions.Positions(i) = reader.ReadInt32()
-            BinaryTextReader.ReadText(reader, ExportOptions.ItemCodes(i))
-            BinaryTextReader.ReadText(reader, ListCache.Entries(i))
+            StringIO.ReadString(reader, ExportOptions.ItemCodes(i))
+            StringIO.ReadString(reader, CommentList.Comments(i))
             BinaryImageReader.ReadImage(reader, IndexTable.Images(i))
         Next
     End Sub
@@ -70,16 +70,16 @@ Friend Class SessionFile
 
     Friend Sub ReadSlots(ByVal reader As BinaryReader)
         For i As Integer = 1 To 8
-            BinaryTextReader.ReadText(reader, FileExtensions.SlotFiles(i))
-            BinaryTextReader.ReadText(reader, EffectDefaults.EffectNames(i))
+            StringIO.ReadString(reader, FileExtensions.SlotFiles(i))
+            StringIO.ReadString(reader, EffectDefaults.EffectNames(i))
             SlotModes.Modes(i) = reader.ReadInt32()
-            BinaryTextReader.ReadText(reader, PayloadTables.LabelList(i))
+            StringIO.ReadString(reader, PayloadTables.LabelList(i))
             BackupSettings.RecentIndices(i) = reader.ReadInt32()
             SlotStates.States(i) = reader.ReadInt32()
             VersionPaths2.ThresholdLevels(i) = reader.ReadInt32()
             BitmapCache.SlotSizes(i) = reader.ReadInt32()
-            BinaryTextReader.ReadText(reader, PlayerStrings.SlotTitles(i))
-            BinaryTextReader.ReadText(reader, ProjectInfo.ProjectList(i))
+            StringIO.ReadString(reader, PlayerStrings.SlotTitles(i))
+            StringIO.ReadString(reader, ProjectInfo.ProjectList(i))
             BinaryImageReader.ReadImage(reader, ImageTileSet.TileBitmaps(i))
             SignalSettings.WeightValues(i) = reader.ReadInt32()
         Next
@@ -103,7 +103,7 @@ Friend Class SessionFile
             writer.Write(ItemFlags.FlagValues(i))
             writer.Write(ItemPositions.Positions(i))
             ChartDataModule.WriteText(writer, ExportOptions.ItemCodes(i))
-            ChartDataModule.WriteText(writer, ListCache.Entries(i))
+            ChartDataModule.WriteText(writer, CommentList.Comments(i))
             BinaryImageWriter.WriteImage(writer, IndexTable.Images(i))
         Next
     End Sub
@@ -155,7 +155,7 @@ Retry:
         Next
         writer.Close()
         stream.Close()
-        sessionFilePath = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionFileName)
+        sessionFilePath = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionDataFile2)
         If File.Exists(sessionFilePath) Then
             ' Clear ReadOnly first, because File.Delete throws on a read-only file.
             File.SetAttributes(sessionFilePath, FileAttributes.Normal)
@@ -165,7 +165,7 @@ Retry:
         File.SetAttributes(sessionFilePath, FileAttributes.ReadOnly)
         ' A failure while writing the marker is ignored and does not fail the save.
         On Error Resume Next
-        markerPath = PaintHelpers.GetAppDataPath(StartupMarker.MarkerFileName)
+        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2)
         ' The marker lets LoadSession tell a first run apart from a session file that has gone
         ' missing.
         If Not File.Exists(markerPath) Then
@@ -193,7 +193,7 @@ ShowError:
             GoTo Cancelled
         End If
 ErrorHandler:
-        ErrorLog.LogError()
+        ErrorLog.Record()
         Resume ShowError
     End Sub
 
@@ -212,8 +212,8 @@ ErrorHandler:
         Dim reader As BinaryReader
         Dim i As Integer
         On Error GoTo ErrorHandler
-        sessionFilePath = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionFileName)
-        markerPath = PaintHelpers.GetAppDataPath(StartupMarker.MarkerFileName)
+        sessionFilePath = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionDataFile2)
+        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2)
         If Not File.Exists(sessionFilePath) Then
             ' If neither file exists, this is a first run and there is nothing to restore. If the
             ' session is gone but the marker exists, the load fails without a message.
@@ -224,7 +224,7 @@ ErrorHandler:
         End If
         stream = New FileStream(sessionFilePath, FileMode.Open, FileAccess.Read, FileShare.Read)
         reader = New BinaryReader(stream)
-        HeaderReader.ReadHeader(reader, HeaderLength, header)
+        BinaryText.ReadFixedString(reader, HeaderLength, header)
         ' Must match the header string written in SaveSession exactly.
         If header <> "BrireLor/Teacher Player/Last session data 2b/2020.0/" Then
             GoTo BadFormat
@@ -277,7 +277,7 @@ ShowError:
         MsgBox(message, style)
         GoTo Failed
 ErrorHandler:
-        ErrorLog.LogError()
+        ErrorLog.Record()
         Resume ShowError
     End Sub
 End Class

@@ -297,7 +297,7 @@ Friend Class SessionInitializer
         Equalizer.Initialize()
         Rules.Initialize()
         Spline.Initialize()
-        EnvelopeShape.InitializeEnvelope()
+        Writer.InitializeEnvelope()
         Lookup.Initialize()
         Themes.Initialize()
         ScreenUtilities.ResetLayoutDefaults()

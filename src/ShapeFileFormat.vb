@@ -6,4 +6,17 @@ Module ShapeFileFormat
     Friend SessionDataFile2 As String
     Friend SessionFileName As String
     Friend Styles As TextRenderModule.HatchStyle()
+    Friend Shapes As ShapeEntry()
+
+    ''' <summary>
+    ''' One entry per kind-24 object.
+    ''' </summary>
+    Friend Structure ShapeEntry
+        Friend ParentKind As Integer
+        Friend ParentId As Integer
+        Friend PrimaryId As Integer
+        Friend SecondaryId As Integer
+        Friend SizeMode As Integer
+        Friend SizeIndex As Integer
+    End Structure
 End Module

@@ -23,6 +23,8 @@ Partial Class SliderDialog
     Friend WithEvents SliderGroup As System.Windows.Forms.GroupBox
     Friend WithEvents ValueLabel As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.Menu = New System.Windows.Forms.MainMenu(Me.components)
         Me.OkButton = New System.Windows.Forms.Button
         Me.CancelButton = New System.Windows.Forms.Button
         Me.ValueLabel = New System.Windows.Forms.Label

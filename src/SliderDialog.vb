@@ -19,7 +19,7 @@ Friend Class SliderDialog
     Friend Sub OnControlLostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OkButton.LostFocus, CancelButton.LostFocus, ValueScrollBar.LostFocus, ValueLabel.LostFocus
         Dim control As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         _focusedControl = Nothing
-        HighlightHelper.Apply(2, control, _hoveredControl, _focusedControl)
+        HighlightHelper.UpdateHighlight(2, control, _hoveredControl, _focusedControl)
         TipHelper.HideTip()
     End Sub
 
@@ -162,7 +162,7 @@ Friend Class SliderDialog
             End If
         End If
         _hoveredControl = Nothing
-        HighlightHelper.Apply(4, control, _hoveredControl, _focusedControl)
+        HighlightHelper.UpdateHighlight(4, control, _hoveredControl, _focusedControl)
         AppWindowActions.ClearHover()
     End Sub
 
@@ -187,7 +187,7 @@ Friend Class SliderDialog
             Return
         End If
         _hoveredControl = control
-        HighlightHelper.Apply(3, control, _hoveredControl, _focusedControl)
+        HighlightHelper.UpdateHighlight(3, control, _hoveredControl, _focusedControl)
         DeactivateHelper.SetActive(False)
         HoverHelper.Notify()
     End Sub
@@ -221,7 +221,7 @@ Friend Class SliderDialog
         BackColor = ColorScheme.FormBackColor
         OkButton.BackColor = PaletteBuffers.ShadowColor
         CancelButton.BackColor = ButtonColors.CancelBackColor
-        NameUtils.PositionForm(2, 2, Me, AudioInterop.SliderAnchor)
+        NameUtils.PlaceForm(2, 2, Me, AudioInterop.SliderAnchor)
         Dim startValue As Integer
         If SettingKind = 1 Then
             startValue = PreviewSettings.Instance.SliderValue
@@ -260,7 +260,7 @@ Friend Class SliderDialog
     Friend Sub OnControlGotFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OkButton.GotFocus, CancelButton.GotFocus, ValueScrollBar.GotFocus, ValueLabel.GotFocus
         Dim control As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         _focusedControl = control
-        HighlightHelper.Apply(1, control, _hoveredControl, _focusedControl)
+        HighlightHelper.UpdateHighlight(1, control, _hoveredControl, _focusedControl)
         DeactivateHelper.SetActive(False)
         HelpTopics.ShowTopic(Me.Name & "-" & control.Name)
     End Sub

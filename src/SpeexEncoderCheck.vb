@@ -1,3 +1,4 @@
 Module SpeexEncoderCheck
+    Friend ExpectedCrc As Long
     Friend IsValid As Boolean
 End Module

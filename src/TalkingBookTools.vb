@@ -68,6 +68,12 @@ Module TalkingBookTools
         Show_Mouse_Cursor()    'Screen grab forces it to disappear
         Grab_Screen(ImageSettings.GrabBitmap, GrabGraphic, 2)
     End Sub
+    ''' <summary>
+    ''' The OGG encoder that the audio export runs: Debian's oggenc (vorbis-tools).
+    ''' </summary>
+    Friend Function OggEncoderFileName() As String
+        Return "/usr/bin/oggenc"
+    End Function
     Friend Function Get_Mem_Size() As String
         Dim memtext As String = ""
         Dim ArrayInt(5) As Integer

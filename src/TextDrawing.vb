@@ -279,11 +279,11 @@ Friend Module TextDrawing
                     lastRow = firstRow + .Height
                 End With
             Case 4
-                With CursorItems.Items(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                With SlideStore.Records(index)
+                    firstColumn = .X
+                    firstRow = .Y
+                    lastColumn = firstColumn + .Width
+                    lastRow = firstRow + .Height
                 End With
             Case 5
                 With ToolbarStrings.Lists(index)

@@ -31,9 +31,9 @@ Module TileDrawing
             End If
         End If
         If hasFrame AndAlso frameVisible Then
-            CellGeometry.GetFrameRectangle(1, styleIndex, frameRectangle)
+            CellGeometry.GetCellRectangle(1, styleIndex, frameRectangle)
         End If
-        CellBounds.GetCellRectangle(1, styleIndex, cellRectangle)
+        DisplayRoutines.GetCellBounds(1, styleIndex, cellRectangle)
         If hasFrame AndAlso frameVisible Then
             ' The cell is shrunk once before excluding it, so the frame paints only outside the
             ' cell. It is shrunk again afterwards, and that smaller rectangle bounds the
@@ -62,7 +62,7 @@ Module TileDrawing
         ' The three branches below do not overlap: -1 gets a placeholder, a nonzero image kind
         ' only invalidates the cell, and only kind 0 is drawn here and gets the overlay.
         If imageIndex = -1 Then
-            PlaceholderPainter.DrawPlaceholder(cellRectangle)
+            PlaceholderPainter.Draw(cellRectangle)
             drawOverlay = False
         End If
         If imageIndex <> -1 AndAlso ClipRegionHelpers.ImageKinds(imageIndex) <> 0 Then
@@ -112,13 +112,13 @@ Module TileDrawing
         Dim lineWidth As Single
         Dim dashStyle As Integer
         If fromFrame Then
-            LineMetrics.MeasureFrameWidth(tileIndex, TileStyles.FrameStyles(tileIndex).LineWidth, lineWidth, 8.0F)
+            WindowUtilities.ScaleAndClamp(tileIndex, TileStyles.FrameStyles(tileIndex).LineWidth, lineWidth, 8.0F)
             dashStyle = TileStyles.FrameStyles(tileIndex).DashStyle
         End If
         ' If both flags are set, the list values replace the frame values. If neither is set,
         ' width 0 and dash style 0 are passed on.
         If fromList Then
-            FramePainter.MeasureLineWidth(tileIndex, ListCache.Entries(tileIndex).LineWidth, lineWidth, 8.0F)
+            ChartHelpers.ComputeSectionSize(tileIndex, ListCache.Entries(tileIndex).LineWidth, lineWidth, 8.0F)
             dashStyle = ListCache.Entries(tileIndex).DashStyle
         End If
         TextLayout.ApplyDashPattern(dashMode, lineWidth, dashStyle, tilePen)
@@ -169,7 +169,7 @@ Module TileDrawing
         For column = 1 To columnCount
             tile.Orders(column) = 0
         Next
-        SeriesStore.Assign(header, tile)
+        StyleHelpers.CopyStyles(header, tile)
     End Sub
 
 End Module

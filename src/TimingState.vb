@@ -36,10 +36,10 @@ Module TimingState
     Friend WasScrolling As Boolean
     Friend PlayerForm As MainForm
     Friend Viewer As MainForm
-    Friend EditorForm As Form
-    Friend ScreenGrabForm As Form
+    Friend EditorForm As MainForm
+    Friend ScreenGrabForm As MainForm
     Friend SettingsForm As Form
     Friend TargetForm As Form
-    Friend ViewerForm As Form
+    Friend ViewerForm As MainForm
     Friend Owner As Form
 End Module

@@ -14,7 +14,7 @@ Partial Friend Class ToolBarHostForm
         ' Focus on the frame is recorded as the panel inside it, so later reselection targets the
         ' panel.
         If focused Is MainPanelFrame Then m_LastFocused = MainPanel
-        m_SoundManager.PlaySound(1, focused, m_FocusContext, m_LastFocused)
+        HighlightHelper.UpdateHighlight(1, focused, m_FocusContext, m_LastFocused)
         If focused Is ContentTree Then
             ' Int32.MinValue means no key has been recorded.
             If KeyTracker.LastKeyCode <> Int32.MinValue Then
@@ -24,13 +24,13 @@ Partial Friend Class ToolBarHostForm
                 If keyState = 526 Then Exit Sub
             End If
             If PlayerOptions.PlayerEnabled Then
-                MediaHelper.GetPlayState(playState)
+                MediaPlayer.GetPlayState(playState)
                 ' While media plays, the tree does not take over focus.
                 If playState = WMPLib.WMPPlayState.wmppsPlaying Then Exit Sub
             End If
         End If
         DeactivateHelper.SetFocusToTreeview(True)
-        MediaHelper.LogDebug(Me.Name & "-" & focused.Name)
+        StatusHelpers.ShowContext(Me.Name & "-" & focused.Name)
     End Sub
 
     Friend Sub CollapseTree()
@@ -56,11 +56,20 @@ Partial Friend Class ToolBarHostForm
     End Sub
 
     Friend Sub RefreshDisplay()
-        WindowHelper.RefreshWindow()
+        WindowHelpers.RefreshLayout()
     End Sub
 
     Friend Sub Control_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         PaintControl(e.Graphics, CType(sender, Control))
+    End Sub
+
+    ''' <summary>
+    ''' Frames, on the container being painted, the focused control and the one held in
+    ''' m_FocusContext, as HighlightHelper asks when focus moves.
+    ''' </summary>
+    Friend Sub PaintControl(ByVal g As System.Drawing.Graphics, ByVal container As Control)
+        If m_LastFocused IsNot Nothing AndAlso m_LastFocused.Parent Is container Then FocusPainter.Draw(1, g, m_LastFocused, m_LastFocused)
+        If m_FocusContext IsNot Nothing AndAlso m_FocusContext.Parent Is container Then FocusPainter.Draw(2, g, m_FocusContext, m_LastFocused)
     End Sub
 
     Friend Sub Panel_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -106,10 +115,9 @@ Partial Friend Class ToolBarHostForm
     Friend Sub ToolBar_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles PrimaryToolBar.ButtonClick, SecondaryToolBar.ButtonClick, TertiaryToolBar.ButtonClick, KeyboardToolBar.ButtonClick, EditToolBar.ButtonClick, ViewToolBar.ButtonClick, FormatToolBar.ButtonClick, TableToolBar.ButtonClick, MediaToolBar.ButtonClick, ReportToolBar.ButtonClick, SwitchToolBar.ButtonClick, LayoutToolBar.ButtonClick
         DeactivateHelper.SetFocusToTreeview(True)
         If e.Button Is FooterButton Then FooterCommands.Execute()
-        If e.Button Is SecondButton Then SecondCommand.Execute()
-        Dim value As Integer
-        If e.Button Is ThirdButton Then ThirdCommand.Execute(1, value)
-        If e.Button Is FourthButton Then FourthCommand.Execute()
+        If e.Button Is SecondButton Then CommandState.PendingCommand = 13 : CommandTiming.DispatchCommand()
+        If e.Button Is ThirdButton Then CommandState.PendingCommand = ThirdCommandIndex : CommandTiming.DispatchCommand()
+        If e.Button Is FourthButton Then CommandState.PendingCommand = 15 : CommandTiming.DispatchCommand()
         If e.Button Is ScrollUpButton Then PageCacheTools.MoveScrollPosition(21)
         If e.Button Is ScrollDownButton Then PageCacheTools.MoveScrollPosition(22)
         ' For toggle buttons, Pushed already holds the new state here. A click on a pushed mode
@@ -139,8 +147,8 @@ Partial Friend Class ToolBarHostForm
         If e.Button Is SwitchButton Then
             ' Pushed maps to state 1 and released maps to state 2. The Enter key path uses the
             ' same mapping.
-            If SwitchButton.Pushed Then SwitchModes.SetState(1)
-            If Not SwitchButton.Pushed Then SwitchModes.SetState(2)
+            If SwitchButton.Pushed Then TextDrawing.ApplyViewMode(1)
+            If Not SwitchButton.Pushed Then TextDrawing.ApplyViewMode(2)
         End If
         If e.Button Is RenderButton Then
             If RenderButton.Pushed Then ReleaseModeButtons(True, True, True, False)
@@ -153,7 +161,7 @@ Partial Friend Class ToolBarHostForm
         End If
         If e.Button Is SaveButton Then Gui.SyncPanelScroll()
         If e.Button Is PrintButton Then PrintCommands.Print()
-        If e.Button Is ExportButton Then AudioUtilities.Export()
+        If e.Button Is ExportButton Then AudioUtilities.ExpandItems()
         If e.Button Is ReportButton Then PlayerUiHelper.ScrollPanelToTop()
     End Sub
 
@@ -296,7 +304,19 @@ Partial Friend Class ToolBarHostForm
     End Sub
 
     Friend Sub MenuCommand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ExecuteMenuCommand()
+        ExecuteMenuCommand(CType(sender, MenuItem))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the tree command of a context menu item on the selected node, or on the whole tree
+    ''' for the All items.
+    ''' </summary>
+    Friend Sub ExecuteMenuCommand(ByVal item As MenuItem)
+        If item Is ExpandMenuItem Then ExpandSelectedNode()
+        If item Is CollapseMenuItem Then ContentTree.SelectedNode.Collapse()
+        If item Is ParentMenuItem Then SelectNode(ContentTree.SelectedNode.Parent)
+        If item Is ExpandAllMenuItem Then ContentTree.ExpandAll()
+        If item Is CollapseAllMenuItem Then CollapseTree()
     End Sub
 
     Friend Sub ExpandSelectedNode()
@@ -357,10 +377,10 @@ Partial Friend Class ToolBarHostForm
                 ' Enter flips the switch button itself, since a key press does not toggle Pushed.
                 If SwitchButton.Pushed Then
                     SwitchButton.Pushed = False
-                    SwitchModes.SetState(2)
+                    TextDrawing.ApplyViewMode(2)
                 ElseIf Not SwitchButton.Pushed Then
                     SwitchButton.Pushed = True
-                    SwitchModes.SetState(1)
+                    TextDrawing.ApplyViewMode(1)
                 End If
             End If
             If toolBar Is RenderToolBar Then
@@ -378,7 +398,41 @@ Partial Friend Class ToolBarHostForm
     Friend Sub ScrollToolBar_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
         DeactivateHelper.SetFocusToTreeview(True)
         ' 21 and 22 are the same command indices used for the scroll buttons' enabled state.
-        If e.Button Is ScrollUpButton Then ScrollCommands.Run(21)
-        If e.Button Is ScrollDownButton Then ScrollCommands.Run(22)
+        If e.Button Is ScrollUpButton Then PageCacheTools.MoveScrollPosition(21)
+        If e.Button Is ScrollDownButton Then PageCacheTools.MoveScrollPosition(22)
     End Sub
+
+    ''' <summary>
+    ''' The False argument marks the mode button kept pushed; the others are released. The positions
+    ''' follow First, Layout, View, Render.
+    ''' </summary>
+    Friend Sub ReleaseModeButtons(ByVal releaseFirst As Boolean, ByVal releaseLayout As Boolean, ByVal releaseView As Boolean, ByVal releaseRender As Boolean)
+        If releaseFirst Then FirstButton.Pushed = False
+        If releaseLayout Then LayoutButton.Pushed = False
+        If releaseView Then ViewButton.Pushed = False
+        If releaseRender Then RenderButton.Pushed = False
+        SetButtonImage(FirstButton, 0)
+        SetButtonImage(LayoutButton, 3)
+        SetButtonImage(ViewButton, 6)
+        SetButtonImage(RenderButton, 0)
+    End Sub
+
+    ''' <summary>
+    ''' The host form itself stays off screen; its tool panel is shown on the given form.
+    ''' </summary>
+    Friend Sub AttachTo(ByVal host As Form, ByVal kind As Integer)
+        ToolPanel.Parent = host
+        ToolPanel.BringToFront()
+    End Sub
+
+    Friend Sub SetToolBarBounds(ByVal bounds As Rectangle)
+        ToolPanel.Bounds = bounds
+    End Sub
+
+    Friend ReadOnly Property RootNode() As TreeNode
+        Get
+            If ContentTree.Nodes.Count = 0 Then Return Nothing
+            Return ContentTree.Nodes(0)
+        End Get
+    End Property
 End Class

@@ -15,12 +15,18 @@ Partial Friend Class ToolBarHostForm
     Friend m_NavigationState As Integer
     Friend ReadyMessage As String
     Friend ErrorMessage As String
-    Friend EdgeOffset As Integer
-    Friend SideBarTabIndex As Integer
-    Friend ThirdCommandIndex As Integer
-    Friend ToggleBarHeight As Integer
-    Friend TreeCommandIndex As Integer
-    Friend ViewModeCommand As Integer
+    Friend EdgeOffset As Integer = 12
+    Friend SideBarTabIndex As Integer = 10
+    Friend ThirdCommandIndex As Integer = 14
+    Friend ToggleBarHeight As Integer = 36
+    Friend TreeCommandIndex As Integer = 23
+    Friend ViewModeCommand As Integer = 33
+    Friend LineHeight As Integer = 14
+    Friend FirstModeCommand As Integer = 31
+    Friend PanelCommandIndex As Integer = 24
+    Friend PrintCommandIndex As Integer = 26
+    Friend m_BackBufferImage As Bitmap
+    Friend m_FocusContext As Control
 
     '
     ' Functions used to update the graphical display

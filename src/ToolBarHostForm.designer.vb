@@ -28,4 +28,32 @@ Partial Friend Class ToolBarHostForm
     Friend WithEvents ContentTree As System.Windows.Forms.TreeView
     Friend WithEvents LayoutToolBar As System.Windows.Forms.ToolBar
     Friend WithEvents SwitchToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents SwitchButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents LayoutButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents RenderToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents RenderButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ScrollUpToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents ScrollUpButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ScrollDownToolBar As System.Windows.Forms.ToolBar
+    Friend WithEvents ScrollDownButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolPanel As System.Windows.Forms.Panel
+    Friend WithEvents MainPanelFrame As System.Windows.Forms.Panel
+    Friend WithEvents MainPanel As System.Windows.Forms.Panel
+    Friend WithEvents PreviewFrame As System.Windows.Forms.Panel
+    Friend WithEvents RightIndicatorPanel As System.Windows.Forms.Panel
+    Friend WithEvents NoteLabel As System.Windows.Forms.Label
+    Friend WithEvents DisplayLabel As System.Windows.Forms.Label
+    Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenu
+    Friend WithEvents ExpandMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents CollapseMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ParentMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ExpandAllMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents CollapseAllMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents TopImages As System.Windows.Forms.ImageList
+    Friend WithEvents DropDownImages As System.Windows.Forms.ImageList
+    Friend WithEvents ToggleImages As System.Windows.Forms.ImageList
+    Friend WithEvents BottomImages As System.Windows.Forms.ImageList
+    Friend WithEvents UpperSideImages As System.Windows.Forms.ImageList
+    Friend WithEvents LowerSideImages As System.Windows.Forms.ImageList
+    Private components As System.ComponentModel.IContainer
 End Class

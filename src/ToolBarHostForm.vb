@@ -9,16 +9,32 @@ Partial Friend Class ToolBarHostForm
 
 #Region " Windows Form Designer generated code "
 
+    Friend Sub New()
+        MyBase.New()
+        InitializeComponent()
+        m_BackBufferImage = New Bitmap(Preview.ClientSize.Width, Preview.ClientSize.Height)
+        Canvas = Graphics.FromImage(m_BackBufferImage)
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     <DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(ToolBarHostForm))
         Me.ToolPanel = New System.Windows.Forms.Panel
-        Me.BottomPanel = New System.Windows.Forms.Panel
-        Me.SecondDropDownToolBar = New System.Windows.Forms.ToolBar
-        Me.SecondDropDownButton = New System.Windows.Forms.ToolBarButton
+        Me.MainPanelFrame = New System.Windows.Forms.Panel
+        Me.ScrollDownToolBar = New System.Windows.Forms.ToolBar
+        Me.ScrollDownButton = New System.Windows.Forms.ToolBarButton
         Me.DropDownImages = New System.Windows.Forms.ImageList(Me.components)
-        Me.FirstDropDownToolBar = New System.Windows.Forms.ToolBar
-        Me.FirstDropDownButton = New System.Windows.Forms.ToolBarButton
+        Me.ScrollUpToolBar = New System.Windows.Forms.ToolBar
+        Me.ScrollUpButton = New System.Windows.Forms.ToolBarButton
         Me.FormatToolBar = New System.Windows.Forms.ToolBar
         Me.ReportButton = New System.Windows.Forms.ToolBarButton
         Me.BottomImages = New System.Windows.Forms.ImageList(Me.components)
@@ -29,8 +45,8 @@ Partial Friend Class ToolBarHostForm
         Me.MediaToolBar = New System.Windows.Forms.ToolBar
         Me.PrintButton = New System.Windows.Forms.ToolBarButton
         Me.ActionButton = New System.Windows.Forms.Button
-        Me.SecondToggleToolBar = New System.Windows.Forms.ToolBar
-        Me.SecondToggleButton = New System.Windows.Forms.ToolBarButton
+        Me.LayoutToolBar = New System.Windows.Forms.ToolBar
+        Me.LayoutButton = New System.Windows.Forms.ToolBarButton
         Me.ToggleImages = New System.Windows.Forms.ImageList(Me.components)
         Me.KeyboardToolBar = New System.Windows.Forms.ToolBar
         Me.FirstButton = New System.Windows.Forms.ToolBarButton
@@ -38,20 +54,20 @@ Partial Friend Class ToolBarHostForm
         Me.SecondButton = New System.Windows.Forms.ToolBarButton
         Me.TopImages = New System.Windows.Forms.ImageList(Me.components)
         Me.RightIndicatorPanel = New System.Windows.Forms.Panel
-        Me.LeftIndicatorPanel = New System.Windows.Forms.Panel
+        Me.PreviewFrame = New System.Windows.Forms.Panel
         Me.SecondaryToolBar = New System.Windows.Forms.ToolBar
         Me.ThirdButton = New System.Windows.Forms.ToolBarButton
         Me.TertiaryToolBar = New System.Windows.Forms.ToolBar
         Me.FourthButton = New System.Windows.Forms.ToolBarButton
-        Me.LowerSideToolBar = New System.Windows.Forms.ToolBar
-        Me.LowerSideButton = New System.Windows.Forms.ToolBarButton
+        Me.RenderToolBar = New System.Windows.Forms.ToolBar
+        Me.RenderButton = New System.Windows.Forms.ToolBarButton
         Me.LowerSideImages = New System.Windows.Forms.ImageList(Me.components)
         Me.ViewToolBar = New System.Windows.Forms.ToolBar
         Me.ViewButton = New System.Windows.Forms.ToolBarButton
-        Me.UpperSideToolBar = New System.Windows.Forms.ToolBar
-        Me.UpperSideButton = New System.Windows.Forms.ToolBarButton
+        Me.SwitchToolBar = New System.Windows.Forms.ToolBar
+        Me.SwitchButton = New System.Windows.Forms.ToolBarButton
         Me.UpperSideImages = New System.Windows.Forms.ImageList(Me.components)
-        Me.ItemTree = New System.Windows.Forms.TreeView
+        Me.ContentTree = New System.Windows.Forms.TreeView
         Me.EditToolBar = New System.Windows.Forms.ToolBar
         Me.FooterButton = New System.Windows.Forms.ToolBarButton
         Me.NoteLabel = New System.Windows.Forms.Label
@@ -59,71 +75,80 @@ Partial Friend Class ToolBarHostForm
         Me.InfoLabel = New System.Windows.Forms.Label
         Me.DisplayLabel = New System.Windows.Forms.Label
         Me.ItemContextMenu = New System.Windows.Forms.ContextMenu
-        Me.FirstMenuItem = New System.Windows.Forms.MenuItem
-        Me.SecondMenuItem = New System.Windows.Forms.MenuItem
-        Me.ThirdMenuItem = New System.Windows.Forms.MenuItem
+        Me.ExpandMenuItem = New System.Windows.Forms.MenuItem
+        Me.CollapseMenuItem = New System.Windows.Forms.MenuItem
+        Me.ParentMenuItem = New System.Windows.Forms.MenuItem
         Me.HelpMenuItem = New System.Windows.Forms.MenuItem
-        Me.FifthMenuItem = New System.Windows.Forms.MenuItem
-        Me.SixthMenuItem = New System.Windows.Forms.MenuItem
+        Me.ExpandAllMenuItem = New System.Windows.Forms.MenuItem
+        Me.CollapseAllMenuItem = New System.Windows.Forms.MenuItem
+        Me.Preview = New MediaItem
+        Me.MainPanel = New System.Windows.Forms.Panel
         Me.ToolPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'ToolPanel
         '
-        Me.ToolPanel.Controls.Add(Me.BottomPanel)
-        Me.ToolPanel.Controls.Add(Me.SecondDropDownToolBar)
-        Me.ToolPanel.Controls.Add(Me.FirstDropDownToolBar)
+        Me.ToolPanel.Controls.Add(Me.MainPanelFrame)
+        Me.ToolPanel.Controls.Add(Me.ScrollDownToolBar)
+        Me.ToolPanel.Controls.Add(Me.ScrollUpToolBar)
         Me.ToolPanel.Controls.Add(Me.FormatToolBar)
         Me.ToolPanel.Controls.Add(Me.TableToolBar)
         Me.ToolPanel.Controls.Add(Me.ReportToolBar)
         Me.ToolPanel.Controls.Add(Me.MediaToolBar)
         Me.ToolPanel.Controls.Add(Me.ActionButton)
-        Me.ToolPanel.Controls.Add(Me.SecondToggleToolBar)
+        Me.ToolPanel.Controls.Add(Me.LayoutToolBar)
         Me.ToolPanel.Controls.Add(Me.KeyboardToolBar)
         Me.ToolPanel.Controls.Add(Me.PrimaryToolBar)
         Me.ToolPanel.Controls.Add(Me.RightIndicatorPanel)
-        Me.ToolPanel.Controls.Add(Me.LeftIndicatorPanel)
+        Me.ToolPanel.Controls.Add(Me.PreviewFrame)
         Me.ToolPanel.Controls.Add(Me.SecondaryToolBar)
         Me.ToolPanel.Controls.Add(Me.TertiaryToolBar)
-        Me.ToolPanel.Controls.Add(Me.LowerSideToolBar)
+        Me.ToolPanel.Controls.Add(Me.RenderToolBar)
         Me.ToolPanel.Controls.Add(Me.ViewToolBar)
-        Me.ToolPanel.Controls.Add(Me.UpperSideToolBar)
-        Me.ToolPanel.Controls.Add(Me.ItemTree)
+        Me.ToolPanel.Controls.Add(Me.SwitchToolBar)
+        Me.ToolPanel.Controls.Add(Me.ContentTree)
         Me.ToolPanel.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ToolPanel.Location = New System.Drawing.Point(EdgeOffset, EdgeOffset)
         Me.ToolPanel.Name = "ToolPanel"
         Me.ToolPanel.Size = New System.Drawing.Size(264, 720)
         Me.ToolPanel.TabIndex = 0
         '
-        'BottomPanel
+        'MainPanelFrame
         '
-        Me.BottomPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.BottomPanel.Location = New System.Drawing.Point(6, 588)
-        Me.BottomPanel.Name = "BottomPanel"
-        Me.BottomPanel.Size = New System.Drawing.Size(258, 36)
-        Me.BottomPanel.TabIndex = 11
+        Me.MainPanelFrame.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.MainPanelFrame.Location = New System.Drawing.Point(6, 588)
+        Me.MainPanelFrame.Name = "MainPanelFrame"
+        Me.MainPanelFrame.Size = New System.Drawing.Size(258, 36)
+        Me.MainPanelFrame.TabIndex = 11
+        Me.MainPanelFrame.Controls.Add(Me.MainPanel)
         '
-        'SecondDropDownToolBar
+        'MainPanel
         '
-        Me.SecondDropDownToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-        Me.SecondDropDownToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.SecondDropDownToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.SecondDropDownButton})
-        Me.SecondDropDownToolBar.Divider = False
-        Me.SecondDropDownToolBar.Dock = System.Windows.Forms.DockStyle.None
-        Me.SecondDropDownToolBar.DropDownArrows = True
-        Me.SecondDropDownToolBar.ImageList = Me.DropDownImages
-        Me.SecondDropDownToolBar.Location = New System.Drawing.Point(138, 66)
-        Me.SecondDropDownToolBar.Name = "SecondDropDownToolBar"
-        Me.SecondDropDownToolBar.ShowToolTips = True
-        Me.SecondDropDownToolBar.Size = New System.Drawing.Size(72, 53)
-        Me.SecondDropDownToolBar.TabIndex = 4
+        Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainPanel.Name = "MainPanel"
+        Me.MainPanel.TabIndex = 0
         '
-        'SecondDropDownButton
+        'ScrollDownToolBar
         '
-        Me.SecondDropDownButton.ImageIndex = 2
-        Me.SecondDropDownButton.Name = "SecondDropDownButton"
-        Me.SecondDropDownButton.Style = System.Windows.Forms.ToolBarButtonStyle.DropDownButton
-        Me.SecondDropDownButton.Text = ""
+        Me.ScrollDownToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
+        Me.ScrollDownToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.ScrollDownToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ScrollDownButton})
+        Me.ScrollDownToolBar.Divider = False
+        Me.ScrollDownToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.ScrollDownToolBar.DropDownArrows = True
+        Me.ScrollDownToolBar.ImageList = Me.DropDownImages
+        Me.ScrollDownToolBar.Location = New System.Drawing.Point(138, 66)
+        Me.ScrollDownToolBar.Name = "ScrollDownToolBar"
+        Me.ScrollDownToolBar.ShowToolTips = True
+        Me.ScrollDownToolBar.Size = New System.Drawing.Size(72, 53)
+        Me.ScrollDownToolBar.TabIndex = 4
+        '
+        'ScrollDownButton
+        '
+        Me.ScrollDownButton.ImageIndex = 2
+        Me.ScrollDownButton.Name = "ScrollDownButton"
+        Me.ScrollDownButton.Style = System.Windows.Forms.ToolBarButtonStyle.DropDownButton
+        Me.ScrollDownButton.Text = ""
         '
         'DropDownImages
         '
@@ -134,27 +159,27 @@ Partial Friend Class ToolBarHostForm
         Me.DropDownImages.Images.SetKeyName(2, "")
         Me.DropDownImages.Images.SetKeyName(3, "")
         '
-        'FirstDropDownToolBar
+        'ScrollUpToolBar
         '
-        Me.FirstDropDownToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-        Me.FirstDropDownToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.FirstDropDownToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.FirstDropDownButton})
-        Me.FirstDropDownToolBar.Divider = False
-        Me.FirstDropDownToolBar.Dock = System.Windows.Forms.DockStyle.None
-        Me.FirstDropDownToolBar.DropDownArrows = True
-        Me.FirstDropDownToolBar.ImageList = Me.DropDownImages
-        Me.FirstDropDownToolBar.Location = New System.Drawing.Point(60, 66)
-        Me.FirstDropDownToolBar.Name = "FirstDropDownToolBar"
-        Me.FirstDropDownToolBar.ShowToolTips = True
-        Me.FirstDropDownToolBar.Size = New System.Drawing.Size(72, 53)
-        Me.FirstDropDownToolBar.TabIndex = 3
+        Me.ScrollUpToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
+        Me.ScrollUpToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.ScrollUpToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ScrollUpButton})
+        Me.ScrollUpToolBar.Divider = False
+        Me.ScrollUpToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.ScrollUpToolBar.DropDownArrows = True
+        Me.ScrollUpToolBar.ImageList = Me.DropDownImages
+        Me.ScrollUpToolBar.Location = New System.Drawing.Point(60, 66)
+        Me.ScrollUpToolBar.Name = "ScrollUpToolBar"
+        Me.ScrollUpToolBar.ShowToolTips = True
+        Me.ScrollUpToolBar.Size = New System.Drawing.Size(72, 53)
+        Me.ScrollUpToolBar.TabIndex = 3
         '
-        'FirstDropDownButton
+        'ScrollUpButton
         '
-        Me.FirstDropDownButton.ImageIndex = 0
-        Me.FirstDropDownButton.Name = "FirstDropDownButton"
-        Me.FirstDropDownButton.Style = System.Windows.Forms.ToolBarButtonStyle.DropDownButton
-        Me.FirstDropDownButton.Text = ""
+        Me.ScrollUpButton.ImageIndex = 0
+        Me.ScrollUpButton.Name = "ScrollUpButton"
+        Me.ScrollUpButton.Style = System.Windows.Forms.ToolBarButtonStyle.DropDownButton
+        Me.ScrollUpButton.Text = ""
         '
         'FormatToolBar
         '
@@ -267,28 +292,28 @@ Partial Friend Class ToolBarHostForm
         Me.ActionButton.Text = ""
         Me.ActionButton.Visible = False
         '
-        'SecondToggleToolBar
+        'LayoutToolBar
         '
-        Me.SecondToggleToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-        Me.SecondToggleToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.SecondToggleToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.SecondToggleButton})
-        Me.SecondToggleToolBar.Divider = False
-        Me.SecondToggleToolBar.Dock = System.Windows.Forms.DockStyle.None
-        Me.SecondToggleToolBar.DropDownArrows = True
-        Me.SecondToggleToolBar.ImageList = Me.ToggleImages
-        Me.SecondToggleToolBar.Location = New System.Drawing.Point(6, 474)
-        Me.SecondToggleToolBar.Name = "SecondToggleToolBar"
-        Me.SecondToggleToolBar.ShowToolTips = True
-        Me.SecondToggleToolBar.Size = New System.Drawing.Size(156, ToggleBarHeight)
-        Me.SecondToggleToolBar.TabIndex = 7
-        Me.SecondToggleToolBar.TextAlign = System.Windows.Forms.ToolBarTextAlign.Right
+        Me.LayoutToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
+        Me.LayoutToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.LayoutToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.LayoutButton})
+        Me.LayoutToolBar.Divider = False
+        Me.LayoutToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.LayoutToolBar.DropDownArrows = True
+        Me.LayoutToolBar.ImageList = Me.ToggleImages
+        Me.LayoutToolBar.Location = New System.Drawing.Point(6, 474)
+        Me.LayoutToolBar.Name = "LayoutToolBar"
+        Me.LayoutToolBar.ShowToolTips = True
+        Me.LayoutToolBar.Size = New System.Drawing.Size(156, ToggleBarHeight)
+        Me.LayoutToolBar.TabIndex = 7
+        Me.LayoutToolBar.TextAlign = System.Windows.Forms.ToolBarTextAlign.Right
         '
-        'SecondToggleButton
+        'LayoutButton
         '
-        Me.SecondToggleButton.ImageIndex = 3
-        Me.SecondToggleButton.Name = "SecondToggleButton"
-        Me.SecondToggleButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
-        Me.SecondToggleButton.Text = ""
+        Me.LayoutButton.ImageIndex = 3
+        Me.LayoutButton.Name = "LayoutButton"
+        Me.LayoutButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
+        Me.LayoutButton.Text = ""
         '
         'ToggleImages
         '
@@ -367,13 +392,20 @@ Partial Friend Class ToolBarHostForm
         Me.RightIndicatorPanel.Size = New System.Drawing.Size(84, 18)
         Me.RightIndicatorPanel.TabIndex = 99
         '
-        'LeftIndicatorPanel
+        'PreviewFrame
         '
-        Me.LeftIndicatorPanel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LeftIndicatorPanel.Location = New System.Drawing.Point(60, 564)
-        Me.LeftIndicatorPanel.Name = "LeftIndicatorPanel"
-        Me.LeftIndicatorPanel.Size = New System.Drawing.Size(60, 18)
-        Me.LeftIndicatorPanel.TabIndex = 99
+        Me.PreviewFrame.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.PreviewFrame.Location = New System.Drawing.Point(60, 564)
+        Me.PreviewFrame.Name = "PreviewFrame"
+        Me.PreviewFrame.Size = New System.Drawing.Size(60, 18)
+        Me.PreviewFrame.TabIndex = 99
+        Me.PreviewFrame.Controls.Add(Me.Preview)
+        '
+        'Preview
+        '
+        Me.Preview.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Preview.Name = "Preview"
+        Me.Preview.TabIndex = 0
         '
         'SecondaryToolBar
         '
@@ -417,27 +449,27 @@ Partial Friend Class ToolBarHostForm
         Me.FourthButton.Name = "FourthButton"
         Me.FourthButton.Text = ""
         '
-        'LowerSideToolBar
+        'RenderToolBar
         '
-        Me.LowerSideToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-        Me.LowerSideToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.LowerSideToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.LowerSideButton})
-        Me.LowerSideToolBar.Divider = False
-        Me.LowerSideToolBar.Dock = System.Windows.Forms.DockStyle.None
-        Me.LowerSideToolBar.DropDownArrows = True
-        Me.LowerSideToolBar.ImageList = Me.LowerSideImages
-        Me.LowerSideToolBar.Location = New System.Drawing.Point(192, 492)
-        Me.LowerSideToolBar.Name = "LowerSideToolBar"
-        Me.LowerSideToolBar.ShowToolTips = True
-        Me.LowerSideToolBar.Size = New System.Drawing.Size(72, 53)
-        Me.LowerSideToolBar.TabIndex = SideBarTabIndex
+        Me.RenderToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
+        Me.RenderToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.RenderToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.RenderButton})
+        Me.RenderToolBar.Divider = False
+        Me.RenderToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.RenderToolBar.DropDownArrows = True
+        Me.RenderToolBar.ImageList = Me.LowerSideImages
+        Me.RenderToolBar.Location = New System.Drawing.Point(192, 492)
+        Me.RenderToolBar.Name = "RenderToolBar"
+        Me.RenderToolBar.ShowToolTips = True
+        Me.RenderToolBar.Size = New System.Drawing.Size(72, 53)
+        Me.RenderToolBar.TabIndex = SideBarTabIndex
         '
-        'LowerSideButton
+        'RenderButton
         '
-        Me.LowerSideButton.ImageIndex = 0
-        Me.LowerSideButton.Name = "LowerSideButton"
-        Me.LowerSideButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
-        Me.LowerSideButton.Text = ""
+        Me.RenderButton.ImageIndex = 0
+        Me.RenderButton.Name = "RenderButton"
+        Me.RenderButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
+        Me.RenderButton.Text = ""
         '
         'LowerSideImages
         '
@@ -470,27 +502,27 @@ Partial Friend Class ToolBarHostForm
         Me.ViewButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.ViewButton.Text = ""
         '
-        'UpperSideToolBar
+        'SwitchToolBar
         '
-        Me.UpperSideToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-        Me.UpperSideToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.UpperSideToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.UpperSideButton})
-        Me.UpperSideToolBar.Divider = False
-        Me.UpperSideToolBar.Dock = System.Windows.Forms.DockStyle.None
-        Me.UpperSideToolBar.DropDownArrows = True
-        Me.UpperSideToolBar.ImageList = Me.UpperSideImages
-        Me.UpperSideToolBar.Location = New System.Drawing.Point(192, 438)
-        Me.UpperSideToolBar.Name = "UpperSideToolBar"
-        Me.UpperSideToolBar.ShowToolTips = True
-        Me.UpperSideToolBar.Size = New System.Drawing.Size(72, 53)
-        Me.UpperSideToolBar.TabIndex = 9
+        Me.SwitchToolBar.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
+        Me.SwitchToolBar.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.SwitchToolBar.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.SwitchButton})
+        Me.SwitchToolBar.Divider = False
+        Me.SwitchToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.SwitchToolBar.DropDownArrows = True
+        Me.SwitchToolBar.ImageList = Me.UpperSideImages
+        Me.SwitchToolBar.Location = New System.Drawing.Point(192, 438)
+        Me.SwitchToolBar.Name = "SwitchToolBar"
+        Me.SwitchToolBar.ShowToolTips = True
+        Me.SwitchToolBar.Size = New System.Drawing.Size(72, 53)
+        Me.SwitchToolBar.TabIndex = 9
         '
-        'UpperSideButton
+        'SwitchButton
         '
-        Me.UpperSideButton.ImageIndex = 0
-        Me.UpperSideButton.Name = "UpperSideButton"
-        Me.UpperSideButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
-        Me.UpperSideButton.Text = ""
+        Me.SwitchButton.ImageIndex = 0
+        Me.SwitchButton.Name = "SwitchButton"
+        Me.SwitchButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
+        Me.SwitchButton.Text = ""
         '
         'UpperSideImages
         '
@@ -500,12 +532,13 @@ Partial Friend Class ToolBarHostForm
         Me.UpperSideImages.Images.SetKeyName(1, "")
         Me.UpperSideImages.Images.SetKeyName(2, "")
         '
-        'ItemTree
+        'ContentTree
         '
-        Me.ItemTree.Location = New System.Drawing.Point(6, 114)
-        Me.ItemTree.Name = "ItemTree"
-        Me.ItemTree.Size = New System.Drawing.Size(258, 318)
-        Me.ItemTree.TabIndex = 5
+        Me.ContentTree.Location = New System.Drawing.Point(6, 114)
+        Me.ContentTree.Name = "ContentTree"
+        Me.ContentTree.Size = New System.Drawing.Size(258, 318)
+        Me.ContentTree.TabIndex = 5
+        Me.ContentTree.ContextMenu = Me.ItemContextMenu
         '
         'EditToolBar
         '
@@ -584,37 +617,37 @@ Partial Friend Class ToolBarHostForm
         '
         'ItemContextMenu
         '
-        Me.ItemContextMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.FirstMenuItem, Me.SecondMenuItem, Me.ThirdMenuItem, Me.HelpMenuItem, Me.FifthMenuItem, Me.SixthMenuItem})
+        Me.ItemContextMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ExpandMenuItem, Me.CollapseMenuItem, Me.ParentMenuItem, Me.HelpMenuItem, Me.ExpandAllMenuItem, Me.CollapseAllMenuItem})
         '
-        'FirstMenuItem
+        'ExpandMenuItem
         '
-        Me.FirstMenuItem.Index = 0
-        Me.FirstMenuItem.Text = ""
+        Me.ExpandMenuItem.Index = 0
+        Me.ExpandMenuItem.Text = ""
         '
-        'SecondMenuItem
+        'CollapseMenuItem
         '
-        Me.SecondMenuItem.Index = 1
-        Me.SecondMenuItem.Text = ""
+        Me.CollapseMenuItem.Index = 1
+        Me.CollapseMenuItem.Text = ""
         '
-        'ThirdMenuItem
+        'ParentMenuItem
         '
-        Me.ThirdMenuItem.Index = 2
-        Me.ThirdMenuItem.Text = ""
+        Me.ParentMenuItem.Index = 2
+        Me.ParentMenuItem.Text = ""
         '
         'HelpMenuItem
         '
         Me.HelpMenuItem.Index = 3
         Me.HelpMenuItem.Text = "-"
         '
-        'FifthMenuItem
+        'ExpandAllMenuItem
         '
-        Me.FifthMenuItem.Index = 4
-        Me.FifthMenuItem.Text = ""
+        Me.ExpandAllMenuItem.Index = 4
+        Me.ExpandAllMenuItem.Text = ""
         '
-        'SixthMenuItem
+        'CollapseAllMenuItem
         '
-        Me.SixthMenuItem.Index = 5
-        Me.SixthMenuItem.Text = ""
+        Me.CollapseAllMenuItem.Index = 5
+        Me.CollapseAllMenuItem.Text = ""
         '
         'ToolBarHostForm
         '
@@ -635,6 +668,20 @@ Partial Friend Class ToolBarHostForm
         Me.Name = "ToolBarHostForm"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.KeyPreview = True
+        Me.ToolPanel.AutoScroll = True
+        AddHandler Me.KeyDown, AddressOf Me.Form_KeyDown
+        AddHandler Me.VisibleChanged, AddressOf Me.Form_VisibleChanged
+        AddHandler Me.Preview.Paint, AddressOf Me.Panel_Paint
+        AddHandler Me.ScrollUpToolBar.ButtonClick, AddressOf Me.ScrollToolBar_ButtonClick
+        AddHandler Me.ScrollDownToolBar.ButtonClick, AddressOf Me.ScrollToolBar_ButtonClick
+        AddHandler Me.ToolPanel.Paint, AddressOf Me.Control_Paint
+        AddHandler Me.MainPanelFrame.Paint, AddressOf Me.Control_Paint
+        AddHandler Me.ExpandMenuItem.Click, AddressOf Me.MenuCommand_Click
+        AddHandler Me.CollapseMenuItem.Click, AddressOf Me.MenuCommand_Click
+        AddHandler Me.ParentMenuItem.Click, AddressOf Me.MenuCommand_Click
+        AddHandler Me.ExpandAllMenuItem.Click, AddressOf Me.MenuCommand_Click
+        AddHandler Me.CollapseAllMenuItem.Click, AddressOf Me.MenuCommand_Click
         Me.ToolPanel.ResumeLayout(False)
         Me.ToolPanel.PerformLayout()
         Me.ResumeLayout(False)

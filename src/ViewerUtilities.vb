@@ -24,7 +24,7 @@ Friend Module ViewerUtilities
             Case 21 : CommandHandlers.RunWithValue(CommandState.CurrentValue)
             Case 22 : CommandHandlers.RunWithValue(CommandState.CurrentValue)
             Case 85 : ExportCommands.Execute()
-            Case 86, 87, 88 : PrintCommands.Execute()
+            Case 86, 87, 88 : PrintCommands.Print()
             Case 47, 48 : AudioPlayback.Play()
             Case 90, 91 : ViewCommands.Execute()
             Case 49, 50, 54 : PaintHelpers.Redraw()
@@ -81,7 +81,7 @@ Friend Module ViewerUtilities
             End If
             If DrawTileImage.UseSecondScreen = False Then
                 layoutForm = TimingState.MainWindow
-                areaBounds = TimingState.MainWindow.ViewPanel.Bounds
+                areaBounds = TimingState.MainWindow.viewport.Bounds
             End If
             MiscUtilities.ComputeFormBounds(layoutForm, areaBounds, toolBarBounds, sideBounds, bottomBounds)
             ProjectInfo.ToolBarHost.SetToolBarBounds(toolBarBounds)
@@ -342,7 +342,7 @@ ErrorHandler:
         If TreeOptions.ShowResult = True Then
             With ProjectInfo.ToolBarHost
                 found = True
-                .FindSelectedNode(.CommandTree.Nodes, found, node)
+                .FindNextTaggedNode(.ContentTree.Nodes, found, node)
                 hasNode = Not (node Is Nothing) And Not (node Is .RootNode)
             End With
             If hasNode = True Then

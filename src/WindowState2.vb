@@ -2,6 +2,8 @@ Module WindowState2
     Friend ChangeCount As Integer
     Friend Combined As Integer
     Friend Count As Integer
+    Friend Dialog As MainForm
+    Friend Editor As MainForm
     Friend HandOverTracks As Boolean
     Friend IsFirstRun As Boolean
     Friend IsFullScreen As Boolean
@@ -15,6 +17,8 @@ Module WindowState2
     Friend OwnerForm As Form
     Friend PreviewWindow As MainForm2
     Friend RedrawCount As Integer
+    Friend ToolsForm As MainForm
     Friend UpdateCount As Integer
     Friend UseLabelHeight As Boolean
+    Friend ViewerForm As MainForm
 End Module

@@ -40,7 +40,7 @@ Friend Module WindowUtilities
 
     Friend Sub ResetState(ByRef styles As ChartStyles.SeriesStyleArrays)
 
-        StyleArrayHelpers.CopyStyles(ClipRegionHelpers.DefaultStyles, styles)
+        StyleHelpers.CopyStyles(styles, ClipRegionHelpers.DefaultStyles)
 
     End Sub
 

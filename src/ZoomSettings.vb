@@ -1,4 +1,5 @@
 Module ZoomSettings
+    Friend Instance As New SliderSetting
     Friend Factor As Single
     Friend MaxZoom As Single
     Friend ScaleFactor As Single

@@ -91,7 +91,7 @@ Friend Module TextLayout
             TextSource.GetItemText(itemIndex, itemText)
             For charIndex = 0 To itemText.Length - 1
                 charCode = AscW(itemText.Substring(charIndex, 1))
-                If AudioPlayerHelpers.IsIgnoredChar(charCode) Then Continue For
+                If AudioPlayerHelpers.IsWhitespace(charCode) Then Continue For
                 ' Characters below 33 get no glyph entry.
                 If charCode >= 33 Then
                     GlyphIndex.Find(PathSeparators.Codes, charCode, _
@@ -136,7 +136,7 @@ Friend Module TextLayout
                         ' Styles are moved one at a time from the top down, so each source is read
                         ' before it is overwritten.
                         For shiftIndex = TimingState.GlyphCount - 1 To insertAt Step -1
-                            StyleCopier.CopyStyle(GlyphAdvance.Styles(shiftIndex + 1), GlyphAdvance.Styles(shiftIndex))
+                            StyleHelpers.CopyStyles(GlyphAdvance.Styles(shiftIndex + 1), GlyphAdvance.Styles(shiftIndex))
                         Next shiftIndex
                         GlyphFonts.FontIndexes(insertAt) = fontIndex
                         GlyphFontNames.Names(insertAt) = fontName
@@ -146,7 +146,7 @@ Friend Module TextLayout
                         GlyphOffsetX.Values(insertAt) = offsetX
                         GlyphOffsetY.Values(insertAt) = offsetY
                         GlyphAdvance.Values(insertAt) = advance
-                        StyleCopier.CopyStyle(GlyphAdvance.Styles(insertAt), styles)
+                        StyleHelpers.CopyStyles(GlyphAdvance.Styles(insertAt), styles)
                     End If
                 End If
             Next charIndex
@@ -165,7 +165,7 @@ Cleanup:
         On Error Resume Next
         ReaderCleanup.Release()
         PageCacheTools.Clear()
-        TextMeasurer.CloseReader(headerReader)
+        ViewerUtilities.CloseStreamAndReader(headerStream, headerReader)
         PictureLoader.CloseStream(headerStream)
         ViewerUtilities.CloseStreamAndReader(dataStream, reader)
         GoTo LoadFailed
@@ -213,8 +213,8 @@ ErrorHandler:
                 firstId = StyleSheet.Entries(index).PrimaryId
                 secondId = StyleSheet.Entries(index).SecondaryId
             ElseIf tableKind = 24 Then
-                firstId = ShapeFileFormat.Entries(index).PrimaryId
-                secondId = ShapeFileFormat.Entries(index).SecondaryId
+                firstId = ShapeFileFormat.Shapes(index).PrimaryId
+                secondId = ShapeFileFormat.Shapes(index).SecondaryId
             ElseIf useCatalog Then
                 firstId = FontCatalog.Entries(index).PrimaryId
                 secondId = FontCatalog.Entries(index).SecondaryId

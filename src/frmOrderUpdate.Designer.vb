@@ -29,6 +29,7 @@ Partial Class frmOrderUpdate
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.Menu = New System.Windows.Forms.MainMenu(Me.components)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOrderUpdate))
         Me.ShadowPanel = New System.Windows.Forms.Panel()
         Me.TopToolBar = New System.Windows.Forms.ToolBar()

@@ -352,7 +352,7 @@ Friend Class frmOrderUpdate
     ''' user could have clicked.
     ''' </summary>
     Friend Sub RefreshTimer_Tick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
-        TickCounter.TickCount += +1
+        ScaleTracker.TickCount += +1
         Dim elapsed As Int32
         TickSource.ReadTicks(ClipRegionHelpers.CurrentTick)
         elapsed = CInt(Fix(ClipRegionHelpers.CurrentTick - ClipRegionHelpers.StartTick))

@@ -1,0 +1,3 @@
+Module ChecksumHolder
+    Friend Instance As CalculateCRC
+End Module

@@ -1,0 +1,3 @@
+Module ContrastSettings
+    Friend Instance As New SliderSetting
+End Module

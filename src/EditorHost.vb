@@ -1,0 +1,3 @@
+Module EditorHost
+    Friend Editor As MainForm
+End Module

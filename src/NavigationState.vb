@@ -1,0 +1,4 @@
+Module NavigationState
+    Friend CanGoBack As Boolean
+    Friend EndRequested As Boolean
+End Module

@@ -1,0 +1,3 @@
+Module NodeLevelInfo
+    Friend Level As Integer
+End Module

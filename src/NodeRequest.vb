@@ -1,0 +1,3 @@
+Module NodeRequest
+    Friend Key As String
+End Module

@@ -1,0 +1,3 @@
+Friend NotInheritable Class NodeTextInfo
+    Friend Shared Text As String
+End Class

@@ -1,0 +1,3 @@
+Module OggEncoderCheck
+    Friend ExpectedCrc As Long
+End Module

@@ -1,0 +1,3 @@
+Module QualitySettings
+    Friend Instance As New SliderSetting
+End Module
