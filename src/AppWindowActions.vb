@@ -39,16 +39,16 @@ Module AppWindowActions
         Dim Position As Integer
         ' The position is read before the display flags and status change, and that position is
         ' what ApplyRule uses.
-        GetCurrentPosition(Position)
+        ChartDataModule.GetPlaybackPosition(Position)
         WindowLayoutHelper.SetDisplayFlags(True, False, False, False)
-        SetStatus(11, 4)
+        CommandStates.SetState(11, 4)
         WindowState2.ToolsForm.UpdateButtons(False, 0, True, True)
-        Rules.ApplyRule(1, Position, 1)
+        Rules.Apply(1, Position, 1)
         If selectContents Then
             TimingState.ScreenGrabForm.ContentsList.Select()
         End If
         If showFirstPage Then
-            ShowPage(1)
+            ConfigurationHelper.ApplyOptions(1, True)
         End If
         If OptionsForm IsNot Nothing Then
             OptionsForm.ShowAllCheckBox.Checked = True
@@ -81,7 +81,7 @@ Module AppWindowActions
         ' Integer.MinValue marks that no media slot is open. The slot is stopped before it is
         ' closed.
         If ResizeTracker.MediaSlot <> Integer.MinValue Then
-            StopMediaSlot(ResizeTracker.MediaSlot)
+            AudioDevice.StopSlot(ResizeTracker.MediaSlot)
             ScreenUtilities.CloseMediaSlot(ResizeTracker.MediaSlot)
         End If
     End Sub
@@ -207,7 +207,7 @@ ExitFailed:
 ErrorRecover:
         ' Resume Next during cleanup keeps a failure while closing from re-entering the handler.
         On Error Resume Next
-        ResetProgress()
+        DocumentState.Reset()
         PageCacheTools.ClearCache()
         ViewerUtilities.CloseStreamAndReader(BlockStream, Reader)
         GoTo ExitFailed
@@ -218,8 +218,19 @@ ErrorHandler:
         Resume ErrorRecover
     End Sub
 
+    ''' <summary>
+    ''' A section starts with its heading in ASCII and an Int32 version. Found is set when the
+    ''' heading matches; headerLength is the bytes read.
+    ''' </summary>
+    Friend Sub FindSection(ByVal reader As BinaryReader, ByVal heading As String, ByRef version As Integer, ByRef found As Boolean, ByRef headerLength As Integer)
+        Dim text As String = Nothing
+        BinaryCodec.ReadLengthPrefixedString(reader, heading.Length, text, version)
+        found = (text = heading)
+        headerLength = heading.Length + 4
+    End Sub
+
     Friend Sub ReportError(ByVal message As String)
-        StatusDisplay.ClearStatus()
+        TimingState.MainWindow.ClearStatus()
         SearchHelpers.ShowError(message)
     End Sub
 End Module

@@ -81,14 +81,14 @@ Friend Module AudioPlayback
             StandardFormat.ReadHeader(reader)
         End If
         If isKind3 Then
-            CellRenderer2.ReadHeader(reader)
+            ImageHelper.ReadHeader(reader)
         End If
         If isKind9 Then
             SectionFormat.ReadHeader(reader)
         End If
 
-        ReaderCleanup.Release()
-        PageCacheTools.Rebuild()
+        AppWindowActions.ResetCryptoState()
+        PageCacheTools.ReleaseCryptoProvider()
 
         reader = Nothing
         buffer.Close()

@@ -6,7 +6,7 @@ Module AudioPlayerHelpers
         Dim brush As SolidBrush
         Dim isFont As Boolean = False
         Dim isList As Boolean = False
-        KindClassifier.Classify(kind, isFont, isList)
+        KindInfo.Classify(kind, isFont, isList)
         Dim fill As Color
         If isFont Then
             If (ClipRegionHelpers.LayerFlags(ExportState.CurrentLayer) And 1) = 0 Then

@@ -367,7 +367,7 @@ Err0:
 
         If Not DrawTileImage.IsSuspended Then If ViewSettings.AutoCollapse Then ItemList.Refresh(2)
 
-        ItemTree.ExpandAll()
+        ProjectInfo.ToolBarHost.ContentTree.ExpandAll()
 
         'Scroll to the preview
         With ProjectInfo.ToolBarHost
@@ -396,11 +396,11 @@ Err0:
 
         WindowState2.Editor.UpdateView(False, 0, False, False)
         Dim selectedIndex As Integer
-        SelectionHelper.GetSelectedIndex(selectedIndex)
+        SelectionHelpers.GetSelectedIndex(selectedIndex)
         WindowLayoutHelper.SetDisplayFlags(False, True, False, False)
 
         'Redraw
-        ViewRefresher.Refresh(11, 4)
+        CommandStates.SetState(11, 4)
         WindowState2.Editor.UpdateView(False, 0, True, True)
 
         Rules.Apply(1, selectedIndex, 2)

@@ -17,7 +17,7 @@ Module BinaryCodec
                 PageCacheTools.ProcessPageLayout(pageIndex, tileIndex)
             End If
             If layoutKind = 2 Then
-                TileData.ApplyGridLayout(pageIndex, tileIndex)
+                ChartDataModule.RedrawCell(pageIndex, tileIndex)
             End If
             ' The cell layout is rebuilt for every layout kind, not only for kinds 1 and 2.
             FrameLayout.BuildCellLayout(True)
@@ -217,10 +217,10 @@ Module BinaryCodec
             ColorIO.ApplyColors()
             Exit Sub
         End If
-        CursorAndPanelHelper.CenterCursorOnControl(MainForms.Viewer.Canvas)
+        CursorAndPanelHelper.CenterCursorOnControl(MainForms.Viewer.CanvasPanel)
         ' The canvas stays hidden through flush, wait and redraw, and it is shown again even when
         ' drawing is suspended.
-        MainForms.Viewer.Canvas.Visible = False
+        MainForms.Viewer.CanvasPanel.Visible = False
         If Not DrawTileImage.Suspended Then
             RenderQueue.Flush()
         End If
@@ -228,7 +228,7 @@ Module BinaryCodec
         If Not DrawTileImage.Suspended Then
             ViewRefresh.Redraw(True)
         End If
-        MainForms.Viewer.Canvas.Visible = True
+        MainForms.Viewer.CanvasPanel.Visible = True
     End Sub
 
     Friend Sub ClearNodeIfEmpty()

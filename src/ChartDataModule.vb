@@ -79,7 +79,7 @@ FAILED:
 CLEAN_UP:
         On Error Resume Next
 
-        ChartReset.ClearCharts()
+        DocumentState.Reset()
         PageCacheTools.ClearCache()
         ' Resume has already left the error handler, so On Error Resume Next takes effect here and
         ' a failure while clearing or closing cannot stop the cleanup from reaching FAILED.
@@ -225,15 +225,15 @@ MANAGE_ERROR:
         Dim y1, centerY, y2 As Single
 
         CellBounds.GetCellBounds(cellIndex, fontIndex, x1, y1, x2, y2)
-        LabelStore.GetCellOptions(cellIndex, fontIndex, flipH, flipV, mirror, turns, rotate)
-        CellGeometry.CopyStyle(FontCatalog.Fonts(fontIndex), styles)
+        TransformSettings.GetTransform(cellIndex, fontIndex, flipH, flipV, mirror, turns, rotate)
+        StyleHelpers.CopyStyles(styles, GlyphAdvance.Styles(FontCatalog.Fonts(fontIndex).StyleId))
         ' A StyleId of 0 means the default style, which is reset instead of scaled by the font's
         ' size and weight.
         If isDefault Then
             WindowUtilities.ResetState(styles)
         End If
         If Not isDefault Then
-            StyleScaler.ScaleStyle(styles, FontCatalog.Fonts(fontIndex).Size, FontCatalog.Fonts(fontIndex).Weight)
+            StyleHelpers.ApplyStyle(styles, FontCatalog.Fonts(fontIndex).Size, FontCatalog.Fonts(fontIndex).Weight)
         End If
         ' The clip bounds are set before rendering so the page redraw stays inside this cell.
         ClipArea.SetBounds(x1, y1, x2, y2)
@@ -246,7 +246,7 @@ MANAGE_ERROR:
 
         CellBounds.ResetBounds()
         PageRenderer.RenderPage(0, -1, 1)
-        StatusDisplay.UpdateStatus()
+        AudioPlayback.RefreshStatus()
         ScoreUpdater.ResetScale(fontIndex)
         ViewRefresher.RefreshView(True, False, fontIndex)
 
@@ -281,7 +281,7 @@ MANAGE_ERROR:
 
             If leftSide Then
                 WindowUtilities.ScaleAndClamp(fontIndex, FontCatalog.Fonts(fontIndex).Height, lineWidth, 8.0!)
-                lineColor = FontCatalog.Fonts(fontIndex).Color
+                lineColor = FontCatalog.Fonts(fontIndex).Color.ToArgb()
             End If
             If rightSide Then
                 ChartHelpers.ComputeSectionSize(fontIndex, ListCache.Items(fontIndex).Height, lineWidth, 8.0!)

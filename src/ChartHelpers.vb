@@ -113,7 +113,7 @@ Friend Module ChartHelpers
 
         ClipRegionHelpers.HasSelection = False
         ClipRegionHelpers.IsDragging = False
-        ToolbarState.SetButton(11, 3)
+        CommandStates.SetState(11, 3)
 
 
         WindowState2.Dialog.PositionBar.Value = WindowState2.Dialog.PositionBar.Minimum

@@ -16,7 +16,7 @@ Module ConfigurationHelper
         If optionValue <> CellValue.CellText Then
 
             'command
-            OptionCommands.Execute(optionValue, optionFlag)
+            LSD_Module1.RefreshViews(optionValue, optionFlag)
             optionChanged = True
 
         End If
@@ -202,7 +202,7 @@ Module ConfigurationHelper
         ClipRegionHelpers.EditorWindow = Nothing
 
         If EditorState.Changed Then
-            PageRefresh.RedrawPages()
+            LSD_Module1.RefreshViews(CellValue.CellText, True)
         End If
 
     End Sub

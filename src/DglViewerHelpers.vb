@@ -86,7 +86,7 @@ Module DglViewerHelpers
                     ClipRegionHelpers.HiddenRegions(index).MakeEmpty()
                 End If
                 ClipRegionHelpers.DrawRegions(index) = ClipRegionHelpers.VisibleRegions(index).Clone
-                RegionTools.CombineRegions(ClipRegionHelpers.DrawRegions(index), ClipRegionHelpers.HiddenRegions(index))
+                RegionHelpers.UnionInto(ClipRegionHelpers.DrawRegions(index), ClipRegionHelpers.HiddenRegions(index))
                 visibleRegion = Nothing
                 hiddenRegion = Nothing
             Next
@@ -119,7 +119,7 @@ Module DglViewerHelpers
                     ScreenHelper.MainForm.ApplyLayout()
                 End If
                 If (DrawTileImage.gblnInVB = False) Then
-                    TimingState.ViewerForm.RefreshLayout()
+                    TimingState.ViewerForm.ApplyLayout()
                 End If
                 LayoutSync.AppliedVersion = ChartLayout.LayoutVersion
             End If
@@ -131,7 +131,7 @@ Module DglViewerHelpers
                     ScreenHelper.MainForm.FitToScreen()
                 End If
                 If (DrawTileImage.gblnInVB = False) Then
-                    TimingState.ViewerForm.ShrinkToScreen()
+                    TimingState.ViewerForm.FitToScreen()
                 End If
             End If
         End If
@@ -386,7 +386,7 @@ ErrorHandler:
                     End If
                     If (ShapeLibraryPaths.ExitRequested = True) Then
                         targetPage = pageNumber - 1
-                        Call Navigator.GoToPage(targetPage, True)
+                        Call ConfigurationHelper.ApplyOptions(targetPage, True)
                         GoTo JumpedToPage
                     End If
 
@@ -405,7 +405,7 @@ ErrorHandler:
                         If (InputOverrides.ForceSoftHit = True) Then
                             Call ScreenUtilities.FindAdjacentTarget(28, targetPage)
                         End If
-                        Call Navigator.GoToPage(targetPage, True)
+                        Call ConfigurationHelper.ApplyOptions(targetPage, True)
                         GoTo JumpedToPage
                     End If
                     If (ClipRegionHelpers.IsPaused = True) Then
@@ -421,7 +421,7 @@ ErrorHandler:
 
                     If (BufferConfig.HorizontalValue <> TextStyles.PreviousHorizontalValue OrElse VerticalScroll.Value <> ScrollHistory.PreviousVerticalValue OrElse ScrollFlags.IsScrolling <> TimingState.WasScrolling) Then
                         ScrollSync.StoreScrollPositions()
-                        Navigator.RefreshPage()
+                        LSD_Module1.RefreshViews(CellValue.CellText, True)
                     End If
 
                     If (TableDefaults.StopRequested = True) Then

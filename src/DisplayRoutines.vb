@@ -133,7 +133,7 @@ Module DisplayRoutines
             TextMeasure.MeasureLineHeight(text, 0, lastIndex, fontIndex, fontName, fontSize, charHeight)
         End If
         If Not isPlain Then
-            RangeMeasure.GetMaxHeight(text, rangeCount, fontIds, maxCharHeight)
+            PreviewRenderer.GetMaxCharacterHeight(text, rangeCount, fontIds, maxCharHeight)
         End If
 
         lineSpacingMode = cellInfo.LineSpacingMode
@@ -150,7 +150,7 @@ Module DisplayRoutines
             End If
         End If
         If lineSpacingMode = 2 Then
-            SpacingHelpers.GetLineHeight(cellIndex, cellInfo.LineSpacingValue, lineHeight, 0)
+            PreviewRenderer.GetScaledFontSize(cellIndex, cellInfo.LineSpacingValue, lineHeight, 0)
         End If
 
         CellRenderer.GetCellSize(cellIndex, cellWidth, cellHeight)
@@ -418,7 +418,7 @@ Module DisplayRoutines
     Friend Sub RefreshViewer()
         ' The cache is cleared before the layout refresh, so the refresh rebuilds from current
         ' data.
-        ViewerCache.Clear()
+        PageCacheTools.ClearCache()
         WindowHelpers.RefreshLayout()
         ' The preview window is optional and is refreshed only while it exists.
         If WindowState2.PreviewWindow IsNot Nothing Then
@@ -437,7 +437,7 @@ Module DisplayRoutines
 
     Friend Sub ResetPage()
         PageState.CurrentPage = 0
-        PageNavigator.ShowPage(PageState.CurrentPage)
+        ConfigurationHelper.ApplyOptions(PageState.CurrentPage, True)
     End Sub
 
     Friend Sub ResetPositions()

@@ -26,5 +26,4 @@ Module ExportOptions
     Friend IsDirty As Boolean
     Friend LastBreak As Integer
     Friend Checksums As Integer()
-    Friend FileNames(50) As String
 End Module

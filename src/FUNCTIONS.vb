@@ -110,7 +110,7 @@ Friend Module WindowHelpers
         If DrawTileImage.IsVisualized Then
             LayoutUpdater.UpdateTiles()
             Dim rgnClient As New Region(ScreenHelper.ViewerForm.CanvasPanel.ClientRectangle)
-            CanvasPainter.FillRegionWithBackColor(rgnClient)
+            Writer.FillRegionWithColor(ScreenHelper.ViewerForm.CanvasPanel.BackColor, rgnClient)
             rgnClient.Dispose()
             rgnClient = Nothing
         End If
@@ -265,7 +265,7 @@ ErrorHandler:
 
         intStyle = ClipRegionHelpers.ActiveStyleIndex
         blnKeepPlaying = ItemSizing.IsFixed Or PlaybackState.IsActive
-        LayoutManager.ResetLayout()
+        PageCacheTools.ResetLayout()
         FieldManager.ClearFields()
         If Not blnKeepPlaying Then
             MenuManager.ApplyDefaults()
@@ -281,7 +281,7 @@ ErrorHandler:
         ClipRegionHelpers.IsDragging = False
 
         If ToolWindows.PaletteWindow Is Nothing Then
-            ToolWindows.PaletteWindow = New PaletteForm()
+            ToolWindows.PaletteWindow = New PagedToolbarForm()
             ToolWindows.PaletteWindow.Owner = TimingState.MainWindow
             ToolWindows.PaletteWindow.Show()
             If ClipRegionHelpers.ActiveMode <> 3 Then

@@ -38,7 +38,7 @@ OpenFile:
         ' Only fileType 1 turns on the hex format.
         DocumentState.IsHexFormat = (fileType = 1)
         EditorState.SingleCharAdjust = True
-        AudioPlayerHelpers.Reset()
+        AudioPlayerHelpers.CloseMedia()
         RecentFiles.Add(ScaleTracker.CurrentFile)
         ProjectInfo.MainView.LoadTree(treeLoaded)
         ' The tree expands only when it loaded and holds at least one node. And evaluates both
@@ -47,7 +47,7 @@ OpenFile:
         If WindowState2.IsMaximized Then
             ProjectInfo.MainView.ExpandTree()
         End If
-        StatusHelpers.UpdateStatus()
+        StatusHelper.UpdateStatus()
         Exit Sub
 FileMissing:
         message = TextMeasurer.FormatMessage(ButtonDefaults.FileNotFound, path, False)
@@ -62,7 +62,7 @@ Encrypted:
         message = TextMeasurer.FormatMessage(MessageTexts.EncryptedFile, path, True)
 ShowError:
         ConfigurationHelper.CloseStreams(TextExporter.OutputStream, SplineKnotsX.Reader)
-        DisplayHelpers.RefreshInfo()
+        StatusHelper.UpdateStatus()
         MsgBox(message, MsgBoxStyle.Exclamation)
         Exit Sub
 AskConvert:

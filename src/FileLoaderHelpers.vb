@@ -45,7 +45,7 @@ CloseAfterError:
         GoTo LoadFailed
 
 ReadFailed:
-        RecoveryHelpers.LogError()
+        ErrorLog.Record()
         Resume CloseAfterError
     End Sub
 

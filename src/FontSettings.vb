@@ -11,6 +11,5 @@ Module FontSettings
     Friend IsDirty As Boolean
     Friend NeedsRefresh As Boolean
     Friend Versions As Short()
-    Friend FontIndexes(50) As Integer
     Friend FontSizes(50) As Integer
 End Module

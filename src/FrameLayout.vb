@@ -12,11 +12,11 @@ Module FrameLayout
 		Palette.Load()
 		If Not skipDrawing Then
 			CanvasState.CanvasGraphics.Clear(ThemeColors.Background)
-			StartupProgress.Report(8, 1)
-			PixelBuffer.Allocate(ClipRegionHelpers.PixelCount)
-			StartupProgress.Report(8, 2)
-			StartupProgress.Advance()
-			StartupProgress.Report(8, 3)
+			StageTracker.Mark(8, 1)
+			OverlayController.AllocateFlags(ClipRegionHelpers.PixelCount)
+			StageTracker.Mark(8, 2)
+			PanelLayout.Arrange()
+			StageTracker.Mark(8, 3)
 		End If
 	End Sub
 

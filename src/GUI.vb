@@ -36,10 +36,10 @@ Module Gui
 
     Friend Sub SyncPanelScroll()
         If Not DrawTileImage.IsActive Then
-            If PlaybackState.IsPlaying Then Player.SetMode(2)
+            If PlaybackState.IsPlaying Then PreviewRefresher.Refresh(2)
         End If
 
-        ScrollHelpers.UpdateScrollRange()
+        SelectionSync.Update()
 
         With ProjectInfo.ToolBarHost
             ' AutoScrollPosition reads back negative but is set positive, so subtracting Y turns

@@ -5,6 +5,7 @@ Module HighlightHelper
     ''' is repainted.
     ''' </summary>
     Friend Sub UpdateHighlight(ByVal change As Integer, ByVal ctl As Control, ByVal hover As Control, ByVal focus As Control)
+        If change = 1 Then FocusHelper.LastFocused = ctl
         If ctl Is Nothing OrElse ctl.Parent Is Nothing Then Exit Sub
         ctl.Parent.Invalidate(Rectangle.Inflate(ctl.Bounds, FocusPainter.FrameGap + 1, FocusPainter.FrameGap + 1))
     End Sub

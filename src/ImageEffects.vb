@@ -8,7 +8,7 @@ Friend Module ImageEffects
             ColorHelpers.AdjustColor(OleColors.Sel_Background, index, fillColor)
         End If
 
-        RegionPainter.FillRegion(fillColor, targetRegion)
+        Writer.FillRegionWithColor(fillColor, targetRegion)
 
         If ClipRegionHelpers.clipEnabled Then
             NameUtils.ApplyMatches(OleColors.Sel_Background, index, 2)

@@ -10,7 +10,7 @@ Module ImageRenderer
         End If
 
         If ClipRegionHelpers.clipEnabled Then
-            WindowHelpers.TestClip(column, row, drawFull)
+            ClipTester.CheckBackground(drawFull)
         End If
 
         If drawFull Then
@@ -18,7 +18,7 @@ Module ImageRenderer
         End If
 
         If Not drawFull Then
-            AudioPlayerHelpers.DrawPlain(column, row)
+            AudioPlayerHelpers.FillBackground(column, row)
         End If
     End Sub
 
@@ -94,7 +94,7 @@ Restart:
                 Select Case code
                     Case 1, 2, 3, 4, 5, 6, 7
                         value = AudioTiming.Values(i)
-                        PaintHelpers.ApplyEvent(code, value, mode, changed)
+                        TransitionTable.ApplyTransition(code, value, mode, changed)
                 End Select
             Next
         End If
@@ -104,7 +104,7 @@ Restart:
                 code = EventTables.Kinds(i)
                 If code = 11 Then
                     value = AudioTiming.Values(i)
-                    PaintHelpers.ApplyEvent(code, value, mode, changed)
+                    TransitionTable.ApplyTransition(code, value, mode, changed)
                 End If
             Next
         End If
@@ -115,7 +115,7 @@ Restart:
                 Select Case code
                     Case 21 To 24, 31, 32, 41 To 46
                         value = AudioTiming.Values(i)
-                        PaintHelpers.ApplyEvent(code, value, mode, changed)
+                        TransitionTable.ApplyTransition(code, value, mode, changed)
                 End Select
             Next
         End If
@@ -124,7 +124,7 @@ Restart:
             For i = layer.FirstLink To layer.LastLink
                 code = LinkTable.Kinds(i)
                 value = LinkValues.Items(i)
-                LinkHelpers.ApplyLink(code, value, mode, changed)
+                TransitionTable.ApplyTransition(code, value, mode, changed)
             Next
         End If
 
@@ -132,12 +132,12 @@ Restart:
             For i = layer.FirstMark To layer.LastMark
                 code = MarkTable.Kinds(i)
                 value = MarkValues.Items(i)
-                MarkHelpers.ApplyMark(code, value, mode, changed)
+                TransitionTable.ApplyTransition(code, value, mode, changed)
             Next
         End If
 
         ' Codes are compacted once, after every part has been applied.
-        CodeTables.CompactCodes(2)
+        Writer.CompactCodes(2)
     End Sub
 
     Friend Sub RunStartup()
@@ -163,7 +163,7 @@ Restart:
         GridHelpers.Reset()
         RulerHelpers.Reset()
         MediaPlaybackHelpers.DisposeResources()
-        SelectionHelpers.Clear()
+        SelectionTools.HideAll()
         ViewHelpers.Reset()
         MessageBarHelpers.ShowStatus(3, 0)
         ' The flag is set last, after every reset has run.

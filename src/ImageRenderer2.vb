@@ -26,11 +26,11 @@ Module ImageRenderer2
 		If stopIndex <> -1 Then
 			FileLoaderHelpers.StopPlayback()
 			DisplayManager.SetDisplayMode(2, StatusFormat.Idle, StatusFormat.Idle)
-			ControlPanel.UpdateButtons()
+			TimingState.MainWindow.UpdateButtons()
 		ElseIf Not ImageFormatSettings.IsCompressed OrElse Not WindowState2.IsReady OrElse frameTick.ItemCount <= 0 OrElse PlayerMode.Current = 3 Then
 			FileLoaderHelpers.StopPlayback()
 			DisplayManager.SetDisplayMode(2, StatusFormat.Idle, StatusFormat.Idle)
-			ControlPanel.UpdateButtons()
+			TimingState.MainWindow.UpdateButtons()
 		Else
 			' Polls flags until the media ends or stops; DoEvents lets key and button handlers
 			' update them between checks.
@@ -42,19 +42,19 @@ Module ImageRenderer2
 				' While paused the loop keeps pumping messages but skips every other check, so end
 				' detection waits too.
 				If ClipRegionHelpers.IsPaused = True Then Continue Do
-				If ArchiveSettings.IsArchiveEnabled Then StateManager.ResetState(stateIndex)
+				If ArchiveSettings.IsArchiveEnabled Then Writer.ResetState(stateIndex)
 				If NavigationState.EndRequested Then GoTo outOfRange
 				If ShapeLibraryPaths.PreviousRequested = True OrElse CryptoState.IsCompressed = True Then
 					If ShapeLibraryPaths.PreviousRequested Then targetIndex = itemIndex - 1
 					' If both flags are set, this assignment runs last, so the next item wins.
 					If CryptoState.IsCompressed Then targetIndex = itemIndex + 1
-					PlaylistManager.SelectItem(targetIndex, True)
+					ConfigurationHelper.ApplyOptions(targetIndex, True)
 					GoTo nextSong
 				End If
 				If ArrowLeftState.IsDown = True OrElse ArrowRightState.IsDown = True Then
 					If ArrowLeftState.IsDown Then ScreenUtilities.FindAdjacentTarget(27, targetIndex)
 					If ArrowRightState.IsDown Then ScreenUtilities.FindAdjacentTarget(28, targetIndex)
-					PlaylistManager.SelectItem(targetIndex, True)
+					ConfigurationHelper.ApplyOptions(targetIndex, True)
 					GoTo nextSong
 				End If
 				If HoldState.IsHolding Then
@@ -67,17 +67,17 @@ Module ImageRenderer2
 				End If
 				If CancelState.IsCancelled Then GoTo nextSong
 				If ColorBuffers.ReloadRequested Then
-					PlaylistManager.SelectItem(itemIndex, True)
+					ConfigurationHelper.ApplyOptions(itemIndex, True)
 					GoTo nextSong
 				End If
 				' Any change in width, height or zoom forces a layout pass and a playlist reload
 				' before playback is checked.
 				If BufferConfig.RequestedWidth <> TextStyles.CurrentWidth OrElse SizeConfig.RequestedHeight <> SizeState.CurrentHeight OrElse ZoomConfig.RequestedZoom <> TimingState.CurrentZoom Then
 					LayoutManager.RecalculateLayout()
-					PlaylistManager.Reload()
+					LSD_Module1.RefreshViews(CellValue.CellText, True)
 				End If
 				If AppOptions.Volume <> VolumeState.AppliedVolume Then LayerPainter.UpdateLayer(position, 2)
-				ControlPanel.UpdateButtons()
+				TimingState.MainWindow.UpdateButtons()
 				MediaPlayer.GetPlayState(playState)
 				If ClipRegionHelpers.IsAutoAdvance Then
 					ViewRenderer.CheckTimerElapsed(timerElapsed)

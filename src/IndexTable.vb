@@ -7,6 +7,5 @@ Module IndexTable
     Friend StatusLabel As Label
     Friend TitleSource As Control
     Friend TitleTextBox As TextBox
-    Friend Entries(50) As Object
     Friend Images(50) As Image
 End Module

@@ -1,11 +1,12 @@
 Module ItemCounter
     ''' <summary>
-    ''' The items are stored from index 1 on; the first empty title ends the list.
+    ''' The items are stored from index 1 on; a cleared slot has an empty title
+    ''' (MiscUtilities.ClearSlotRange). The count runs to the last slot in use.
     ''' </summary>
     Friend Sub GetItemCount(ByRef count As Integer)
         count = 0
-        Do While count < ItemTexts.Titles.Length - 1 AndAlso Not String.IsNullOrEmpty(ItemTexts.Titles(count + 1))
-            count += 1
-        Loop
+        For index As Integer = 1 To ItemTexts.Titles.Length - 1
+            If Not String.IsNullOrEmpty(ItemTexts.Titles(index)) Then count = index
+        Next
     End Sub
 End Module

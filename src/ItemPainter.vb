@@ -23,7 +23,7 @@ Module ItemPainter
                     PageCacheTools.ProcessPageLayout(code, target)
                 End If
                 If mode = 2 Then
-                    AltLayout.ProcessLayout(code, target)
+                    ChartDataModule.RedrawCell(code, target)
                 End If
                 ClipRegionHelpers.GlyphTotal += ClipRegionHelpers.GlyphCount
                 TextLayout.EnsureCacheCapacity(2, ClipRegionHelpers.GlyphTotal)

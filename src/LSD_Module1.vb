@@ -39,7 +39,7 @@ Module LSD_Module1
             SurfaceTools.Redraw(PreviewForms.Main.Canvas)
         End If
 
-        StatusUpdater.UpdateStatus()
+        AudioPlayback.RefreshStatus()
         NotificationHelper.NotifyChange(2, 0)
 
     End Sub
@@ -125,7 +125,7 @@ Module LSD_Module1
 
         ScoreUpdater.UpdateZoomFactor()
         RenderUtilities.CalculateSpacing(stepSize, CryptoKeys.ImageDefaults, 1.0F, stepCount)
-        ViewControl.Prepare()
+        FileLoader.AdvanceCounters()
 
         If stepCount >= 1 Then
             If ClipboardState.position + stepCount > PageLimits.MaxPosition Then
@@ -191,7 +191,7 @@ Module LSD_Module1
         item = ClipRegionHelpers.ItemIndexes(index)
         hasFrame = ItemStore.Items(item).HasFrame
         CellGeometry.GetCellRectangle(3, item, cellRect)
-        BoundsHelper.GetBounds(3, item, bounds)
+        CellGeometry.GetCellRectangle(3, item, bounds)
         left = bounds.Left
         width = bounds.Width
         imageRect = New Rectangle(left, bounds.Top, width, bounds.Height - 55)
@@ -200,9 +200,9 @@ Module LSD_Module1
         ' The inner area is excluded from the clip so the frame cannot paint over the cell
         ' content. The clip is reset to the given region afterwards.
         If hasFrame Then
-            FrameInset.Apply(1, bounds)
+            RectangleHelpers.Deflate(1, bounds)
             ClipRegionHelpers.Graphics2.SetClip(bounds, CombineMode.Exclude)
-            FrameInset.Apply(2, bounds)
+            RectangleHelpers.Deflate(2, bounds)
             If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
                 CellPainter.DrawFrame(item, cellRect, bounds)
                 If ClipRegionHelpers.clipEnabled Then
@@ -221,7 +221,7 @@ Module LSD_Module1
             End If
         End If
 
-        CellBackground.Draw(item, bounds)
+        CellLayout.DrawBackground(item, bounds)
 
         If ItemStore.Items(item).ImageName = "" Then
             PlaceholderPainter.Draw(bounds)

@@ -184,7 +184,7 @@ Module LibraryData
         hash = sha.ComputeHash(buffer, signatureSize, dataLength)
         hashName = "SHA1"
 
-        If SignatureKeys.RsaProvider.VerifyHash(hash, CryptoConfig.MapNameToOID(hashName), signature) Then
+        If SignatureKeys.RsaProvider IsNot Nothing AndAlso SignatureKeys.RsaProvider.VerifyHash(hash, CryptoConfig.MapNameToOID(hashName), signature) Then
 
             'ok
 
@@ -208,7 +208,7 @@ Module LibraryData
 
         If OpenFiles.MainHandle <> Integer.MinValue Then
 
-            FileHandles.Release(OpenFiles.MainHandle)
+            AudioDevice.StopSlot(OpenFiles.MainHandle)
             ScreenUtilities.CloseMediaSlot(OpenFiles.MainHandle)
             'ensure file names are set to close - use on error
             On Error Resume Next

@@ -170,7 +170,7 @@ Partial Friend Class MainForm
 		
 		HitTest(x, y)
 		
-		ThreadHelper.FindEntry(HoldTime, ColumnIndex, entryIndex)
+		EntryHelpers.FindEntry(HoldTime, ColumnIndex, entryIndex)
 		
 		If entryIndex = -1 Then
 			comment = ""
@@ -386,7 +386,7 @@ Partial Friend Class MainForm
 		
 		HoverControl = Nothing
 		Me.Invalidate()
-		ToolTips.HideTip()
+		IconOverlay.Instance.HideIcon()
 		
 	End Sub
 	

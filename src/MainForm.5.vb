@@ -7,6 +7,7 @@ Partial Friend Class MainForm
 #Region " Riferimenti "
 
 	Friend LastTicks As Long
+	Friend pendingView As Long
 	Friend Panels() As Panel
 	Friend MediaUrls(4) As String
 	Friend LastSysCommand As Integer
@@ -137,7 +138,7 @@ Partial Friend Class MainForm
 						CellGeometry.GetCellRectangle(3, cellIndex, bounds)
 					End If
 					If isAlternate Then
-						AlternateGeometry.GetBounds(3, cellIndex, bounds)
+						CellGeometry.GetCellRectangle(3, cellIndex, bounds)
 					End If
 				End If
 
@@ -425,7 +426,7 @@ Partial Friend Class MainForm
 
 			'SC_MAXIMIZE
 			If command = 61488 Then
-				StringTable.OnMaximize()
+				StringTable.SetDefaultMode()
 				Exit Sub
 			End If
 

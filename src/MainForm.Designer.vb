@@ -40,6 +40,11 @@ Partial Friend Class MainForm
     Friend WithEvents SidePanel As System.Windows.Forms.Panel
     Friend WithEvents CloseButton As System.Windows.Forms.Button
     Friend WithEvents OverlayBox As System.Windows.Forms.PictureBox
+    Friend WithEvents RepeatButton As System.Windows.Forms.Button
+    Friend WithEvents OptionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents PlaylistPanel As System.Windows.Forms.Panel
+    Friend WithEvents LibraryPanel As System.Windows.Forms.Panel
+    Friend SlotTips As System.Windows.Forms.ToolTip
 
     Private components As System.ComponentModel.IContainer
 
@@ -60,6 +65,11 @@ Partial Friend Class MainForm
         Me.IconList = New System.Windows.Forms.ImageList(Me.components)
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me.components)
         Me.AutoSaveTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.SlotTips = New System.Windows.Forms.ToolTip(Me.components)
+        Me.RepeatButton = New System.Windows.Forms.Button
+        Me.OptionsPanel = New System.Windows.Forms.Panel
+        Me.PlaylistPanel = New System.Windows.Forms.Panel
+        Me.LibraryPanel = New System.Windows.Forms.Panel
         Me.viewport = New System.Windows.Forms.Panel
         Me.SidePanel = New System.Windows.Forms.Panel
         Me.FooterPanel = New System.Windows.Forms.Panel
@@ -191,6 +201,14 @@ Partial Friend Class MainForm
         Me.ContentPanel3.Controls.Add(Me.ExitButton)
         Me.ContainerPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.RewindPauseButton, Me.PauseResumeButton, Me.PrintPauseButton, Me.PauseRepeatButton, Me.GhostButton1, Me.GhostButton2})
 
+        Me.RepeatButton.Visible = False
+        Me.OptionsPanel.Visible = False
+        Me.PlaylistPanel.Visible = False
+        Me.LibraryPanel.Visible = False
+        Me.Controls.Add(Me.RepeatButton)
+        Me.Controls.Add(Me.OptionsPanel)
+        Me.Controls.Add(Me.PlaylistPanel)
+        Me.Controls.Add(Me.LibraryPanel)
         Me.Controls.Add(Me.ConfirmButton)
         Me.Controls.Add(Me.CanvasPanel2)
         Me.Controls.Add(Me.NotesTextBox)

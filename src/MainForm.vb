@@ -108,6 +108,32 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ScreenHelper.MainWindow = Me
         ScreenHelper.ViewerForm = Me
         FormInstances.Main = Me
+        ScreenHelper.TargetForm = Me
+        TimingState.EditorForm = Me
+        TimingState.ScreenGrabForm = Me
+        TimingState.ViewerForm = Me
+        ProjectInfo.MainView = Me
+        ProjectInfo.HostForm = Me
+        MainForms.Viewer = Me
+        ChartHost.Chart = Me
+        EditorHost.Editor = Me
+        FormHost.Editor = Me
+        MainViewHost.Current = Me
+        ViewerHost.Viewer = Me
+        PlaybackState.Current = Me
+        ColorBuffers.MainWindow = Me
+        MediaPlayerNative.EditorForm = Me
+        MediaPlayerNative.ViewerWindow = Me
+        WindowState2.Dialog = Me
+        WindowState2.Editor = Me
+        WindowState2.ToolsForm = Me
+        WindowState2.ViewerForm = Me
+        IndexTable.TitleSource = TitleLabel
+        ' One toolbar host serves both names; ApplyLayout moves its tool panel onto this window.
+        ProjectInfo.ToolBarHost = New ToolBarHostForm
+        MediaPlayerNative.PlayerHost = ProjectInfo.ToolBarHost
+        MediaPlayerNative.Mixer = New AudioMixer
+        TimingSettings.Player = New PositionPlayer(MediaPlayer)
         StartTimer()
         StartSecondaryTimer()
         Show()
@@ -340,6 +366,224 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     Friend Sub HighlightControl(ByVal target As System.Windows.Forms.Control)
         If target.Focused Then LastFocusControl = target
         target.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' The focus frame of the last focused control and the hover frame of the control under the
+    ''' mouse, for those placed directly on the form.
+    ''' </summary>
+    Friend Sub DrawAll(ByVal g As Graphics)
+        If LastFocusControl IsNot Nothing AndAlso LastFocusControl.Parent Is Me Then FocusPainter.Draw(1, g, LastFocusControl, LastFocusControl)
+        If HoverControl IsNot Nothing AndAlso HoverControl.Parent Is Me Then FocusPainter.Draw(2, g, HoverControl, LastFocusControl)
+    End Sub
+
+    ''' <summary>
+    ''' SlotTexts 1 to 4 are the tooltips of the four command bars, 5 that of the command page.
+    ''' </summary>
+    Friend Sub ApplySlotTexts()
+        Dim slot As Integer
+        For slot = 1 To 4
+            SlotTips.SetToolTip(Groups(slot), SlotTexts(slot))
+        Next
+        SlotTips.SetToolTip(Model, SlotTexts(5))
+    End Sub
+
+    Friend Sub UpdateSlotButtons()
+        Dim slot As Integer
+        For slot = 1 To 4
+            Groups(slot).Enabled = SlotEnabled(slot)
+            Groups(slot).UpdateState()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The prompt's panel with its cancel button comes into view (state 2 hides it again).
+    ''' </summary>
+    Friend Sub ShowCancelHint()
+        ContentPanel3.Visible = True
+        CancelButton2.Visible = True
+        ContentPanel3.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' The size/move frame takes the window's new bounds.
+    ''' </summary>
+    Friend Sub UpdateFrame()
+        AudioInterop.OverlayForm.Bounds = DesktopBounds
+    End Sub
+
+    Friend Sub UpdateDisplay()
+        UpdateCaptions(True, False, True, False)
+        Invalidate(True)
+    End Sub
+
+    Friend Sub UpdateView()
+        ArrangeLayout(False)
+        Invalidate(True)
+    End Sub
+
+    ''' <summary>
+    ''' A section that is done (state 2) can no longer be edited.
+    ''' </summary>
+    Friend Sub RefreshControls()
+        Dim section As Integer
+        For section = 1 To ClipRegionHelpers.SectionCount
+            SectionTextBoxes(section).Enabled = ClipRegionHelpers.SectionStates(section) <> 2
+            Buttons(section).Enabled = SectionTextBoxes(section).Enabled
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The window spans the whole width of the working area, keeping its top and height.
+    ''' </summary>
+    Friend Sub ExpandToRow(ByRef bounds As Rectangle)
+        bounds.X = PreviewSettings.WorkingArea.Left
+        bounds.Width = PreviewSettings.WorkingArea.Width
+    End Sub
+
+    ''' <summary>
+    ''' In the miniature text layout only the page shows; the text parts stay hidden.
+    ''' </summary>
+    Friend Sub UpdateMiniature()
+        Dim showText As Boolean = LayoutState.Mode = 3 AndAlso Not ChartLayout.Miniature
+        CanvasPanel2.Visible = showText
+        NotesTextBox.Visible = showText
+        ContentPanel2.Visible = showText
+        PageScrollBar.Visible = showText
+    End Sub
+
+    ''' <summary>
+    ''' The status panel goes under the text box, as wide as it.
+    ''' </summary>
+    Friend Sub LayoutPanels()
+        ContentPanel4.Bounds = New Rectangle(NotesTextBox.Left, NotesTextBox.Bottom + 2, NotesTextBox.Width, ContentPanel4.Height)
+    End Sub
+
+    ''' <summary>
+    ''' Layout changes wait (UpdateLayout) while this timer runs; its tick applies them.
+    ''' </summary>
+    Friend Sub StartEventTimer()
+        If TimingSettings.ActiveTimer IsNot Nothing Then Exit Sub
+        TimingSettings.ActiveTimer = New System.Windows.Forms.Timer
+        TimingSettings.ActiveTimer.Interval = 100
+        AddHandler TimingSettings.ActiveTimer.Tick, AddressOf OnEventTimerTick
+        TimingSettings.ActiveTimer.Enabled = True
+    End Sub
+
+    Friend Sub OnEventTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+        TimingSettings.ActiveTimer.Enabled = False
+        TimingSettings.ActiveTimer.Dispose()
+        TimingSettings.ActiveTimer = Nothing
+        PathConstants.EventsLoaded = True
+        SetLayoutMode(True)
+    End Sub
+
+    Friend Sub SetLayoutMode(ByVal ready As Boolean)
+        LayoutReady = ready
+        If ready Then ApplyLayout()
+    End Sub
+
+    ''' <summary>
+    ''' The caption table is the current style's captions; unless rebuild, a table already built
+    ''' is kept.
+    ''' </summary>
+    Friend Sub BuildCaptionTable(ByVal rebuild As Boolean)
+        If Not rebuild AndAlso TimingSettings.Captions IsNot Nothing Then Exit Sub
+        Dim captions() As String = Nothing
+        If RichTextDefaults.Styles IsNot Nothing Then captions = RichTextDefaults.Styles(ClipRegionHelpers.CurrentStyle).Captions
+        If captions Is Nothing Then captions = New String() {}
+        TimingSettings.Captions = CType(captions.Clone(), String())
+    End Sub
+
+    Friend Sub UpdateCaptionPosition()
+        UpdateCaptions(False, False, True, False)
+    End Sub
+
+    ''' <summary>
+    ''' The commands follow whether a player is busy, once the command bars exist.
+    ''' </summary>
+    Friend Sub UpdateIdleState()
+        If Groups Is Nothing Then Exit Sub
+        UpdateButtons()
+    End Sub
+
+    ''' <summary>
+    ''' A left click selects the section under it and then the entry there.
+    ''' </summary>
+    Friend Sub OnMouseUpPane(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
+        If button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
+        ActiveSection = x
+        ClickCount = y
+        SelectRegionAtPoint()
+        ApplySelection(False)
+    End Sub
+
+    ''' <summary>
+    ''' Sets the display mode (1, 2, 4 picture, 3 text) and, when given, the layout mode, and
+    ''' shows the content for them.
+    ''' </summary>
+    Friend Sub SetDisplayMode(ByVal mode As Integer, Optional ByVal layoutMode As Integer = 0)
+        ClipRegionHelpers.DisplayMode = mode
+        If layoutMode <> 0 Then LayoutState.Mode = layoutMode
+        ModeSelector.ApplyMode()
+        ApplyChanges(False, False, False, True)
+    End Sub
+
+    Friend Sub SetFullScreen(ByVal fullScreen As Boolean)
+        If fullScreen Then
+            FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+            WindowState = FormWindowState.Maximized
+        Else
+            FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
+            WindowState = FormWindowState.Normal
+        End If
+    End Sub
+
+    Friend Sub ArrangeToolbars()
+        FooterPanel.Visible = True
+        SidePanel.Visible = True
+        PerformLayout()
+    End Sub
+
+    Friend Sub HideToolbars()
+        FooterPanel.Visible = False
+        SidePanel.Visible = False
+    End Sub
+
+    Friend Sub ArrangePanels()
+        ArrangeControls()
+        UpdateSlots(2)
+    End Sub
+
+    Friend Sub ArrangeView()
+        ArrangeLayout(False)
+    End Sub
+
+    ''' <summary>
+    ''' Back to the top of the page, with nothing hovered, laid out afresh.
+    ''' </summary>
+    Friend Sub ResetView()
+        PageScrollBar.Value = PageScrollBar.Minimum
+        HoverControl = Nothing
+        ArrangeLayout(False)
+    End Sub
+
+    Friend Sub ApplyLayout()
+        ArrangeLayout(False)
+        ArrangePanels()
+        Invalidate(True)
+    End Sub
+
+    ''' <summary>
+    ''' The options panel lies over the page.
+    ''' </summary>
+    Friend Sub ArrangeOptions()
+        OptionsPanel.Bounds = ConfirmButton.Bounds
+        OptionsPanel.BringToFront()
+    End Sub
+
+    Friend Sub UpdateOptions()
+        OptionsPanel.Refresh()
     End Sub
 
 End Class

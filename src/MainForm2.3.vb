@@ -182,7 +182,7 @@ Partial Friend Class MainForm2
         Dim message As String
 
         If Document.PrinterSettings.IsValid = False Then
-            message = TextMeasurer.wvvwwvwwwwvww(ThemeName, Document.PrinterSettings.PrinterName, False)
+            message = TextMeasurer.FormatMessage(ThemeName, Document.PrinterSettings.PrinterName, False)
             Dim style As MsgBoxStyle
             style = MsgBoxStyle.Exclamation
             MsgBox(message, style)
@@ -222,7 +222,7 @@ Partial Friend Class MainForm2
             Case 1
                 suffix = SingularText
             Case Is > 1
-                suffix = TextMeasurer.wvvwwvwwwwvww(PluralFormat, MaxWidth.ToString, False)
+                suffix = TextMeasurer.FormatMessage(PluralFormat, MaxWidth.ToString, False)
         End Select
 
         PrintButton.Text = KeyName & suffix

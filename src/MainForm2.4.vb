@@ -59,7 +59,7 @@ Partial Friend Class MainForm2
                 IsDirty = .PrinterSettings.IsPlotter
                 IsChecked = .PrinterSettings.SupportsColor
                 If Not IsPrinting Then
-                    message = TextMeasurer.FormatText(ThemeName, .PrinterSettings.PrinterName, False)
+                    message = TextMeasurer.FormatMessage(ThemeName, .PrinterSettings.PrinterName, False)
                     style = MsgBoxStyle.Exclamation
                     MsgBox(message, style)
                     ' After a warning the lists are not refilled, but failed is still returned
@@ -67,7 +67,7 @@ Partial Friend Class MainForm2
                     GoTo InvalidWarned
                 End If
                 If IsDirty Then
-                    message = TextMeasurer.FormatText(BorderStyleName, .PrinterSettings.PrinterName, False)
+                    message = TextMeasurer.FormatMessage(BorderStyleName, .PrinterSettings.PrinterName, False)
                     style = MsgBoxStyle.Exclamation
                     MsgBox(message, style)
                     GoTo PlotterWarned
@@ -117,6 +117,8 @@ Partial Friend Class MainForm2
                 PageComboBox.Items.Clear()
                 copyLimit = .PrinterSettings.MaximumCopies
                 If copyLimit > MaxCopies Then copyLimit = MaxCopies
+                ' Under Mono a CUPS printer reports 0 copies; one copy can always be printed.
+                If copyLimit < 1 Then copyLimit = 1
                 For index = 1 To copyLimit
                     copyText = CStr(index)
                     ' One-digit counts get two leading spaces, e.g. 5 becomes "  5".
@@ -522,7 +524,7 @@ ErrorHandler:
         ' CurrentControl is cleared before tracking, so the tracker gets Nothing for it.
         CurrentControl = Nothing
         HighlightHelper.UpdateHighlight(2, lostControl, LastControl, CurrentControl)
-        FocusHelper.Reset()
+        FocusHelper.ClearFocus()
     End Sub
 
     Friend Sub OnCanvasScroll(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BottomButton.MouseDown

@@ -275,7 +275,7 @@ Partial Class MainForm2
 		IsAutoSized = True
 
 		SecureStreamState.HostForm = Me
-		ThreadHelper.WaitForIdle(5)
+		ThreadHelper.Pause(5)
 		SecureStreamState.HostForm = Nothing
 
 		SourceUrl = LayoutGroup.Text

@@ -176,7 +176,7 @@ Partial Friend Class MainForm2
 
             HighlightHelper.UpdateHighlight(3, enteredControl, LastControl, CurrentControl)
 
-            DeactivateHelper.UpdateState(False)
+            DeactivateHelper.SetActive(False)
 
             StatusHelper.UpdateStatus()
         End With
@@ -314,7 +314,7 @@ Partial Friend Class MainForm2
 
     Friend Sub MainForm2_Deactivate(ByVal sender As Object, _
                                ByVal e As EventArgs) Handles Me.Deactivate
-        DeactivateHelper.UpdateState(False)
+        DeactivateHelper.SetActive(False)
     End Sub
 
 #End Region
@@ -412,7 +412,7 @@ Partial Friend Class MainForm2
     ''' </summary>
     Friend Sub CheckPrinting(ByRef close As Boolean)
         If Not Document.PrinterSettings.IsValid Then
-            MsgBox(TextMeasurer.FormatText(ThemeName, Document.PrinterSettings.PrinterName, False), MsgBoxStyle.Exclamation)
+            MsgBox(TextMeasurer.FormatMessage(ThemeName, Document.PrinterSettings.PrinterName, False), MsgBoxStyle.Exclamation)
             close = False
             Exit Sub
         End If

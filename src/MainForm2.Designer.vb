@@ -69,6 +69,15 @@ Partial Friend Class MainForm2
     Friend WithEvents PositionGroup As System.Windows.Forms.GroupBox
     Friend WithEvents LayoutGroup As System.Windows.Forms.GroupBox
     Friend PreviewPlaceholder As System.Windows.Forms.Panel
+    ' Knob images of the slider panel (MeterPanel), kept hidden.
+    Friend VolumeKnob As System.Windows.Forms.PictureBox
+    Friend VolumeKnobHot As System.Windows.Forms.PictureBox
+    Friend GreenKnob As System.Windows.Forms.PictureBox
+    Friend GreenKnobHot As System.Windows.Forms.PictureBox
+    Friend GreenKnobDisabled As System.Windows.Forms.PictureBox
+    Friend BlueKnob As System.Windows.Forms.PictureBox
+    Friend BlueKnobHot As System.Windows.Forms.PictureBox
+    Friend BlueKnobDisabled As System.Windows.Forms.PictureBox
 
     'NOTE: The following procedure is required by the Windows Form Designer
     Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
@@ -153,6 +162,14 @@ Partial Friend Class MainForm2
         Me.OptionsButton = New System.Windows.Forms.Button()
         Me.PreviewButton = New System.Windows.Forms.Button()
         Me.OptionsControl = New System.Windows.Forms.Control()
+        Me.VolumeKnob = New System.Windows.Forms.PictureBox()
+        Me.VolumeKnobHot = New System.Windows.Forms.PictureBox()
+        Me.GreenKnob = New System.Windows.Forms.PictureBox()
+        Me.GreenKnobHot = New System.Windows.Forms.PictureBox()
+        Me.GreenKnobDisabled = New System.Windows.Forms.PictureBox()
+        Me.BlueKnob = New System.Windows.Forms.PictureBox()
+        Me.BlueKnobHot = New System.Windows.Forms.PictureBox()
+        Me.BlueKnobDisabled = New System.Windows.Forms.PictureBox()
         Me.SuspendLayout()
         '
         'ImageLists (blank placeholder images: base, pressed and disabled at 0-2 and 3-5)
@@ -262,12 +279,18 @@ Partial Friend Class MainForm2
         Me.ApplyButton.SetBounds(552, 344, 80, 26)
         Me.ApplyButton.TabIndex = 11
         '
+        'Slider knobs (blank placeholder images, 10x14 as MeterPanel.KnobWidth/KnobHeight)
+        '
+        For Each knob As System.Windows.Forms.PictureBox In New System.Windows.Forms.PictureBox() {Me.VolumeKnob, Me.VolumeKnobHot, Me.GreenKnob, Me.GreenKnobHot, Me.GreenKnobDisabled, Me.BlueKnob, Me.BlueKnobHot, Me.BlueKnobDisabled}
+            knob.Image = New System.Drawing.Bitmap(10, 14)
+        Next
+        '
         'Controls kept hidden
         '
         Me.LayoutGroup.SetBounds(8, 344, 120, 26)
         Me.PositionGroup.SetBounds(132, 344, 120, 26)
         Me.OptionsGroup.SetBounds(256, 344, 120, 26)
-        For Each hidden As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.LayoutGroup, Me.PositionGroup, Me.OptionsGroup, Me.InfoLabel, Me.TertiaryPanel, Me.LeftPanel, Me.RightPanel, Me.LeftRadio, Me.RightRadio, Me.TopRadio, Me.BottomRadio, Me.SizeComboBox, Me.FontComboBox, Me.ColorComboBox, Me.StyleComboBox, Me.EdgePicker, Me.FramePicker, Me.GridPicker, Me.ItemPicker, Me.LayoutPicker, Me.ShapePicker, Me.WidgetPicker, Me.HeightLabel, Me.HintLabel2, Me.NameLabel, Me.OffsetLabel, Me.WidthLabel, Me.InputControl1, Me.InputControl2, Me.InputControl3, Me.InputControl4, Me.OptionsButton, Me.PreviewButton, Me.OptionsControl}
+        For Each hidden As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.LayoutGroup, Me.PositionGroup, Me.OptionsGroup, Me.InfoLabel, Me.TertiaryPanel, Me.LeftPanel, Me.RightPanel, Me.LeftRadio, Me.RightRadio, Me.TopRadio, Me.BottomRadio, Me.SizeComboBox, Me.FontComboBox, Me.ColorComboBox, Me.StyleComboBox, Me.EdgePicker, Me.FramePicker, Me.GridPicker, Me.ItemPicker, Me.LayoutPicker, Me.ShapePicker, Me.WidgetPicker, Me.HeightLabel, Me.HintLabel2, Me.NameLabel, Me.OffsetLabel, Me.WidthLabel, Me.InputControl1, Me.InputControl2, Me.InputControl3, Me.InputControl4, Me.OptionsButton, Me.PreviewButton, Me.OptionsControl, Me.VolumeKnob, Me.VolumeKnobHot, Me.GreenKnob, Me.GreenKnobHot, Me.GreenKnobDisabled, Me.BlueKnob, Me.BlueKnobHot, Me.BlueKnobDisabled}
             hidden.Visible = False
             Me.Controls.Add(hidden)
         Next

@@ -91,7 +91,8 @@ Partial Friend Class MainForm2
 	Friend Const HoverDelay As Integer = 18
 	Friend FastStepX As Integer
 	Friend PageImage As System.Drawing.Bitmap
-	Friend TitleSuffix As String
+	' The quality list shows the resolution kinds by name (no caption text is loaded for them).
+	Friend TitleSuffix As String = System.Drawing.Printing.PrinterResolutionKind.Draft.ToString()
 	Friend BorderWidth As Integer
 	Friend ReferenceText As String = "ee642e8d0801"
 	Friend SortOrder As Integer
@@ -136,7 +137,7 @@ Partial Friend Class MainForm2
 	Friend Const LineWidth As Integer = 2
 	Friend CurrentPage As Integer
 	Friend IsReadOnly As Boolean = False
-	Friend ExtensionName As String
+	Friend ExtensionName As String = System.Drawing.Printing.PrinterResolutionKind.Medium.ToString()
 	Friend IsExpanded As Boolean
 	Friend SearchText As String = "8f2c6"
 	Friend ItemLimit As Integer
@@ -189,7 +190,7 @@ Partial Friend Class MainForm2
 	Friend OffsetX As Integer
 	Friend Const MaxBufferSize As Integer = 1169
 	Friend PresetName As String = "794bc4"
-	Friend BackupPath As String
+	Friend BackupPath As String = System.Drawing.Printing.PrinterResolutionKind.High.ToString()
 	Friend CentimeterUnit As String
 	Friend RetryDelay As Integer
 	Friend Const FontSize As Integer = 14

@@ -101,7 +101,7 @@ Module MediaPlaybackHelpers
 
 	Sub CloseAndReset(ByVal redrawScreen As Boolean)
 		' Settings are saved before the state below is cleared.
-		If EffectDefaults.OptionFlags(23) Then SettingsStore.SaveSettings()
+		If EffectDefaults.OptionFlags(23) Then UserSettings.Save()
 		'Free objects created earlier
 		SplineKnotsX.InputStream.Close()
 		TextExporter.OutputStream.Close()
@@ -112,8 +112,8 @@ Module MediaPlaybackHelpers
 		EditorState.IsModified = False
 		AudioPlayerHelpers.CloseMedia()
 		WindowState2.IsMaximized = False
-		ProjectInfo.Current.Reset()
-		CellRenderer.ClearCache()
+		DocumentState.Reset()
+		PageCacheTools.ClearCache()
 		SelectionTools.SetSelection(-1)
 		UndoHistory.Clear()
 		If redrawScreen Then ScreenHelper.Surface.Redraw()

@@ -7,6 +7,7 @@ Module MediaPlayerNative
     Friend Const VolumeStep As Integer = 9
     Friend Const MaxVolume As Integer = 128
     Friend CurrentPlayback As PlaybackInfo
+    Friend Mixer As AudioMixer
     Friend Const FrameStep As Integer = 16
     Friend Const RepeatCount As Integer = 6
 

@@ -53,7 +53,7 @@ Module MenuModule
 			LoopState.IsDone = False
 			ImageTileSet.IsBusy = True
 			TimingState.Panel1.Invalidate()
-			DisplayHelpers.RefreshDisplay()
+			WindowHelpers.RefreshLayout()
 			TimingState.Panel1.SetStage(2)
 			DeactivateHelper.ApplyState(False, False)
 			' The scan stops at the first item that CheckItem reports as found. If FirstItem is
@@ -80,11 +80,11 @@ Module MenuModule
 				' While paused, messages are still pumped but every check below is skipped. The
 				' loop has no exit condition, so it spins until the pause clears.
 				If ClipRegionHelpers.IsPaused Then Continue Do
-				If ArchiveSettings.IsArchiveEnabled Then Call ArchiveWriter.WriteArchive()
+				If ArchiveSettings.IsArchiveEnabled Then Call OverlayMenu.HideMenu()
 				If SessionState.IsFinished Then GoTo endgame
 				If ShapeLibraryPaths.UseDefault Then
 					targetPage = pageIndex - 1
-					Call PageNavigator.GoToPage(targetPage, True)
+					Call ConfigurationHelper.ApplyOptions(targetPage, True)
 					GoTo endrounds
 				End If
 				If CryptoState.IsCompressed Then
@@ -102,7 +102,7 @@ Module MenuModule
 					If NextButton.IsPressed Then
 						Call ScreenUtilities.FindAdjacentTarget(28, targetPage)
 					End If
-					Call PageNavigator.GoToPage(targetPage, True)
+					Call ConfigurationHelper.ApplyOptions(targetPage, True)
 					GoTo endrounds
 				End If
 				
@@ -123,7 +123,7 @@ Module MenuModule
 				' its saved value.
 				If BufferConfig.CurrentWidth <> TextStyles.SavedWidth Or WindowLayout.CurrentHeight <> LayoutCache.SavedHeight Or ViewState.CurrentZoom <> TimingState.SavedZoom Then
 					Call LayoutManager.RecalculateLayout()
-					Call PageNavigator.RebuildPages()
+					Call LSD_Module1.RefreshViews(CellValue.CellText, True)
 				End If
 				
 				If AppState.Mode <> 3 Then GoTo skiperror
@@ -144,12 +144,12 @@ endgame:
 		result = 3
 endsub: 
 		If DisplayOptions.AutoRedraw Then
-			Call RedrawHelpers.RedrawAll()
+			Call MainView.Redraw()
 		End If
 		ImageTileSet.IsBusy = False
 		TimingState.Panel1.Invalidate()
 		TimingState.Panel1.Update()
-		DisplayHelpers.RefreshDisplay()
+		WindowHelpers.RefreshLayout()
 		' The scan result is passed as the second argument on teardown.
 		DeactivateHelper.ApplyState(False, found)
 		TimingState.Panel1.SetStage(4)
@@ -207,10 +207,10 @@ scoreboarderr2:
 		Dim clip As Rectangle
 		Dim cell As Integer = ClipRegionHelpers.CellIds(index)
 		CellGeometry.GetCellRectangle(4, cell, bounds)
-		CellLayout.GetClipRect(4, cell, clip)
-		RectHelpers.Adjust(1, clip)
+		DisplayRoutines.GetCellBounds(4, cell, clip)
+		RectangleHelpers.Deflate(1, clip)
 		ClipRegionHelpers.Graphics2.SetClip(clip, System.Drawing.Drawing2D.CombineMode.Exclude)
-		RectHelpers.Adjust(2, clip)
+		RectangleHelpers.Deflate(2, clip)
 		If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then WindowUtilities.PaintRectangles(bounds, clip)
 		' Exclude narrowed the clip, so the region is restored before the content pass is limited
 		' to the clip rectangle.

@@ -194,7 +194,7 @@ Module MiscUtilities
             hash_algorithm = "MD5"
 
             ' verify hash with signature using pubkey info
-            If SignatureHost.RsaProvider.VerifyHash(HashValue, CryptoConfig.MapNameToOID(hash_algorithm), signature) Then
+            If SignatureHost.RsaProvider IsNot Nothing AndAlso SignatureHost.RsaProvider.VerifyHash(HashValue, CryptoConfig.MapNameToOID(hash_algorithm), signature) Then
 
             Else
                 Err.Raise(1003)
@@ -254,21 +254,21 @@ Module MiscUtilities
 
         For index = fromSlot To toSlot
 
-            TitleList.Titles(index) = ""
-            SelectionBounds.Labels(index) = ""
+            ItemTexts.Titles(index) = ""
+            SelectionBounds.Captions(index) = ""
 
-            ArtistList.Artists(index) = ""
+            ClipRegionHelpers.ItemNotes(index) = ""
             TrackNumbers.Numbers(index) = -1
             TextStyles.StyleNames(index) = ""
-            FontSettings.FontIndexes(index) = -1
-            DurationList.Durations(index) = -1
+            FontSettings.FontSizes(index) = -1
+            ItemDurations.Durations(index) = -1
             SpeedList.Speeds(index) = 1
             VolumeList.Volumes(index) = 1
 
-            ExportOptions.FileNames(index) = ""
+            ExportOptions.ItemCodes(index) = ""
             CommentList.Comments(index) = ""
 
-            IndexTable.Entries(index) = Nothing
+            IndexTable.Images(index) = Nothing
 
         Next index
 
@@ -477,13 +477,13 @@ Module MiscUtilities
 
         PlaylistView.Refresh()
 
-        StatusBarHelper.RefreshText()
+        AudioPlayback.RefreshStatus()
 
         PageCacheTools.ClearCache()
 
         TrackListHelper.Refresh()
 
-        ToolbarHelper.Refresh()
+        ProjectInfo.ToolBarHost.UpdateToolBarStates()
 
         CellRenderer2.Reset()
 
@@ -493,7 +493,7 @@ Module MiscUtilities
 
         CoverHelper.Refresh()
 
-        MenuHelper.Refresh()
+        ProjectInfo.ToolBarHost.UpdateTreeMenu()
 
         GridHelper.RefreshRows()
 

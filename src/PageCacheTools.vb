@@ -124,8 +124,8 @@ Module PageCacheTools
 		Dim pivotY As Single
 		Dim bottom As Single
 		CellBounds.GetCellBounds(pageIndex, itemIndex, left, top, right, bottom)
-		LabelStore.GetCellOptions(pageIndex, itemIndex, flipHorizontal, flipVertical, swapAxes, quarterTurns, rotate)
-		CellGeometry.LoadStyle(FontCatalog.Items(itemIndex), style)
+		TransformSettings.GetTransform(pageIndex, itemIndex, flipHorizontal, flipVertical, swapAxes, quarterTurns, rotate)
+		StyleHelpers.CopyStyles(style, GlyphAdvance.Styles(FontCatalog.Items(itemIndex).StyleId))
 		' StyleId 0 means the style is reset, not applied from the item's values.
 		If useDefaultStyle Then
 			WindowUtilities.ResetState(style)
@@ -141,7 +141,7 @@ Module PageCacheTools
 		End If
 		CellBounds.ResetBounds()
 		PageRenderer.DrawCell(pageIndex, itemIndex, 1)
-		StatusDisplay.UpdateStatus()
+		AudioPlayback.RefreshStatus()
 		ScoreUpdater.ResetScale(itemIndex)
 		ViewRefresher.RefreshView(True, False, itemIndex)
 	End Sub

@@ -11,12 +11,12 @@ Partial Friend Class PagedToolbarForm
         End If
         If pageCount > 0 Then
             xcont = 0
-            horzmax = pageCount * rowHeight - scrHt \ rowHeight * rowHeight
+            horzmax = pageCount * rowHeight - (scrHt \ rowHeight) * rowHeight
             ' When every row fits in the page there is nothing to scroll, so a negative range is
             ' held at zero.
             If horzmax < xcont Then horzmax = xcont
         End If
-        horzvis = ContentPanel.ClientRectangle.Height \ rowHeight * rowHeight
+        horzvis = (ContentPanel.ClientRectangle.Height \ rowHeight) * rowHeight
         If horzvis < rowHeight Then horzvis = rowHeight
         ' This runs after the row-height floor and wins over it. With no rows horzmax is 0, so
         ' horzvis becomes 1 and Maximum 0, leaving the bar with no travel.
@@ -251,6 +251,26 @@ Partial Friend Class PagedToolbarForm
         PaintLabelD.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' The caption images are keyed by name in ColorBuffers.CaptionImage. A name not there gives -1.
+    ''' </summary>
+    Friend Sub LookupImageIndex(ByVal imageName As String, ByRef index As Integer)
+        index = ColorBuffers.CaptionImage.Images.IndexOfKey(imageName)
+    End Sub
+
+    ''' <summary>
+    ''' The image after a mode's caption image is its active one, as a toggle button's pushed image
+    ''' follows its normal one. -1 clears the caption.
+    ''' </summary>
+    Friend Sub SetCaptionImage(ByVal index As Integer, ByVal active As Boolean, ByVal caption As Label)
+        If index = -1 Then
+            caption.Image = Nothing
+            Exit Sub
+        End If
+        If active Then index += 1
+        caption.Image = ColorBuffers.CaptionImage.Images(index)
+    End Sub
+
     Friend Sub DisposeGraphics()
         ' Setting each field to Nothing makes repeated calls skip objects already released.
         If pageGraphics IsNot Nothing Then pageGraphics.Dispose() : pageGraphics = Nothing
@@ -297,7 +317,7 @@ Partial Friend Class PagedToolbarForm
         HighlightHelper.UpdateHighlight(1, contrl, focusTracker, focusedControl)
         DeactivateHelper.SetActive(True)
         ' The status context is the form name and the control name joined by a hyphen.
-        StatusHelpers.ShowContext(Me.Name & "-" & contrl.Name)
+        StatusHelper.SetContext(Me.Name & "-" & contrl.Name)
     End Sub
 
     Friend Sub UpdateRowHeight()
@@ -313,7 +333,7 @@ Partial Friend Class PagedToolbarForm
         bDoZoomSizeToolBar = True
         ' HostForm is set only for the duration of RunStep(5) and cleared right after.
         SecureStreamState.HostForm = Me
-        ThreadHelper.RunStep(5)
+        ThreadHelper.Pause(5)
         SecureStreamState.HostForm = Nothing
         LoadLayers()
         BuildPages()
@@ -329,6 +349,9 @@ Partial Friend Class PagedToolbarForm
         ' Control_GotFocus ignores focus changes until this flag is cleared.
         bInLyrMoveOrCopy = False
         HandleResize(Nothing, New EventArgs())
+        ' Nothing else undoes the disabled form and wait cursor set at the start.
+        Enabled = True
+        System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 
     Friend Sub DrawMarker()
@@ -350,7 +373,7 @@ Partial Friend Class PagedToolbarForm
     End Sub
 
     Friend Sub Control_MouseEnter(ByVal Sender As Object, ByVal e As EventArgs) Handles MainToolBar.MouseEnter, SecondaryToolBar.MouseEnter, PrimaryScrollBar.MouseEnter, SecondaryScrollBar.MouseEnter, StatusLabel.MouseEnter
-        ObjectMoveActions.UpdateStatus(True, True, True)
+        Gui.ApplyPendingUpdates(True, True, True)
         ShowControlTip(CType(Sender, Control))
     End Sub
 
@@ -387,7 +410,7 @@ Partial Friend Class PagedToolbarForm
     Friend Sub HandleResize(ByVal Sender As Object, ByVal e As EventArgs)
         If isLoaded = True Then
             ClipRegionHelpers.pageHeader.Size = DesktopBounds.Size
-            LayoutHelpers.ArrangeControls(11, 5)
+            ResizeControls()
         End If
     End Sub
 
@@ -503,5 +526,196 @@ Partial Friend Class PagedToolbarForm
         ' The blink runs at the 300 ms step of the form's other timers.
         BlinkTimer.Interval = 300
         BlinkTimer.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Closes every combo box list left dropped down on the program's open windows, before a mode
+    ''' change redraws them.
+    ''' </summary>
+    Friend Sub CloseMenus()
+        Dim pending As New Stack(Of Control)
+        Dim ctl As Control
+        For Each openForm As Form In Application.OpenForms
+            pending.Push(openForm)
+        Next
+        Do While pending.Count > 0
+            ctl = pending.Pop()
+            If TypeOf ctl Is ComboBox AndAlso DirectCast(ctl, ComboBox).DroppedDown Then DirectCast(ctl, ComboBox).DroppedDown = False
+            For Each child As Control In ctl.Controls
+                pending.Push(child)
+            Next
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The hover panel's text and the row tip take the rows' font: Arial at the size of the
+    ''' current zoom step.
+    ''' </summary>
+    Friend Sub ApplyFonts()
+        Dim textFont As New Font("Arial", SizeTable.FontSizes(ClipRegionHelpers.ZoomIndex))
+        InfoLabel.Font = textFont
+        SecondPanel.Font = textFont
+        PlainLabel.Font = textFont
+    End Sub
+
+    ''' <summary>
+    ''' One row a layer, the top layer first: layers are painted from 0 up to LayerCount, so row 1
+    ''' shows layer LayerCount and the last row layer 0.
+    ''' </summary>
+    Friend Sub LoadLayers()
+        Dim row As Integer
+        ReDim LayerOrder(ClipRegionHelpers.LayerCount + 1)
+        For row = 1 To ClipRegionHelpers.LayerCount + 1
+            LayerOrder(row) = ClipRegionHelpers.LayerCount + 1 - row
+        Next row
+    End Sub
+
+    ''' <summary>
+    ''' The page has a row for each entry of LayerOrder; a row's item id is its layer.
+    ''' </summary>
+    Friend Sub BuildPages()
+        Dim row As Integer
+        pageCount = UBound(LayerOrder)
+        ReDim ClipRegionHelpers.ItemIds(pageCount)
+        For row = 1 To pageCount
+            ClipRegionHelpers.ItemIds(row) = LayerOrder(row)
+        Next row
+    End Sub
+
+    ''' <summary>
+    ''' The scroll bars and the status label form a column at the page's right edge: the status
+    ''' label at the bottom, the secondary bar above it and the primary bar over the rest. The rows
+    ''' fill the width left of the column.
+    ''' </summary>
+    Friend Sub ResizeControls()
+        Dim area As Rectangle = ContentPanel.ClientRectangle
+        Dim columnLeft As Integer = area.Right - SmallExtent
+        StatusLabel.SetBounds(columnLeft, area.Bottom - StatusLabelSize, SmallExtent, StatusLabelSize)
+        SecondaryScrollBar.SetBounds(columnLeft, StatusLabel.Top - SecondaryScrollBar.Height, SmallExtent, SecondaryScrollBar.Height)
+        PrimaryScrollBar.SetBounds(columnLeft, area.Top, SmallExtent, SecondaryScrollBar.Top - area.Top)
+        keyStepFloor = columnLeft
+        UpdatePageScrollBar()
+    End Sub
+
+    ''' <summary>
+    ''' The selected row and the row a move starts from show in the system's highlight colours,
+    ''' other rows in their layer's colour with the theme's text colour.
+    ''' </summary>
+    Friend Sub GetRowColors(ByVal row As Integer, ByVal moveStartRow As Integer, ByRef rowBack As Color, ByRef rowFore As Color)
+        If row = SelectedRow OrElse row = moveStartRow Then
+            rowBack = SystemColors.Highlight
+            rowFore = SystemColors.HighlightText
+        Else
+            rowBack = ClipRegionHelpers.LayerColors(LayerOrder(row))
+            rowFore = ThemeColors.TextColor
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The outline lies inside the row's bounds, so neighbouring rows do not draw over each other.
+    ''' </summary>
+    Friend Sub DrawRowBorder(ByVal bounds As Rectangle)
+        pageGraphics.DrawRectangle(SystemPens.ControlDark, bounds.X, bounds.Y, bounds.Width - 1, bounds.Height - 1)
+    End Sub
+
+    ''' <summary>
+    ''' -1 when no row is selected.
+    ''' </summary>
+    Friend Sub GetSelectedIndex(ByRef index As Integer)
+        index = SelectedRow
+    End Sub
+
+    ''' <summary>
+    ''' Selects the row holding itemId and scrolls it into view; with selected False the selection
+    ''' is cleared. keepScroll leaves the scroll position as it is, deferDraw leaves the redraw to
+    ''' the caller. An id no row holds leaves nothing selected.
+    ''' </summary>
+    Friend Sub SelectItem(ByVal selected As Boolean, ByVal itemId As Integer, ByVal keepScroll As Boolean, ByVal deferDraw As Boolean)
+        Dim row As Integer
+        SelectedRow = -1
+        If selected Then
+            For row = 1 To pageCount
+                If ClipRegionHelpers.ItemIds(row) = itemId Then
+                    SelectedRow = row
+                    Exit For
+                End If
+            Next row
+            If Not keepScroll AndAlso SelectedRow <> -1 Then ScrollToPage(itemId)
+        End If
+        If Not deferDraw Then DrawPage()
+    End Sub
+
+    ''' <summary>
+    ''' The secondary bar picks the zoom step of the row text; the row height, the page's scroll
+    ''' range and the page follow it. A step past the end of the size table takes the last size.
+    ''' </summary>
+    Friend Sub ScrollSecondaryTo(ByVal zoomStep As Integer)
+        If zoomStep > UBound(SizeTable.FontSizes) Then zoomStep = UBound(SizeTable.FontSizes)
+        ClipRegionHelpers.ZoomIndex = zoomStep
+        ComputeItemHeight()
+        UpdatePageScrollBar()
+        DrawPage()
+    End Sub
+
+    ''' <summary>
+    ''' The row's tip is PlainLabel, in the hover panel.
+    ''' </summary>
+    Friend Sub ShowRowText()
+        PlainLabel.Text = rowText
+        PlainLabel.Visible = True
+        PlainLabel.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' The tip sits at the hover panel's top right corner.
+    ''' </summary>
+    Friend Sub PositionRowTip()
+        PlainLabel.Location = New Point(SecondPanel.ClientSize.Width - PlainLabel.Width, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Moves the active layer's row to the selected row; the rows between shift by one and the
+    ''' item ids follow. Without a selection, or with the active layer in no row, nothing moves.
+    ''' </summary>
+    Friend Sub CommitLayerMove()
+        Dim fromRow As Integer
+        Dim row As Integer
+        Dim movedLayer As Integer
+        If SelectedRow = -1 Then Exit Sub
+        For row = 1 To pageCount
+            If LayerOrder(row) = DrawingSettings.ActiveLayer Then fromRow = row
+        Next row
+        If fromRow = 0 Then Exit Sub
+        movedLayer = LayerOrder(fromRow)
+        If fromRow < SelectedRow Then Array.Copy(LayerOrder, fromRow + 1, LayerOrder, fromRow, SelectedRow - fromRow)
+        If fromRow > SelectedRow Then Array.Copy(LayerOrder, SelectedRow, LayerOrder, SelectedRow + 1, fromRow - SelectedRow)
+        LayerOrder(SelectedRow) = movedLayer
+        BuildPages()
+        DrawPage()
+    End Sub
+
+    ''' <summary>
+    ''' The moved object takes the selected row's layer, and its marker that row. Without a
+    ''' selection nothing moves.
+    ''' </summary>
+    Friend Sub CommitObjectMove(ByVal redraw As Boolean)
+        If SelectedRow = -1 Then Exit Sub
+        ClipRegionHelpers.MarkerRow = SelectedRow
+        ExportState.CurrentLayer = LayerOrder(SelectedRow)
+        If redraw Then DrawPage()
+    End Sub
+
+    ''' <summary>
+    ''' The hover panel shows the control's picture, drawn into HoverLabelC by DrawPreviewImage: for
+    ''' a mode toolbar the image its button shows now. Other controls show none.
+    ''' </summary>
+    Friend Sub ShowControlTip(ByVal ctl As Control)
+        ClearControlHover()
+        If TypeOf ctl Is ToolBar Then
+            With DirectCast(ctl, ToolBar)
+                previewImage = .ImageList.Images(.Buttons(0).ImageIndex)
+            End With
+        End If
+        HoverLabelC.Invalidate()
     End Sub
 End Class

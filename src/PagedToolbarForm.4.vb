@@ -16,7 +16,7 @@ Partial Friend Class PagedToolbarForm
 			If ctl.Visible Then
 				If ctl.Bounds.Contains(mouseX, pageIndex) Then
 					
-					ShowControlHover(ctl)
+					ShowControlTip(ctl)
 					Exit Sub
 					
 				End If
@@ -28,21 +28,12 @@ Partial Friend Class PagedToolbarForm
 	End Sub
 	
 	''' <summary>
-	''' focusTracker holds the hovered control. HighlightHelper repaints the frame area of the
-	''' control that gains (3) or loses (4) the hover.
+	''' Clears the hover panel: the control picture ShowControlTip set and the row tip.
 	''' </summary>
-	Friend Sub ShowControlHover(ByVal ctl As System.Windows.Forms.Control)
-		If ctl Is focusTracker Then Exit Sub
-		ClearControlHover()
-		focusTracker = ctl
-		HighlightHelper.UpdateHighlight(3, ctl, focusTracker, focusedControl)
-	End Sub
-	
 	Friend Sub ClearControlHover()
-		If focusTracker Is Nothing Then Exit Sub
-		Dim ctl As System.Windows.Forms.Control = focusTracker
-		focusTracker = Nothing
-		HighlightHelper.UpdateHighlight(4, ctl, focusTracker, focusedControl)
+		If previewImage IsNot Nothing Then previewImage.Dispose() : previewImage = Nothing
+		PlainLabel.Visible = False
+		HoverLabelC.Invalidate()
 	End Sub
 	
 	Friend Sub StartAnimationTimer()
@@ -154,13 +145,14 @@ Partial Friend Class PagedToolbarForm
 		
 	End Sub
 	
-	Friend Sub HandleTimerTick(ByVal Sender As Object, ByVal e As System.EventArgs)
+	Friend Sub HandleTimerTick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
 		
 		Dim passes As Integer = LayoutCounter.Passes
 		Dim threshold As Single = BufferConfig.Threshold
 		
-		
-		AudioPlayer.ShowOverlay()
+		' Each tick shows the hover picture of the control under the pointer.
+		Dim pointer As System.Drawing.Point = PointToClient(System.Windows.Forms.Cursor.Position)
+		HoverControlAt(Controls, pointer.X, pointer.Y)
 		
 		
 	End Sub
@@ -411,7 +403,7 @@ Partial Friend Class PagedToolbarForm
 		Dim depth As Integer = DepthCounter.Level
 		If mouseX > keyStepFloor - 1 Then
 			If PlaybackOptions.AutoPlay = True Then
-				PreviewActions.Refresh()
+				ClearControlHover()
 				Exit Sub
 			End If
 		Else
@@ -447,7 +439,7 @@ Partial Friend Class PagedToolbarForm
 				If currentIndex = -1 Then
 					SelectItem(False, 0, False, False)
 					If PlaybackOptions.AutoPlay = True Then
-						PreviewActions.Refresh()
+						ClearControlHover()
 					End If
 					Exit Sub
 				End If
@@ -460,7 +452,7 @@ Partial Friend Class PagedToolbarForm
 					If previousIndex <> currentIndex Then
 						SelectItem(False, 0, False, False)
 						If PlaybackOptions.AutoPlay = True Then
-							PreviewActions.Refresh()
+							ClearControlHover()
 						End If
 					End If
 				End If
@@ -733,7 +725,7 @@ Partial Friend Class PagedToolbarForm
 		
 		'Downloads the Form to have the newset sizes.
 		'this will be the standard and default resizing
-		LayoutScaler.Capture(2, 4, Me, ClipRegionHelpers.pageHeader)
+		NameUtils.PlaceForm(2, 4, Me, ClipRegionHelpers.pageHeader)
 		
 		'Now let's resize the form
 		Me.Size = ClipRegionHelpers.pageHeader.Size
@@ -742,7 +734,7 @@ Partial Friend Class PagedToolbarForm
 		ResizeControls()
 		
 		ApplyFonts()
-		LoadImages()
+		RefreshModeLabels()
 		
 		'For these were Push Button the push button.
 		If FileTypeExtensions.FileExtensions = True Then

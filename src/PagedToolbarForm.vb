@@ -83,6 +83,7 @@ Partial Friend Class PagedToolbarForm
     Friend HoveredButton As System.Windows.Forms.ToolBarButton
     Friend HoveredImageIndex As Integer
     Friend LastHitIndex As Integer
+    Friend SelectedRow As Integer = -1
     Friend LayerOrder As Integer()
     Friend IsClosing As Boolean
     Friend IsLoaded As Boolean

@@ -1,4 +1,5 @@
 Module PayloadTables
+    Friend Data As Integer()
     Friend Instance As New SliderSetting
     ''' <summary>
     ''' SessionFile writes and reads indices 1 to 8.

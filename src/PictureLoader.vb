@@ -360,8 +360,8 @@ Module PictureLoader
         ' while playback or streaming is active.
         Dim blVideoPlaying = ItemSizing.IsPlaying Or MediaState.IsStreaming
 
-        LayoutManager.RefreshLayout()
-        PanelManager.ArrangePanels()
+        WindowHelpers.RefreshLayout()
+        TimingState.MainWindow.ArrangePanels()
 
         If Not blVideoPlaying Then
             CellGeometry.Recalculate()
@@ -431,18 +431,18 @@ HandleError:
 
         ErrorState.Clear()
 
-        PageCacheTools.Release()
+        PageCacheTools.ClearCache()
 
         Call PictureLoader.CloseStream(stream)
 
-        Dim message = TextMeasurer.GetText(CellValue.LoadErrorId, MessageSet.DocumentError, True)
+        Dim message = TextMeasurer.FormatMessage(MessageSet.DocumentError, CellValue.LoadErrorId, True)
 
         MsgBox(message, MsgBoxStyle.Exclamation)
 
         GoTo LoadFailed
 
 ErrorHandler:
-        ErrorLog.RecordError()
+        ErrorLog.Record()
         Resume HandleError
 
     End Sub
@@ -469,10 +469,10 @@ ErrorHandler:
         frameTick.CurrentFrame = -1
         If DisplayState.IsVisible() Then
             With ProjectInfo.HostForm
-                .Canvas.Invalidate()
+                .CanvasPanel.Invalidate()
                 ' Update paints the canvas right away instead of waiting for the next paint
                 ' message.
-                .Canvas.Update()
+                .CanvasPanel.Update()
             End With
         End If
 

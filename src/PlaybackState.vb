@@ -7,4 +7,18 @@ Module PlaybackState
     Friend IsPlaying As Boolean
     Friend Position As Single
     Friend StartOffset As Integer
+
+    ''' <summary>
+    ''' Forgets the closed document's playback: nothing loaded, active or playing, no file, chapter
+    ''' or position. Current keeps its window.
+    ''' </summary>
+    Friend Sub Reset()
+        CurrentChapter = 0
+        CurrentFile = ""
+        IsActive = False
+        IsLoaded = False
+        IsPlaying = False
+        Position = 0
+        StartOffset = 0
+    End Sub
 End Module

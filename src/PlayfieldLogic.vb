@@ -353,9 +353,9 @@ Friend Module PlayfieldLogic
 
         If stepKind = 1 Then
             TextDrawing.RefreshLayout()
-            PageCacheTools.Rebuild()
-            LayoutTools.Update()
-            ToolbarTools.Refresh()
+            TimingState.MainWindow.ArrangePanels()
+            CellGeometry.Recalculate()
+            ProjectInfo.ToolBarHost.UpdateToolBarStates()
         End If
 
         If stepKind = 2 Then
@@ -371,7 +371,7 @@ Friend Module PlayfieldLogic
                 ToolActions.Apply(ColorPalette2.CurrentColor, tool, column, row)
                 If EditTracker.Modified Then
                     DeactivateHelper.Deactivate()
-                    RedrawTools.Invalidate(1, 0, 1)
+                    Rules.Apply(1, 0, 1)
                 End If
             End If
 
@@ -381,7 +381,7 @@ Friend Module PlayfieldLogic
                     ToolActions.Apply(ColorPalette2.CurrentColor, tool, ToolOptions.Width, ImageSettings.Size)
                     If EditTracker.Modified Then
                         DeactivateHelper.Deactivate()
-                        RedrawTools.Invalidate(1, 0, 1)
+                        Rules.Apply(1, 0, 1)
                     End If
             End Select
 
@@ -389,7 +389,7 @@ Friend Module PlayfieldLogic
                 ToolActions.Apply(ColorPalette2.CurrentColor, tool, column, row)
                 If EditTracker.Modified Then
                     DeactivateHelper.Deactivate()
-                    RedrawTools.Invalidate(1, 0, 1)
+                    Rules.Apply(1, 0, 1)
                 End If
             End If
 
@@ -418,7 +418,7 @@ Friend Module PlayfieldLogic
                     End If
                 End If
                 If ClipRegionHelpers.IsPreviewMode Then
-                    TimingState.EditorForm.SetViewMode(2)
+                    DglViewerHelpers.SetViewMode(2)
                 End If
             End If
         End If

@@ -107,8 +107,23 @@ Module PreviewRenderer
         Overlay.Canvas.InterpolationMode = oldInterpolation
         Overlay.Canvas.PixelOffsetMode = oldPixelOffset
         layerImage = Nothing
-        RegionHelper.AddRectangle(clipRegion, frameRect)
+        RegionBuilder.AddRectangle(clipRegion, frameRect)
         TextExporter.IsWriting = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws the image on show over the whole target through g, which becomes the shared drawing
+    ''' surface. quality is the InterpolationMode it is scaled with: 3 (bilinear) for the screen
+    ''' preview, 4 (bicubic) for the printed page.
+    ''' </summary>
+    Friend Sub RenderPreview(ByVal target As Image, ByVal g As Graphics, ByVal quality As Integer)
+        Dim page As Image = Nothing
+        ClipRegionHelpers.Image2 = target
+        ClipRegionHelpers.Graphics2 = g
+        DisplayManager.LoadCurrentImage(page)
+        If page Is Nothing Then Exit Sub
+        g.InterpolationMode = CType(quality, InterpolationMode)
+        g.DrawImage(page, 0, 0, target.Width, target.Height)
     End Sub
 
     ''' <summary>
@@ -136,7 +151,7 @@ Module PreviewRenderer
             fontIndex = line.FontIndex
             fontName = line.FontName
             ' The scale is never allowed below 2.0.
-            FontScaling.GetScale(itemIndex, line.Size, scale, 2.0F)
+            GetScaledFontSize(itemIndex, line.Size, scale, 2.0F)
             firstIndex = line.StartIndex
             lastIndex = line.EndIndex
             ' A -1 bound marks a line with no characters, and such a line is skipped.

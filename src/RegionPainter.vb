@@ -23,7 +23,7 @@ Module RegionPainter
         RectangleHelpers.Deflate(2, innerBounds)
         'Draw the frame
         If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
-            FrameDrawing.DrawFrame(outerBounds)
+            LSD_Module1.DrawFrame(outerBounds)
         End If
         ' The caller's region is restored before intersecting, otherwise the body clip would still
         ' lack the excluded inner area.
@@ -76,7 +76,7 @@ Module RegionPainter
                             End If
                         End If
                         ' Only multi-slot captions get the slot count inserted.
-                        caption = TextMeasurer.InsertValue(caption, slotCount.ToString(), False)
+                        caption = TextMeasurer.FormatMessage(caption, slotCount.ToString(), False)
                     End If
                 End If
             End If
@@ -170,7 +170,7 @@ Module RegionPainter
     End Sub
     ''' <summary>
     ''' Advances the reading position by the step count computed for the cell and reports whether
-    ''' the end was reached. StepDriver.Finish runs only on that exact arrival.
+    ''' the end was reached. EndOfDocument.Notify runs only on that exact arrival.
     ''' </summary>
     Friend Sub TryAdvanceCursor(ByVal cellId As Integer, ByRef reachedEnd As Boolean)
         Dim stepCount As Integer
@@ -178,7 +178,7 @@ Module RegionPainter
         Dim row As Integer
         Counters.Calls += 1
         Counters.Scale += 1.0F
-        PlaybackState.Refresh()
+        ScoreUpdater.UpdateZoomFactor()
         RenderUtilities.CalculateSpacing(cellId, CursorSettings.StepSize, ZoomState.Factor, stepCount)
         FileLoader.AdvanceCounters()
         ' With no step the position is unchanged and reachedEnd is False.
@@ -191,14 +191,14 @@ Module RegionPainter
             ClipboardState.position += stepCount
             TextDrawing.AnimateTransition(cellId, animated)
             Dim column As Integer = IndexTable.Columns(ClipboardState.position)
-            row = RowTable.Rows(ClipboardState.position)
+            row = IndexTable.Rows(ClipboardState.position)
             ViewerUtilities.ApplyClipRegion(column, row)
             ' Only the steps actually taken after clamping are counted.
             ReadingStats.TotalSteps += stepCount
             ' After the clamp the position cannot exceed MaxPosition, so this holds only when the
             ' end is reached exactly.
             If ClipboardState.position >= DocumentBounds.MaxPosition AndAlso ClipboardState.position = DocumentBounds.MaxPosition Then
-                StepDriver.Finish()
+                EndOfDocument.Notify()
                 reachedEnd = True
                 Exit Sub
             End If
@@ -397,12 +397,44 @@ Module RegionPainter
                 End If
         End Select
     End Sub
-    Friend Sub FillRegion(ByVal fillColor As Color, ByVal targetRegion As Region)
-        Dim brush As New SolidBrush(fillColor)
-        ClipRegionHelpers.Graphics2.FillRegion(brush, targetRegion)
-        brush.Dispose()
-    End Sub
     Friend Sub IncrementCounter(ByVal values() As Integer, ByVal weights() As Single, ByRef text As String)
         Counter.PageCount += 1
+    End Sub
+
+    ''' <summary>
+    ''' The clip Graphics2 had before Prepare; Restore puts it back.
+    ''' </summary>
+    Friend PreparedClip As Region
+
+    ''' <summary>
+    ''' Saves the clip on Graphics2 and limits painting to the item's box on the layout grid.
+    ''' </summary>
+    Friend Sub Prepare(ByVal kind As Integer, ByVal index As Integer)
+        Dim bounds As Rectangle
+        If preparedClip IsNot Nothing Then preparedClip.Dispose()
+        preparedClip = ClipRegionHelpers.Graphics2.Clip
+        CellGeometry.GetCellRectangle(kind, index, bounds)
+        ClipRegionHelpers.Graphics2.SetClip(bounds, CombineMode.Replace)
+    End Sub
+
+    ''' <summary>
+    ''' Puts back the clip saved by Prepare, before item index is marked with value. Without a
+    ''' saved clip the clip is left as it is.
+    ''' </summary>
+    Friend Sub Restore(ByVal index As Integer, ByVal value As Integer)
+        If preparedClip Is Nothing Then Exit Sub
+        ClipRegionHelpers.Graphics2.SetClip(preparedClip, CombineMode.Replace)
+        preparedClip.Dispose()
+        preparedClip = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Repaints object id of the given kind inside region, on the active layer. region is the
+    ''' caller's copy and is disposed here; index is the object's place in its list.
+    ''' </summary>
+    Friend Sub RestoreRegion(ByVal id As Integer, ByVal kind As Integer, ByVal index As Integer, ByVal region As Region)
+        ClipRegionHelpers.Graphics2.SetClip(region, CombineMode.Replace)
+        ImageRenderer.DrawRegion(kind, id, DrawingSettings.ActiveLayer, region)
+        region.Dispose()
     End Sub
 End Module

@@ -28,7 +28,7 @@ Friend Module RenderUtilities
         Dim iasp As Boolean
         Dim sngPosX, sngPosY As Single
         Dim intShapeWidth, intShapeHeight As Integer
-        ObjectTypeInfo.GetTypeFlags(objectKind, isCustomObject, iasp)
+        KindInfo.Classify(objectKind, isCustomObject, iasp)
         If objectKind = 11 Then
             intWidth = FontStyleTable.FontEntries(objectIndex).Frame
             intHeight = FontStyleTable.FontEntries(objectIndex).Index
@@ -241,7 +241,7 @@ exitsub:
         EffectDefaults.MaxEffects = GeometryHelper.ComputeLogScaledValue(8, 400, sng_temp)
 
         ' QualityLevel and all the limits are set before Apply runs.
-        QualitySettings.Apply()
+        LSD_Module1.RebuildAll()
     End Sub
 
     Friend Sub ApplyMediumPreset()

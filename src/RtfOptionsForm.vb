@@ -65,7 +65,7 @@ Friend Class RtfOptionsForm
         ' Hover is cleared before the style update so it sees no hovered control.
         HoveredControl = Nothing
         HighlightHelper.UpdateHighlight(4, ctl, HoveredControl, FocusedControl)
-        AppWindowActions.ResetHover()
+        HoverHelper.Clear()
     End Sub
 
     Friend Sub OnControlMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, ApplyLayout.MouseEnter
@@ -73,7 +73,7 @@ Friend Class RtfOptionsForm
         HoveredControl = ctl
         HighlightHelper.UpdateHighlight(3, ctl, HoveredControl, FocusedControl)
         DeactivateHelper.SetActive(False)
-        HoverHelper.Notify()
+        StatusHelper.UpdateStatus()
     End Sub
 
     Friend Sub RefreshLayout(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, ApplyLayout.MouseLeave
@@ -202,7 +202,7 @@ Friend Class RtfOptionsForm
         If Not ctl.Enabled Then
             imageIndex += 1
         End If
-        ToolTips.ImageTip.ShowFor(ctl, 1, False, 49, imageIndex)
+        IconOverlay.Instance.ShowIcon(ctl, 1, False, 49, imageIndex)
     End Sub
 
     Friend Sub SetupForm()
@@ -242,7 +242,7 @@ Friend Class RtfOptionsForm
     End Sub
 
     Friend Sub RefreshDisplay()
-        ToolTips.ImageTip.HideTip()
+        IconOverlay.Instance.HideIcon()
     End Sub
 
     Friend Sub OnFormLoad(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -252,7 +252,7 @@ Friend Class RtfOptionsForm
         IsSelectionActive = True
         ' HostForm points at this form only while WaitFor runs.
         SecureStreamState.HostForm = Me
-        ThreadHelper.WaitFor(5)
+        ThreadHelper.Pause(5)
         SecureStreamState.HostForm = Nothing
         SetupForm()
         IsFormShown = True
@@ -264,7 +264,7 @@ Friend Class RtfOptionsForm
     End Sub
 
     Friend Sub OnFormKeyDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        KeyHandlers.Current.ProcessKey(e)
+        MonitorKeyboardForSecurity.Instance.TestKeyForWindowsSecurity(e)
         If e.Handled Then
             Return
         End If

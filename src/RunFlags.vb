@@ -1,3 +1,4 @@
 Module RunFlags
     Friend IsCancelled As Boolean
+    Friend PlaySound As Boolean
 End Module

@@ -35,7 +35,7 @@ Friend Module ScoreUpdater
                 Next
             End If
             If GroupMode.Active Then
-                WindowState2.Tracker.GetSelectedIndex(groupIndex)
+                SelectionHelpers.GetSelectedIndex(groupIndex)
                 For i = 1 To count
                     If (i = groupIndex) Then
                         foreColor = GraphicDefaults.SelectedForeColor
@@ -194,7 +194,7 @@ Friend Module ScoreUpdater
             Next
         End If
         If GroupMode.Active Then
-            WindowState2.Tracker.GetSelectedIndex(groupIndex)
+            SelectionHelpers.GetSelectedIndex(groupIndex)
             For i = 1 To count
                 TimingState.Selected(i) = (i = groupIndex)
             Next
@@ -239,14 +239,14 @@ Friend Module ScoreUpdater
             clip.Intersect(area)
             clip.Intersect(ClipRegionHelpers.SlotRegions(slot))
         End If
-        SlotPainter.PaintBackground(ClipRegionHelpers.SlotOf(selectedIndex), clip)
+        TileDrawing.DrawTileClipped(ClipRegionHelpers.SlotOf(selectedIndex), clip)
         If OutputMode.IsLive AndAlso BitmapCache.Enabled AndAlso ClipRegionHelpers.HasBackground Then
             ScreenUtilities.DrawCurrentImage()
             RegionBlitter.CopyRegion(clip, ClipRegionHelpers.BackBuffer)
         End If
         ' Invalidate must run before clip is disposed. The region is created in this method, so it
         ' is disposed here.
-        ScreenFlusher.Invalidate(clip)
+        FrameLayout.RefreshRegion(clip)
         clip.Dispose()
         clip = Nothing
         ' The array is shrunk once painting is over.
@@ -362,7 +362,7 @@ Friend Module ScoreUpdater
         ' The override has to come before the brush is made, because the brush takes textColor at
         ' creation.
         If (Not DrawTileImage.Suppressed AndAlso DepthCounter.UseOverrides AndAlso ListCache.SingleMode) Then
-            ColorOverrides.ApplyOverride(fieldId, entryIndex, textColor)
+            ChartHelpers.ApplyTransparency(fieldId, entryIndex, textColor)
         End If
         textBrush = New SolidBrush(textColor)
         layoutRect = CType(rect, RectangleF)
@@ -378,11 +378,11 @@ Friend Module ScoreUpdater
         ' Only field 21 reads a transform. For every other field useTransform stays False and the
         ' text is drawn untransformed.
         If (fieldId = 21) Then
-            TransformSettings.ReadTransform(fieldId, entryIndex, flipX, flipY, rotate, angle, useTransform)
+            TransformSettings.GetTransform(fieldId, entryIndex, flipX, flipY, rotate, angle, useTransform)
         End If
         Dim emptyBounds As Rectangle
         If (useTransform) Then
-            ClipRegionHelpers.Graphics2.Transform = MatrixBuilder.BuildMatrix(fieldId, entryIndex, emptyBounds, flipX, flipY, rotate, angle)
+            ClipRegionHelpers.Graphics2.Transform = MediaPlaybackHelpers.BuildTransformMatrix(fieldId, entryIndex, emptyBounds, flipX, flipY, rotate, angle)
         End If
         CellRenderer.DrawCellText(ClipRegionHelpers.Graphics2, FontStyleTable.FontEntries(entryIndex).SubTitle, labelFont, textBrush, layoutRect, format)
         If (fieldId = 21) Then

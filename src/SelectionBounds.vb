@@ -1,7 +1,6 @@
 Module SelectionBounds
     Friend Area As Rectangle
     Friend Captions(50) As String
-    Friend Labels As String()
     Friend Limit As Integer
     Friend MciParams As MCI_GENERIC_PARMS
     Friend GenericParams As MCI_GENERIC_PARMS

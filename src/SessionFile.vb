@@ -182,7 +182,7 @@ Cancelled:
 ShowError:
         On Error Resume Next
         MenuModule.CloseStreams(stream, writer)
-        message = TextMeasurer.FormatSaveError(_vwvvwvvwwwvvwwv, SessionCaption, True)
+        message = TextMeasurer.FormatMessage(_vwvvwvvwwwvvwwv, SessionCaption, True)
         style = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
         ' Retry restarts the whole save with a new temp file.
         answer = MsgBox(message, style)

@@ -229,9 +229,12 @@ Friend Class SessionInitializer
         CryptoState.KeyIndex = -1
         ToolState.Index = -1
 
-        For i = 0 To SignalSettings.LabelCaptions.Length - 1
-            SignalSettings.LabelCaptions(i) = ""
-        Next
+        ' The captions are never allocated elsewhere; unallocated, there are none to clear.
+        If SignalSettings.LabelCaptions IsNot Nothing Then
+            For i = 0 To SignalSettings.LabelCaptions.Length - 1
+                SignalSettings.LabelCaptions(i) = ""
+            Next
+        End If
 
         MediaPlayerNative.IsOpen = False
         BackupSettings.IsEnabled = False

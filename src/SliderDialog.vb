@@ -20,7 +20,7 @@ Friend Class SliderDialog
         Dim control As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         _focusedControl = Nothing
         HighlightHelper.UpdateHighlight(2, control, _hoveredControl, _focusedControl)
-        TipHelper.HideTip()
+        IconOverlay.Instance.HideIcon()
     End Sub
 
     Friend Sub DrawFocusMarks(ByVal g As System.Drawing.Graphics, ByVal target As System.Windows.Forms.Control)
@@ -33,7 +33,7 @@ Friend Class SliderDialog
     End Sub
 
     Friend Sub ResetHoverImage()
-        SkinManager.Instance.ResetImage()
+        IconOverlay.Instance.HideIcon()
     End Sub
 
     Friend Sub HighlightControlAt(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal pageIndex As Integer)
@@ -105,7 +105,7 @@ Friend Class SliderDialog
     End Sub
 
     Friend Sub UpdateValueLabel()
-        ValueLabel.Text = SliderValues.Labels(_currentValue).ToString()
+        ValueLabel.Text = SliderValues.Labels(_currentValue)
         ValueLabel.Update()
     End Sub
 
@@ -139,7 +139,7 @@ Friend Class SliderDialog
         If Not target.Enabled Then
             imageIndex += 1
         End If
-        SkinManager.Instance.ApplyImage(target, 1, False, 55, imageIndex)
+        IconOverlay.Instance.ShowIcon(target, 1, False, 55, imageIndex)
     End Sub
 
     Friend Sub SyncScrollBar()
@@ -163,11 +163,11 @@ Friend Class SliderDialog
         End If
         _hoveredControl = Nothing
         HighlightHelper.UpdateHighlight(4, control, _hoveredControl, _focusedControl)
-        AppWindowActions.ClearHover()
+        HoverHelper.Clear()
     End Sub
 
     Friend Sub OnFormActivated(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        ActivationHelper.Refresh()
+        StatusHelper.UpdateStatus()
         If _sliderEnabled AndAlso _activationState = 0 Then
             _activationState = 1
             Me.Enabled = True
@@ -189,7 +189,7 @@ Friend Class SliderDialog
         _hoveredControl = control
         HighlightHelper.UpdateHighlight(3, control, _hoveredControl, _focusedControl)
         DeactivateHelper.SetActive(False)
-        HoverHelper.Notify()
+        StatusHelper.UpdateStatus()
     End Sub
 
     Friend Sub OnControlMouseLeaveImage(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OkButton.MouseLeave, CancelButton.MouseLeave, ValueScrollBar.MouseLeave, ValueLabel.MouseLeave
@@ -262,7 +262,7 @@ Friend Class SliderDialog
         _focusedControl = control
         HighlightHelper.UpdateHighlight(1, control, _hoveredControl, _focusedControl)
         DeactivateHelper.SetActive(False)
-        HelpTopics.ShowTopic(Me.Name & "-" & control.Name)
+        StatusHelper.SetContext(Me.Name & "-" & control.Name)
     End Sub
 
     Friend Sub StoreOriginalValue()

@@ -9,7 +9,7 @@ Module StringTable
 
         ClipRegionHelpers.EntryTexts(index) = text
         ' Lookup fills found and valid, and writes the handle straight into this entry's slot.
-        TextCache.Lookup(text, found, valid, ClipRegionHelpers.EntryHandles(index))
+        OverlayController.TryLoadImage(text, found, valid, ClipRegionHelpers.EntryHandles(index))
         If found Then
             If valid Then
                 ClipRegionHelpers.EntryStatus(index) = 0
@@ -24,7 +24,7 @@ Module StringTable
         End If
     End Sub
     Friend Sub SetDefaultMode()
-        ModeSwitcher.SetMode(3)
+        ViewModes.SetMode(32)
     End Sub
     Friend Sub IncrementCounter()
         Counter.Value += 1

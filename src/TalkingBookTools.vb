@@ -68,6 +68,22 @@ Module TalkingBookTools
         Show_Mouse_Cursor()    'Screen grab forces it to disappear
         Grab_Screen(ImageSettings.GrabBitmap, GrabGraphic, 2)
     End Sub
+    Friend Sub Show_Mouse_Cursor()
+        Cursor.Show()
+    End Sub
+    ''' <summary>
+    ''' Copies the screen into target through its graphics g: area 2 is the part of the screen
+    ''' under the grab form's MainPictureBox, any other area the primary screen from its top left.
+    ''' </summary>
+    Friend Sub Grab_Screen(ByVal target As Bitmap, ByVal g As Graphics, ByVal area As Integer)
+        Dim source As Point = Screen.PrimaryScreen.Bounds.Location
+        If area = 2 Then
+            With TimingState.ScreenGrabForm.MainPictureBox
+                source = .PointToScreen(.ClientRectangle.Location)
+            End With
+        End If
+        g.CopyFromScreen(source, Point.Empty, target.Size)
+    End Sub
     ''' <summary>
     ''' The OGG encoder that the audio export runs: Debian's oggenc (vorbis-tools).
     ''' </summary>

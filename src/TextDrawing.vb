@@ -188,7 +188,7 @@ Friend Module TextDrawing
     ''' </summary>
     Friend Sub ApplyViewMode(ByVal mode As Integer)
         If mode = 1 Then
-            DeactivateHelper.EnterFullScreen()
+            ViewModes.SetMode(31)
         End If
         If mode = 2 Then
             ViewModes.ShowNormal()
@@ -201,7 +201,7 @@ Friend Module TextDrawing
         Dim result As DialogResult
         ' Edits are committed before the check and the dialog, so the summary reflects the current
         ' state.
-        EditorState.CommitChanges(True, True, True)
+        Gui.ApplyPendingUpdates(True, True, True)
         Dim style As MsgBoxStyle
         Dim length As Integer, errorIndex As Integer
         ' A non-empty message 50 blocks the summary. Its number is shown in the warning and
@@ -254,59 +254,7 @@ Friend Module TextDrawing
     Friend Sub ComputeCenterPoint(ByVal itemKind As Integer, ByVal index As Integer, ByRef centerX As Integer, ByRef centerY As Integer)
         Dim firstColumn As Integer
         Dim lastRow As Integer, firstRow As Integer, lastColumn As Integer
-        ' Each kind reads a different item table. The end column and row are start plus span. Any
-        ' other kind leaves all four at 0.
-        Select Case itemKind
-            Case 1
-                With FontCatalog.Items(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
-                End With
-            Case 2
-                With TableDefaults.Columns(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
-                End With
-            Case 3
-                With ScaleItems.Items(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
-                End With
-            Case 4
-                With SlideStore.Records(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
-                End With
-            Case 5
-                With ToolbarStrings.Lists(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
-                End With
-            Case 6
-                With MeasurementSet.Labels(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
-                End With
-            Case 7
-                With RichTextDefaults.Controls(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
-                End With
-        End Select
+        CellGeometry.GetGridSpan(itemKind, index, firstColumn, firstRow, lastColumn, lastRow)
         ' Integer division gives the midpoint. For example, positions 100 and 251 give 100 + 151 \
         ' 2 = 175.
         centerX = ClipRegionHelpers.ColumnPositions(firstColumn) + (ClipRegionHelpers.ColumnPositions(lastColumn) - ClipRegionHelpers.ColumnPositions(firstColumn)) \ 2
@@ -314,7 +262,7 @@ Friend Module TextDrawing
     End Sub
 
     Friend Sub RefreshLayout()
-        PageLayout.Rebuild()
+        WindowHelpers.RefreshLayout()
     End Sub
 
     Friend Sub SetVolume(ByVal volume As Integer)

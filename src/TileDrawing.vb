@@ -27,7 +27,7 @@ Module TileDrawing
                 frameVisible = True
             End If
             If ClipRegionHelpers.clipEnabled Then
-                ClipTests.TestFrameVisible(frameVisible)
+                ClipTester.CheckBackground(frameVisible)
             End If
         End If
         If hasFrame AndAlso frameVisible Then
@@ -109,16 +109,16 @@ Module TileDrawing
     End Sub
 
     Friend Sub CreateTileBrush(ByVal tileIndex As Integer, ByVal fromFrame As Boolean, ByVal fromList As Boolean, ByVal dashMode As Integer, ByRef tilePen As Pen)
-        Dim lineWidth As Single
+        Dim lineWidth As Integer
         Dim dashStyle As Integer
         If fromFrame Then
-            WindowUtilities.ScaleAndClamp(tileIndex, TileStyles.FrameStyles(tileIndex).LineWidth, lineWidth, 8.0F)
+            WindowUtilities.ScaleAndClamp(tileIndex, TileStyles.FrameStyles(tileIndex).LineWidth, lineWidth, 8)
             dashStyle = TileStyles.FrameStyles(tileIndex).DashStyle
         End If
         ' If both flags are set, the list values replace the frame values. If neither is set,
         ' width 0 and dash style 0 are passed on.
         If fromList Then
-            ChartHelpers.ComputeSectionSize(tileIndex, ListCache.Entries(tileIndex).LineWidth, lineWidth, 8.0F)
+            ChartHelpers.ComputeSectionSize(tileIndex, ListCache.Entries(tileIndex).LineWidth, lineWidth, 8)
             dashStyle = ListCache.Entries(tileIndex).DashStyle
         End If
         TextLayout.ApplyDashPattern(dashMode, lineWidth, dashStyle, tilePen)

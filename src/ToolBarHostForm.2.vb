@@ -30,7 +30,7 @@ Partial Friend Class ToolBarHostForm
             End If
         End If
         DeactivateHelper.SetFocusToTreeview(True)
-        StatusHelpers.ShowContext(Me.Name & "-" & focused.Name)
+        StatusHelper.SetContext(Me.Name & "-" & focused.Name)
     End Sub
 
     Friend Sub CollapseTree()
@@ -112,7 +112,7 @@ Partial Friend Class ToolBarHostForm
         m_CurrentNode = Nothing
     End Sub
 
-    Friend Sub ToolBar_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles PrimaryToolBar.ButtonClick, SecondaryToolBar.ButtonClick, TertiaryToolBar.ButtonClick, KeyboardToolBar.ButtonClick, EditToolBar.ButtonClick, ViewToolBar.ButtonClick, FormatToolBar.ButtonClick, TableToolBar.ButtonClick, MediaToolBar.ButtonClick, ReportToolBar.ButtonClick, SwitchToolBar.ButtonClick, LayoutToolBar.ButtonClick
+    Friend Sub ToolBar_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles PrimaryToolBar.ButtonClick, SecondaryToolBar.ButtonClick, TertiaryToolBar.ButtonClick, KeyboardToolBar.ButtonClick, EditToolBar.ButtonClick, ViewToolBar.ButtonClick, FormatToolBar.ButtonClick, TableToolBar.ButtonClick, MediaToolBar.ButtonClick, ReportToolBar.ButtonClick, SwitchToolBar.ButtonClick, LayoutToolBar.ButtonClick, RenderToolBar.ButtonClick
         DeactivateHelper.SetFocusToTreeview(True)
         If e.Button Is FooterButton Then FooterCommands.Execute()
         If e.Button Is SecondButton Then CommandState.PendingCommand = 13 : CommandTiming.DispatchCommand()
@@ -346,7 +346,7 @@ Partial Friend Class ToolBarHostForm
         End With
     End Sub
 
-    Friend Sub ToolBar_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeyboardToolBar.KeyDown, ViewToolBar.KeyDown, SwitchToolBar.KeyDown, LayoutToolBar.KeyDown
+    Friend Sub ToolBar_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeyboardToolBar.KeyDown, ViewToolBar.KeyDown, SwitchToolBar.KeyDown, LayoutToolBar.KeyDown, RenderToolBar.KeyDown
         DeactivateHelper.SetFocusToTreeview(True)
         Dim toolBar As System.Windows.Forms.ToolBar = CType(sender, System.Windows.Forms.ToolBar)
         If e.KeyCode = Keys.Return Then

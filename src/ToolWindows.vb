@@ -1,3 +1,3 @@
 Module ToolWindows
-    Friend PaletteWindow As PaletteForm
+    Friend PaletteWindow As PagedToolbarForm
 End Module

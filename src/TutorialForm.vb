@@ -102,10 +102,10 @@ Partial Friend Class TutorialForm
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         _isLoading = True
 
-        ' HostForm points at this form only while ThreadHelper.Run(5) executes and is cleared
+        ' HostForm points at this form only while ThreadHelper.Pause(5) executes and is cleared
         ' right after.
         SecureStreamState.HostForm = Me
-        ThreadHelper.Run(5)
+        ThreadHelper.Pause(5)
         SecureStreamState.HostForm = Nothing
         SetupLayout()
         ' Set only after SetupLayout has shown page 0, so an Activated event raised earlier leaves
@@ -141,11 +141,11 @@ Partial Friend Class TutorialForm
         ' Must run before _stepRects is indexed below and before PositionContentBox reads the
         ' combined rectangles.
         BuildStepRects()
-        rect = ScreenHelper.TargetForm.ViewArea.Bounds
+        rect = ScreenHelper.TargetForm.viewport.Bounds
         ' Centres the button panel horizontally over ViewArea. Example: Left 10, Width 800, panel
         ' 298 gives 10 + 251 = 261.
         panelLeft = rect.Left + (rect.Width - ButtonPanel.Width) \ 2
-        rect = RectangleToClient(ScreenHelper.TargetForm.ViewArea.RectangleToScreen(ScreenHelper.TargetForm.ViewArea.Bounds))
+        rect = RectangleToClient(ScreenHelper.TargetForm.viewport.RectangleToScreen(ScreenHelper.TargetForm.viewport.Bounds))
         Dim pageRegion As System.Drawing.Region
         Dim shadeRegion As System.Drawing.Region
         ButtonPanel.Location = New Point(panelLeft, rect.Top - 4)
@@ -217,7 +217,8 @@ Partial Friend Class TutorialForm
         If _pageIndex = 10 Then
             pageRtf = _pageRtf30
         End If
-        ContentBox.Rtf = pageRtf
+        ' A page whose text is not loaded shows an empty box (Mono refuses Rtf = Nothing).
+        If pageRtf Is Nothing Then ContentBox.Clear() Else ContentBox.Rtf = pageRtf
         ContentBox.ReadOnly = True
         ' Shows "current / last". With 11 step rectangles, page 3 reads "3 / 10". Page 0 keeps the
         ' label hidden.
@@ -250,7 +251,7 @@ Partial Friend Class TutorialForm
         Region = pageRegion
         ' The shade form is clipped to everything except the target, mapped into its own
         ' coordinates, so only the target is undimmed.
-        rect = ShadeHost.ShadeForm.RectangleToClient(RectangleToScreen(_stepRects(_pageIndex)))
+        rect = PreviewWindows.Preview.RectangleToClient(RectangleToScreen(_stepRects(_pageIndex)))
         If shadeRegion IsNot Nothing Then
             shadeRegion.Dispose()
             shadeRegion = Nothing
@@ -258,7 +259,7 @@ Partial Friend Class TutorialForm
         shadeRegion = New System.Drawing.Region
         shadeRegion.MakeInfinite()
         shadeRegion.Exclude(rect)
-        ShadeHost.ShadeForm.Region = shadeRegion
+        PreviewWindows.Preview.Region = shadeRegion
         RefreshHighlight()
         UpdateButtons()
     End Sub
@@ -344,11 +345,11 @@ Partial Friend Class TutorialForm
         End If
         ' The intro page dims the screen more heavily (0.8) than the step pages (0.4).
         If _pageIndex = 0 Then
-            ShadeHost.ShadeForm.Opacity = 0.8
+            PreviewWindows.Preview.Opacity = 0.8
 
         End If
         If _pageIndex > 0 Then
-            ShadeHost.ShadeForm.Opacity = 0.4
+            PreviewWindows.Preview.Opacity = 0.4
 
         End If
         ShowPage()
@@ -358,7 +359,7 @@ Partial Friend Class TutorialForm
     End Sub
 
     Friend Sub TutorialForm_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
-        DeactivateHelper.Apply(False)
+        DeactivateHelper.SetActive(False)
     End Sub
 
     ''' <summary>
@@ -510,6 +511,46 @@ Partial Friend Class TutorialForm
         _stepRects = New System.Drawing.Rectangle() _
         {_stepRect22, _stepRect32, _stepRect12, _stepRect23, _stepRect24, _stepRect06, _stepRect15, _stepRect25, _stepRect28, _stepRect11, _stepRect17}
 
+    End Sub
+
+    ''' <summary>
+    ''' The tour's targets are the target form's controls in its control order: step n is the n-th
+    ''' control's area in this form's client coordinates, and a step past the last control stays
+    ''' empty. The frame is the form's view area and the callout its footer bar. BuildStepRects
+    ''' combines them into the pages' targets.
+    ''' </summary>
+    Friend Sub LoadStepRects()
+        Dim targets(33) As Rectangle
+        Dim index As Integer
+        With ScreenHelper.TargetForm
+            For Each target As Control In .Controls
+                index += 1
+                If index > 33 Then Exit For
+                targets(index) = RectangleToClient(.RectangleToScreen(target.Bounds))
+            Next
+            _frameRect = RectangleToClient(.RectangleToScreen(.viewport.Bounds))
+            _calloutRect = RectangleToClient(.RectangleToScreen(.FooterPanel.Bounds))
+        End With
+        _stepRect01 = targets(1)
+        _stepRect02 = targets(2)
+        _stepRect03 = targets(3)
+        _stepRect04 = targets(4)
+        _stepRect05 = targets(5)
+        _stepRect07 = targets(7)
+        _stepRect08 = targets(8)
+        _stepRect09 = targets(9)
+        _stepRect10 = targets(10)
+        _stepRect13 = targets(13)
+        _stepRect14 = targets(14)
+        _stepRect16 = targets(16)
+        _stepRect18 = targets(18)
+        _stepRect20 = targets(20)
+        _stepRect21 = targets(21)
+        _stepRect26 = targets(26)
+        _stepRect27 = targets(27)
+        _stepRect29 = targets(29)
+        _stepRect30 = targets(30)
+        _stepRect33 = targets(33)
     End Sub
 
     Friend Sub CancelButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click

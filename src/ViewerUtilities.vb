@@ -21,13 +21,13 @@ Friend Module ViewerUtilities
         ' Command ids not listed here do nothing. 21 and 22 run the same handler.
         Select Case CryptoStore.CommandId
             Case 20 : SelectTreeNode(NodeRequest.Key, NodeLevelInfo.Level, NodeTextInfo.Text)
-            Case 21 : CommandHandlers.RunWithValue(CommandState.CurrentValue)
-            Case 22 : CommandHandlers.RunWithValue(CommandState.CurrentValue)
-            Case 85 : ExportCommands.Execute()
+            Case 21 : PageCacheTools.MoveScrollPosition(CommandState.CurrentValue)
+            Case 22 : PageCacheTools.MoveScrollPosition(CommandState.CurrentValue)
+            Case 85 : AudioUtilities.ExpandItems()
             Case 86, 87, 88 : PrintCommands.Print()
             Case 47, 48 : AudioPlayback.Play()
             Case 90, 91 : ViewCommands.Execute()
-            Case 49, 50, 54 : PaintHelpers.Redraw()
+            Case 49, 50, 54 : LSD_Module1.RefreshViews(CellValue.CellText, True)
         End Select
     End Sub
 
@@ -52,7 +52,7 @@ Friend Module ViewerUtilities
             TimingState.MainWindow.SetFullScreen(layoutMode = 4)
             PathConstants.SuppressResize = False
             TimingState.MainWindow.HideToolbars()
-            TimingState.MainWindow.SetViewMode(3)
+            DglViewerHelpers.SetViewMode(3)
             TimingState.MainWindow.UpdateView()
             If PlayerWindows.FloatingPlayer IsNot Nothing Then
                 If PlayerWindows.FloatingPlayer.IsShown = True Then
@@ -90,7 +90,7 @@ Friend Module ViewerUtilities
                 .Bounds = toolBarBounds
                 .Visible = True
             End With
-            With SideBarHost.SidePanel
+            With TimingState.MainWindow.SidePanel
                 .Bounds = sideBounds
                 .Visible = True
             End With
@@ -119,8 +119,8 @@ Friend Module ViewerUtilities
         If ClipRegionHelpers.ZoomLevel > 21 Then
             ClipRegionHelpers.ZoomLevel = 21
         End If
-        VideoMixer.RecalculateImageSize()
-        ViewRefresher.RefreshView()
+        ZoomView.Apply()
+        StatusDisplay.Update()
     End Sub
 
     Friend Sub AccumulateOffset()
@@ -322,7 +322,7 @@ ErrorHandler:
         region.MakeEmpty()
         ClipBuilder.AddBaseArea(region)
         PageClipper.AddPageArea(mouseX, pageIndex, region)
-        ViewInvalidator.Invalidate(region)
+        FrameLayout.RefreshRegion(region)
         region.Dispose()
         region = Nothing
     End Sub
@@ -346,10 +346,10 @@ ErrorHandler:
                 hasNode = Not (node Is Nothing) And Not (node Is .RootNode)
             End With
             If hasNode = True Then
-                NodeStatus.SetState(1)
+                ProjectInfo.ToolBarHost.ShowStatus(1)
             End If
             If hasNode = False Then
-                NodeStatus.SetState(4)
+                ProjectInfo.ToolBarHost.ShowStatus(4)
             End If
             If DrawTileImage.UseSecondScreen = True Then
                 ConfigurationHelper.ApplyOptions(1, True)

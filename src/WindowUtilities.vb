@@ -40,7 +40,7 @@ Friend Module WindowUtilities
 
     Friend Sub ResetState(ByRef styles As ChartStyles.SeriesStyleArrays)
 
-        StyleHelpers.CopyStyles(styles, ClipRegionHelpers.DefaultStyles)
+        StyleHelpers.CopyStyles(ClipRegionHelpers.DefaultStyles, styles)
 
     End Sub
 

@@ -1,5 +1,9 @@
 Module ZoomSettings
-    Friend Instance As New SliderSetting
+    ''' <summary>
+    ''' The slider sets the zoom level as the zoom meter does; a level past the slider's 0 to 16
+    ''' shows at its end.
+    ''' </summary>
+    Friend Instance As New SliderSetting(Function() Math.Min(16, Math.Max(0, ClipRegionHelpers.ZoomLevel)), AddressOf PageCacheTools.SetZoomLevel)
     Friend Factor As Single
     Friend MaxZoom As Single
     Friend ScaleFactor As Single

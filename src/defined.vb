@@ -117,7 +117,7 @@ Friend Module TextLayout
                         offsetX = reader.ReadSingle()
                         offsetY = reader.ReadSingle()
                         advance = reader.ReadSingle()
-                        StyleReader.ReadSeriesStyles(reader, 3, VersionTable.Entries.Length - 1, styles)
+                        TileDrawing.ReadTileHeader(reader, styles)
                         TimingState.GlyphCount += 1
                         ThreadHelper.EnsureCapacity(TimingState.GlyphCount)
                         moveTo = insertAt + 1
@@ -163,8 +163,8 @@ LoadFailed:
         Exit Sub
 Cleanup:
         On Error Resume Next
-        ReaderCleanup.Release()
-        PageCacheTools.Clear()
+        AppWindowActions.ResetCryptoState()
+        PageCacheTools.ReleaseCryptoProvider()
         ViewerUtilities.CloseStreamAndReader(headerStream, headerReader)
         PictureLoader.CloseStream(headerStream)
         ViewerUtilities.CloseStreamAndReader(dataStream, reader)
@@ -201,7 +201,7 @@ ErrorHandler:
         Dim useList As Boolean
         ' With no pairs, found is False and no table is read.
         If ClipRegionHelpers.PairCount <> 0 Then
-            TableSelector.GetTableFlags(tableKind, useCatalog, useList)
+            KindInfo.Classify(tableKind, useCatalog, useList)
             ' Kinds 11, 21, 22 and 24 are checked before the flags from GetTableFlags.
             If tableKind = 11 Then
                 firstId = FontStyleTable.FontEntries(index).PrimaryId
@@ -238,7 +238,7 @@ last:
         found = True
     End Sub
     Sub ReadResourceSections(ByRef stream As MemoryStream, ByRef reader As BinaryReader)
-        ResourceFile.ReadBlock(TextExporter.OutputStream, 491, 128, ResourceKeys.Key, stream)
+        ResourceFile.ReadBlock(TextExporter.OutputStream, 491, 128, FormatDefaults.FrameSize, stream)
         Dim bytesRead As Integer
         Dim section As Integer
         Dim length As Integer = CInt(stream.Length)
@@ -277,9 +277,9 @@ last:
                 Case 8 : ImageSection.Read(reader)
                 Case 9 : LayoutSection.ReadLayout(reader)
             End Select
-            ReaderCleanup.Release()
-            If section = 1 Then PageCacheTools.Clear()
-            If section = 9 Then PageCacheTools.Clear()
+            AppWindowActions.ResetCryptoState()
+            If section = 1 Then PageCacheTools.ReleaseCryptoProvider()
+            If section = 9 Then PageCacheTools.ReleaseCryptoProvider()
             reader = Nothing
             stream.Close()
             stream = Nothing

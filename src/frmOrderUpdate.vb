@@ -188,7 +188,7 @@ Friend Class frmOrderUpdate
         FormUtilities.NormalizeValue()
 
         ClearHighlight()
-        DeactivateHelper.HideTip(False)
+        DeactivateHelper.SetActive(False)
 
         If ClipRegionHelpers.IsActive Then StopTimer()
 
@@ -287,7 +287,7 @@ Friend Class frmOrderUpdate
 
     Friend Sub Form_Deactivate(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
         PreviewSettings.EventCount += +1
-        DeactivateHelper.HideTip(False)
+        DeactivateHelper.SetActive(False)
     End Sub
     Friend Sub RedrawToolBars()
         PreviewSettings.EventCount += +1
@@ -313,7 +313,7 @@ Friend Class frmOrderUpdate
         leftControl = Sender
         HoverControl = Nothing
         HighlightHelper.UpdateHighlight(4, leftControl, HoverControl, FocusedControl)
-        AppWindowActions.RefreshAll()
+        HoverHelper.Clear()
     End Sub
 
     Friend Sub CenterToolBars()
@@ -380,7 +380,7 @@ Friend Class frmOrderUpdate
         FocusedControl = Nothing
 
         HighlightHelper.UpdateHighlight(2, lostControl, HoverControl, FocusedControl)
-        FocusHelper.Reset()
+        FocusHelper.ClearFocus()
     End Sub
 
     Friend Sub SetupForm()
@@ -539,10 +539,10 @@ Friend Class frmOrderUpdate
         FocusedControl = focusControl
 
         HighlightHelper.UpdateHighlight(1, focusControl, HoverControl, FocusedControl)
-        DeactivateHelper.HideTip(False)
+        DeactivateHelper.SetActive(False)
         ' Help is looked up by the form name and control name joined with a hyphen, so renaming
         ' either one changes which tip appears.
-        HelpTips.ShowHelp(Me.Name & "-" & focusControl.Name)
+        StatusHelper.SetContext(Me.Name & "-" & focusControl.Name)
     End Sub
 
     Friend Sub ClearHighlight()
@@ -556,7 +556,7 @@ Friend Class frmOrderUpdate
         HoverControl = enteredControl
 
         HighlightHelper.UpdateHighlight(3, enteredControl, HoverControl, FocusedControl)
-        DeactivateHelper.HideTip(False)
+        DeactivateHelper.SetActive(False)
         StatusHelper.UpdateStatus()
     End Sub
 End Class

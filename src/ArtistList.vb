@@ -1,3 +1,0 @@
-Module ArtistList
-    Friend Artists As String()
-End Module

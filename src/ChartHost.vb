@@ -1,0 +1,3 @@
+Module ChartHost
+    Friend Chart As MainForm
+End Module

@@ -1,0 +1,18 @@
+Module DeactivateHelper
+    ''' <summary>
+    ''' keep False, as when a form loses activation, the focus or hover moves or a button acts,
+    ''' takes the tip away; True (scrolling) leaves it shown.
+    ''' </summary>
+    Friend Sub SetActive(ByVal keep As Boolean)
+        If Not keep Then IconOverlay.Instance.HideIcon()
+    End Sub
+
+    ''' <summary>
+    ''' The toolbar host hands the focus to its tree after a toolbar took it, so the keys keep
+    ''' acting on the tree.
+    ''' </summary>
+    Friend Sub SetFocusToTreeview(ByVal handOver As Boolean)
+        If Not handOver OrElse ProjectInfo.ToolBarHost Is Nothing Then Exit Sub
+        If ProjectInfo.ToolBarHost.ContentTree.CanFocus Then ProjectInfo.ToolBarHost.ContentTree.Focus()
+    End Sub
+End Module

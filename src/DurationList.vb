@@ -1,3 +1,0 @@
-Module DurationList
-    Friend Durations As Integer()
-End Module

@@ -1,0 +1,19 @@
+Module HandToolActions
+    ''' <summary>
+    ''' Enters the fourth display mode, as AppWindowActions.ShowMainWindow and
+    ''' AudioUtilities.CollapseOrExpand enter the first and second: display flags, redraw, then the
+    ''' mode's rule for the selected item. selectTree gives the item tree the focus (the Enter key
+    ''' path); showSelected shows the selection.
+    ''' </summary>
+    Friend Sub SetMode(ByVal selectTree As Boolean, ByVal showSelected As Boolean)
+        WindowState2.Editor.UpdateView(False, 0, False, False)
+        Dim selectedIndex As Integer
+        SelectionHelpers.GetSelectedIndex(selectedIndex)
+        WindowLayoutHelper.SetDisplayFlags(False, False, False, True)
+        CommandStates.SetState(11, 4)
+        WindowState2.Editor.UpdateView(False, 0, True, True)
+        Rules.Apply(1, selectedIndex, 4)
+        If selectTree Then WindowState2.Editor.ItemTree.Select()
+        If showSelected Then MeterView.ShowSelection(1)
+    End Sub
+End Module

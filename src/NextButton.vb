@@ -1,0 +1,3 @@
+Module NextButton
+    Friend IsPressed As Boolean
+End Module

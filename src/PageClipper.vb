@@ -1,0 +1,12 @@
+Module PageClipper
+    ''' <summary>
+    ''' Adds the marker area centred on the point to the region and keeps it as the last area.
+    ''' </summary>
+    Friend Sub AddPageArea(ByVal x As Integer, ByVal y As Integer, ByVal region As Region)
+        Dim marker As Region = Nothing
+        GeometryHelper.BuildClipRegion(x, y, marker)
+        region.Union(marker)
+        If ClipBuilder.LastArea IsNot Nothing Then ClipBuilder.LastArea.Dispose()
+        ClipBuilder.LastArea = marker
+    End Sub
+End Module

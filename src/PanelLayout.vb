@@ -1,0 +1,3 @@
+Module PanelLayout
+    Friend PanelSize As Size
+End Module

@@ -1,0 +1,8 @@
+Module SecondaryCaption
+    ''' <summary>
+    ''' The primary caption followed by the current page number.
+    ''' </summary>
+    Friend Function Build() As String
+        Return PrimaryCaption.Build() & " - " & PageState.CurrentPage.ToString()
+    End Function
+End Module

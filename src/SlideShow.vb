@@ -1,0 +1,8 @@
+Module SlideShow
+    ''' <summary>
+    ''' Moves on to the next page, as the previous-page step in GUI goes back one.
+    ''' </summary>
+    Friend Sub AdvanceSlide()
+        ConfigurationHelper.ApplyOptions(CellValue.CellText + 1, True)
+    End Sub
+End Module

@@ -1,0 +1,36 @@
+Module ThreadHelper
+    ''' <summary>
+    ''' Sizes the glyph cache tables to hold entries 1 to count, keeping what they hold.
+    ''' </summary>
+    Friend Sub EnsureCapacity(ByVal count As Integer)
+        ReDim Preserve GlyphFonts.FontIndexes(count)
+        ReDim Preserve GlyphFontNames.Names(count)
+        ReDim Preserve PathSeparators.Codes(count)
+        ReDim Preserve GlyphWidths.Values(count)
+        ReDim Preserve GlyphHeights.Values(count)
+        ReDim Preserve GlyphOffsetX.Values(count)
+        ReDim Preserve GlyphOffsetY.Values(count)
+        ReDim Preserve GlyphAdvance.Values(count)
+        ReDim Preserve GlyphAdvance.Styles(count)
+    End Sub
+
+    ''' <summary>
+    ''' Chooses which of the document's keys the next StreamDecoder.Attach deciphers with.
+    ''' </summary>
+    Friend Sub SelectKey(ByVal index As Integer)
+        CryptoState.KeyIndex = index
+    End Sub
+
+    ''' <summary>
+    ''' Waits the given milliseconds while the window messages that are pending get processed, so
+    ''' a form being loaded (SecureStreamState.HostForm) can paint before its setup goes on.
+    ''' </summary>
+    Friend Sub Pause(ByVal milliseconds As Integer)
+        Dim clock As Stopwatch = Stopwatch.StartNew()
+        Do
+            Application.DoEvents()
+            If clock.ElapsedMilliseconds >= milliseconds Then Exit Do
+            Threading.Thread.Sleep(1)
+        Loop
+    End Sub
+End Module

@@ -1,3 +1,0 @@
-Module TitleList
-    Friend Titles As String()
-End Module

@@ -1,0 +1,92 @@
+Public Class G5cDrawTests
+    Private Shared Sub SetGrid()
+        For i As Integer = 0 To ClipRegionHelpers.MaxColumns
+            ClipRegionHelpers.ColumnPositions(i) = i * 10
+        Next
+        For i As Integer = 0 To ClipRegionHelpers.MaxRows
+            ClipRegionHelpers.RowPositions(i) = i * 20
+        Next
+    End Sub
+
+    ' Job 11: an item's box runs from its first grid column and row to the ones its span reaches;
+    ' kind 4 reads the cursor records and kind 1 the catalog items (CellBounds gives the edges).
+    <Fact>
+    Public Sub CellBoxesFollowTheGridSpans()
+        SetGrid()
+        ReDim SlideStore.Records(1)
+        SlideStore.Records(1).X = 2 : SlideStore.Records(1).Y = 1
+        SlideStore.Records(1).Width = 3 : SlideStore.Records(1).Height = 2
+        Dim box As Rectangle
+        CellGeometry.GetCellRectangle(4, 1, box)
+        Assert.Equal(Rectangle.FromLTRB(20, 20, 50, 60), box)
+        ReDim FontCatalog.Items(1)
+        FontCatalog.Items(1).Column = 1 : FontCatalog.Items(1).Row = 2
+        FontCatalog.Items(1).ColumnSpan = 1 : FontCatalog.Items(1).RowSpan = 1
+        Dim left, top, right, bottom As Single
+        CellBounds.GetCellBounds(23, 1, left, top, right, bottom)
+        Assert.Equal({10.0F, 40.0F, 20.0F, 60.0F}, {left, top, right, bottom})
+        CellGeometry.GetCellRectangle(9, 1, box)
+        Assert.Equal(Rectangle.Empty, box)
+    End Sub
+
+    ' Job 11: painting tests the clip first, and the back buffer reaches the screen only inside
+    ' the clip.
+    <Fact>
+    Public Sub ClipTestAndRegionCopyKeepToTheClip()
+        Using screen As New Bitmap(20, 20), back As New Bitmap(20, 20)
+            Using g As Graphics = Graphics.FromImage(back)
+                g.Clear(Color.Red)
+            End Using
+            ClipRegionHelpers.Graphics2 = Graphics.FromImage(screen)
+            CanvasState.Surface = ClipRegionHelpers.Graphics2
+            Dim visible As Boolean
+            ClipRegionHelpers.Graphics2.SetClip(New Rectangle(0, 0, 0, 0))
+            ClipTester.CheckBackground(visible)
+            Assert.False(visible)
+            ClipRegionHelpers.Graphics2.ResetClip()
+            ClipTester.CheckBackground(visible)
+            Assert.True(visible)
+            Using clip As New Region(New Rectangle(0, 0, 10, 10))
+                RegionBlitter.CopyRegion(clip, back)
+            End Using
+            ClipRegionHelpers.Graphics2.Dispose()
+            Assert.Equal(Color.Red.ToArgb(), screen.GetPixel(5, 5).ToArgb())
+            Assert.Equal(0, screen.GetPixel(15, 15).A)
+        End Using
+    End Sub
+
+    Private Shared Function ImageSetStream(ByVal count As Integer, ByVal name As String) As IO.MemoryStream
+        Dim stream As New IO.MemoryStream()
+        Dim writer As New IO.BinaryWriter(stream)
+        writer.Write(count)
+        Dim bytes As Byte() = System.Text.Encoding.Unicode.GetBytes(name)
+        writer.Write(bytes.Length)
+        writer.Write(bytes)
+        Using picture As New Bitmap(3, 2)
+            BinaryImageWriter.WriteImage(writer, picture)
+        End Using
+        stream.Position = 0
+        Return stream
+    End Function
+
+    ' Job 10: the embedded page's image set is read as the writers store lists: count, then name
+    ' and picture per image.
+    <Fact>
+    Public Sub ReadImageSetReadsNamesAndPictures()
+        Dim images As ResourceModule.ImageSet = Nothing
+        Dim entry As ResourceModule.FileEntry = Nothing
+        PageLoader.ReadImageSet(New IO.BinaryReader(ImageSetStream(1, "cover")), 1, images, entry)
+        Assert.Equal(1, images.Count)
+        Assert.Equal("cover", images.ImageNames(1))
+        Assert.Equal(New Size(3, 2), images.Images(1).Size)
+        Assert.Equal(1, entry.ImageSet)
+    End Sub
+
+    ' A set whose count promises more images than the page holds stops with an error.
+    <Fact>
+    Public Sub ReadImageSetFailsOnATruncatedPage()
+        Dim images As ResourceModule.ImageSet = Nothing
+        Dim entry As ResourceModule.FileEntry = Nothing
+        Assert.ThrowsAny(Of Exception)(Sub() PageLoader.ReadImageSet(New IO.BinaryReader(ImageSetStream(2, "cover")), 1, images, entry))
+    End Sub
+End Class
