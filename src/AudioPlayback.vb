@@ -75,16 +75,16 @@ Friend Module AudioPlayback
         buffer.Position = startPosition
 
         If isKind1 Then
-            ClassicFormat.ReadHeader(reader)
+            ImageHelper.ReadHeader(reader)
         End If
         If isKind2 Then
-            StandardFormat.ReadHeader(reader)
+            ImageHelper.ReadHeader(reader)
         End If
         If isKind3 Then
             ImageHelper.ReadHeader(reader)
         End If
         If isKind9 Then
-            SectionFormat.ReadHeader(reader)
+            ImageHelper.ReadHeader(reader)
         End If
 
         AppWindowActions.ResetCryptoState()
@@ -237,6 +237,22 @@ MatchFound:
             PlayerCommands.Send(3)
             MenuState.SetChecked(MenuCommands.Play, True)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Plays the main window's media from where it stands and checks the play command.
+    ''' </summary>
+    Friend Sub Play()
+        PlayerCommands.Send(WMPLib.WMPPlayState.wmppsPlaying)
+        MenuState.SetChecked(MenuCommands.Play, True)
+    End Sub
+
+    ''' <summary>
+    ''' Plays the main window's media again from its start.
+    ''' </summary>
+    Friend Sub Restart()
+        PlayerCommands.Send(WMPLib.WMPPlayState.wmppsStopped)
+        Play()
     End Sub
 
     Friend Sub CountSelection()

@@ -18,4 +18,13 @@ Module CellBounds
     Friend Sub SelectCell(ByVal pageIndex As Integer, ByVal tileIndex As Integer)
         ClipRegionHelpers.SelectedTile = tileIndex
     End Sub
+
+    ''' <summary>
+    ''' The area to repaint (ClipRegionHelpers.DirtyRegion) becomes the current clip of Graphics2,
+    ''' the cell box ClipArea.SetBounds has just set.
+    ''' </summary>
+    Friend Sub ResetBounds()
+        If ClipRegionHelpers.DirtyRegion IsNot Nothing Then ClipRegionHelpers.DirtyRegion.Dispose()
+        ClipRegionHelpers.DirtyRegion = ClipRegionHelpers.Graphics2.Clip
+    End Sub
 End Module

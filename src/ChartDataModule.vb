@@ -245,7 +245,7 @@ MANAGE_ERROR:
         End If
 
         CellBounds.ResetBounds()
-        PageRenderer.RenderPage(0, -1, 1)
+        PageRenderer.DrawCell(0, -1, 1)
         AudioPlayback.RefreshStatus()
         ScoreUpdater.ResetScale(fontIndex)
         ViewRefresher.RefreshView(True, False, fontIndex)

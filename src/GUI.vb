@@ -77,7 +77,7 @@ Module Gui
                 If ColorState.IsChanged Then ColorPanel.RefreshColors()
                 If BitmapCache.IsStale Then SearchHelpers.RefreshResults()
                 If FilterState.IsChanged Then FilterPanel.ApplyFilter()
-                If ListCache.IsPending Then ListRenderer.Rebuild()
+                If ListCache.IsPending Then CellLayout.Rebuild()
             End If
         End If
     End Sub

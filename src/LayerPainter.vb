@@ -1,4 +1,4 @@
-Module LayerPainter
+Partial Module LayerPainter
     ''' <summary>
     ''' Fills clip on the canvas with the layer's colour.
     ''' </summary>
@@ -16,14 +16,5 @@ Module LayerPainter
         ClipRegionHelpers.LayerRegions(layer) = New Region()
         ClipRegionHelpers.LayerRegions(layer).MakeEmpty()
         ClipRegionHelpers.LayerBounds(layer) = Rectangle.Empty
-    End Sub
-
-    ''' <summary>
-    ''' Applies the requested playback volume (AudioLevels.SetLevel) to the player and records it
-    ''' as applied.
-    ''' </summary>
-    Friend Sub UpdateLayer(ByVal position As Integer, ByVal channel As Integer)
-        TextDrawing.SetVolume(AppOptions.Volume)
-        VolumeState.AppliedVolume = AppOptions.Volume
     End Sub
 End Module

@@ -251,7 +251,7 @@ Partial Friend Class MainForm
             ' Checks sections 1 to 6 in order, and only the first containing section is switched
             ' to.
             If ClipRegionHelpers.SectionBounds(i).Contains(ActiveSection, ClickCount) Then
-                ClearSelection()
+                SelectionTools.HideAll()
                 SwitchRegion(i)
                 Exit For
             End If

@@ -129,9 +129,15 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         WindowState2.ToolsForm = Me
         WindowState2.ViewerForm = Me
         IndexTable.TitleSource = TitleLabel
+        IndexTable.StatusLabel = StatusLabel
         ' One toolbar host serves both names; ApplyLayout moves its tool panel onto this window.
         ProjectInfo.ToolBarHost = New ToolBarHostForm
         MediaPlayerNative.PlayerHost = ProjectInfo.ToolBarHost
+        ScreenHelper.Main = ProjectInfo.ToolBarHost.ContentTree
+        ScreenHelper.Surface = Me
+        ' Both players draw in the viewport; only the active one's display is updated.
+        ScreenHelper.Display = New PlayerDisplay(viewport)
+        TimingState.SecondDisplay = New PlayerDisplay(viewport)
         MediaPlayerNative.Mixer = New AudioMixer
         TimingSettings.Player = New PositionPlayer(MediaPlayer)
         StartTimer()

@@ -331,7 +331,7 @@ Partial Friend Class MainForm2
         ' A new document replaces the old one after ResetDocument. It defaults to landscape.
         Document = New PrintDocument
         With Document
-            .DocumentName = IndexTable.TitleTextBox.Text
+            .DocumentName = IndexTable.TitleSource.Text
 
             With .DefaultPageSettings
                 .Landscape = True

@@ -468,7 +468,7 @@ Module MiscUtilities
         ScrollState.RefreshCount += 1
 
         If DrawTileImage.IsActive Then
-            DeactivateHelper.Deactivate()
+            DeactivateHelper.SetActive(False)
         End If
 
         If Not DrawTileImage.IsActive Then
@@ -497,7 +497,7 @@ Module MiscUtilities
 
         GridHelper.RefreshRows()
 
-        TooltipHelper.Refresh()
+        IconOverlay.Instance.HideIcon()
 
         ImageEffects.InitializeBuffers()
 

@@ -14,4 +14,16 @@ Module NavigationHelpers
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' How far (0 to 1) step transitionIndex is through a transition of CallCounter.StepCount
+    ''' steps; with no effect (kind 0) or no steps the transition is complete at once.
+    ''' </summary>
+    Friend Sub GetTransitionProgress(ByVal transitionIndex As Integer, ByVal kind As Integer, ByVal mode As Integer, ByRef progress As Single)
+        If kind = 0 OrElse CallCounter.StepCount <= 0 Then
+            progress = 1.0F
+            Exit Sub
+        End If
+        progress = Math.Min(1.0F, Math.Max(0.0F, CSng(transitionIndex) / CallCounter.StepCount))
+    End Sub
 End Module

@@ -29,7 +29,7 @@ Module PageCacheTools
 	Friend Sub StartSession()
 		DocumentExportOptions.ExportedPages = DocumentExportOptions.ExportedPages + 1
 		If SessionOptions.AutoStart Then
-			StyleHelpers.SetMode(2)
+			StyleHelpers.ApplyMode(2)
 		End If
 		ViewUpdater.Refresh()
 		SessionState.Started = True

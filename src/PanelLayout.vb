@@ -1,3 +1,3 @@
-Module PanelLayout
+Partial Module PanelLayout
     Friend PanelSize As Size
 End Module

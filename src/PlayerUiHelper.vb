@@ -118,11 +118,11 @@ Friend Module PlayerUiHelper
 		If DisplayMode.Current = 1 OrElse DisplayMode.Current = 3 OrElse OverlayOptions.ForceReset Then
 			If ClipRegionHelpers.ActiveTool = 41 OrElse ClipRegionHelpers.ActiveTool = 42 OrElse ClipRegionHelpers.ActiveTool = 43 Then
 				SelectionTools.SetSelection(0)
-				ConfigurationHelper.SetActivePage(0)
+				DisplayRoutines.ResetPage()
 			End If
 			LayerState.ClearLayers()
 			PageCacheTools.ResetLayout()
-			UndoBuffer.Clear()
+			UndoHistory.Clear()
 			ZoomState.Reset()
 			PanState.Reset()
 			Dim row As Integer

@@ -370,7 +370,7 @@ Friend Module PlayfieldLogic
             If tool = 2 OrElse tool = 3 OrElse tool = 8 OrElse tool = 12 Then
                 ToolActions.Apply(ColorPalette2.CurrentColor, tool, column, row)
                 If EditTracker.Modified Then
-                    DeactivateHelper.Deactivate()
+                    DeactivateHelper.SetActive(False)
                     Rules.Apply(1, 0, 1)
                 End If
             End If
@@ -380,7 +380,7 @@ Friend Module PlayfieldLogic
                 Case 5, 7, 9, 11
                     ToolActions.Apply(ColorPalette2.CurrentColor, tool, ToolOptions.Width, ImageSettings.Size)
                     If EditTracker.Modified Then
-                        DeactivateHelper.Deactivate()
+                        DeactivateHelper.SetActive(False)
                         Rules.Apply(1, 0, 1)
                     End If
             End Select
@@ -388,7 +388,7 @@ Friend Module PlayfieldLogic
             If tool = 6 Then
                 ToolActions.Apply(ColorPalette2.CurrentColor, tool, column, row)
                 If EditTracker.Modified Then
-                    DeactivateHelper.Deactivate()
+                    DeactivateHelper.SetActive(False)
                     Rules.Apply(1, 0, 1)
                 End If
             End If

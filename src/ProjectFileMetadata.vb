@@ -7,4 +7,8 @@ Module ProjectFileMetadata
     ''' </summary>
     Friend Values(5) As String
     Friend VideoVolume As Integer
+    ''' <summary>
+    ''' Nothing until RecoveryHelpers.InitData(1, ...) creates it on first use.
+    ''' </summary>
+    Friend HeaderData As Byte()
 End Module

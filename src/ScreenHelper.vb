@@ -4,4 +4,8 @@ Module ScreenHelper
     Friend TargetForm As MainForm
     Friend TitleLabel As Label
     Friend ViewerForm As MainForm
+    Friend Display As PlayerDisplay
+    Friend ReadOnly LevelControl As New VolumeControl(1)
+    Friend Main As TreeView
+    Friend Surface As MainForm
 End Module

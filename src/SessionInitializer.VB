@@ -290,6 +290,10 @@ Friend Class SessionInitializer
         PageChange.IsChanging = False
         ChapterList.IsScrolling = False
         EffectDefaults.WasMuted = False
+        ' Options 29, 58, 59 and 84 enable the sliders; all options start on.
+        EffectDefaults.Options = Enumerable.Repeat(True, 85).ToArray()
+        ' The knob pictures of the slider panel live on the print set-up form.
+        PrintLayout.ActivePrinterSetup = New MainForm2
         ImageCounter.ChangingVolume = 0
         PreviewSettings2.IsPreviewReady = False
         VersionPaths2.IsVersionLocked = False

@@ -1,4 +1,4 @@
-Module StyleHelpers
+Partial Module StyleHelpers
     ''' <summary>
     ''' Copies every array of source into target as a new array, so later edits of target leave
     ''' source unchanged.
@@ -10,5 +10,26 @@ Module StyleHelpers
             If values IsNot Nothing Then field.SetValue(copy, values.Clone())
         Next
         target = CType(copy, ChartStyles.SeriesStyleArrays)
+    End Sub
+
+    ''' <summary>
+    ''' Loads styles as the current outline (ClipRegionHelpers.DefaultStyles), as
+    ''' WindowUtilities.ResetState does, with its marker sizes scaled by size and its line widths by
+    ''' weight; styles itself is left as it was.
+    ''' </summary>
+    Friend Sub ApplyStyle(ByVal styles As ChartStyles.SeriesStyleArrays, ByVal size As Single, ByVal weight As Single)
+        CopyStyles(ClipRegionHelpers.DefaultStyles, styles)
+        With ClipRegionHelpers.DefaultStyles
+            If .MarkerSizes IsNot Nothing Then
+                For i As Integer = 0 To UBound(.MarkerSizes)
+                    .MarkerSizes(i) = CInt(.MarkerSizes(i) * size)
+                Next
+            End If
+            If .LineWidths IsNot Nothing Then
+                For i As Integer = 0 To UBound(.LineWidths)
+                    .LineWidths(i) = CInt(.LineWidths(i) * weight)
+                Next
+            End If
+        End With
     End Sub
 End Module

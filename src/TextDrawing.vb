@@ -192,7 +192,7 @@ Friend Module TextDrawing
         End If
         If mode = 2 Then
             ViewModes.ShowNormal()
-            ToolPanels.RefreshPanels()
+            TimingState.MainWindow.ShowPlayerPanels()
         End If
     End Sub
 

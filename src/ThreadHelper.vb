@@ -33,4 +33,15 @@ Module ThreadHelper
             Threading.Thread.Sleep(1)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' The number of files cell cellId lists: the entries 1 to 80 of its ToolbarStrings.FileNames
+    ''' that name a file (TalkingBookTools.CountValidSlots counts the slots they fill).
+    ''' </summary>
+    Friend Sub GetItemCount(ByVal cellId As Integer, ByRef itemCount As Integer)
+        itemCount = 0
+        For i As Integer = 1 To 80
+            If ToolbarStrings.FileNames(cellId).FileName(i) <> 0 Then itemCount += 1
+        Next
+    End Sub
 End Module

@@ -42,4 +42,10 @@ Module TimingState
     Friend TargetForm As Form
     Friend ViewerForm As MainForm
     Friend Owner As Form
+    Friend ReadOnly Surface As New LayerSurface
+    Friend ReadOnly Handlers As New LayerGroups(Surface)
+    Friend ReadOnly Clock As New RegionClock
+    Friend ReadOnly Instance As RegionClock = Clock
+    Friend SecondDisplay As PlayerDisplay
+    Friend ReadOnly Current As New HandTool
 End Module

@@ -54,7 +54,7 @@ FoundFirst:
         ClipRegionHelpers.FirstTargets(ClipRegionHelpers.FirstCount) = -1
         ClipRegionHelpers.FirstCount -= 1
         ' Only removals from the first list raise this notification.
-        Frame.OnPairRemoved(code, target)
+        Frame.ReleaseSelection(code, target)
         GoTo MarkChanged
 RemoveSecond:
         If ClipRegionHelpers.SecondCount = 0 Then Exit Sub

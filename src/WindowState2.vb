@@ -21,4 +21,5 @@ Module WindowState2
     Friend UpdateCount As Integer
     Friend UseLabelHeight As Boolean
     Friend ViewerForm As MainForm
+    Friend ReadOnly Instance As New WindowRestorer
 End Module

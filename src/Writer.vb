@@ -136,7 +136,7 @@ Friend Module Writer
 	End Sub
 
 	Friend Sub ResetState(ByVal value As Integer)
-		StateHelpers.Update(2, ImageFormatSettings.BytesWritten, value)
+		Profiler.Record(2, ImageFormatSettings.BytesWritten, value)
 		If ClipRegionHelpers.HasClipboard Then
 			ClipboardHelpers.Restore(ClipboardState.Saved)
 		End If

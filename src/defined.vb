@@ -267,14 +267,14 @@ last:
             reader = New BinaryReader(CryptoState.CipherStream)
             stream.Position = FontStyleTable.SectionOffsets(section) - 619
             Select Case section
-                Case 1 : HeaderSection.Read(reader)
+                Case 1 : StandardFormat.ReadHeader(reader)
                 Case 2 : TableSection.Read(reader, section)
                 Case 3 : TableSection.Read(reader, section)
                 Case 4 : TableSection.Read(reader, section)
                 Case 5 : TableSection.Read(reader, section)
                 Case 6 : TableSection.Read(reader, section)
                 Case 7 : SymbolSection.Read(reader)
-                Case 8 : ImageSection.Read(reader)
+                Case 8 : ImageHelper.ReadHeader(reader)
                 Case 9 : LayoutSection.ReadLayout(reader)
             End Select
             AppWindowActions.ResetCryptoState()

@@ -89,4 +89,24 @@ Public Class G5cDrawTests
         Dim entry As ResourceModule.FileEntry = Nothing
         Assert.ThrowsAny(Of Exception)(Sub() PageLoader.ReadImageSet(New IO.BinaryReader(ImageSetStream(2, "cover")), 1, images, entry))
     End Sub
+
+    ' A layer is painted in its colour only inside the clip; a reset layer covers nothing.
+    <Fact>
+    Public Sub LayerPaintsItsColourAndResetEmptiesIt()
+        Using screen As New Bitmap(20, 20)
+            DrawingSurface.Canvas = Graphics.FromImage(screen)
+            ClipRegionHelpers.LayerColors(2) = Color.Blue
+            Using clip As New Region(New Rectangle(0, 0, 5, 5))
+                LayerPainter.PaintLayer(2, clip)
+            End Using
+            DrawingSurface.Canvas.Dispose()
+            Assert.Equal(Color.Blue.ToArgb(), screen.GetPixel(2, 2).ToArgb())
+            Assert.Equal(0, screen.GetPixel(10, 10).A)
+            LayerPainter.Reset(2)
+            Using g As Graphics = Graphics.FromImage(screen)
+                Assert.True(ClipRegionHelpers.LayerRegions(2).IsEmpty(g))
+            End Using
+            Assert.Equal(Rectangle.Empty, ClipRegionHelpers.LayerBounds(2))
+        End Using
+    End Sub
 End Class
