@@ -21,4 +21,37 @@ Module CellRenderer
     Friend Sub GetFirstVisibleIndex(ByRef firstIndex As Integer)
         firstIndex = ListCache.TopIndex
     End Sub
+
+    ''' <summary>
+    ''' The largest size of SizePresets.Standard's shape that fits the form's client area.
+    ''' </summary>
+    Friend Sub ComputeSize(ByVal form As Form, ByRef size As Size)
+        Dim standard As Size = SizePresets.Standard
+        Dim area As Size = form.ClientSize
+        If standard.Width <= 0 OrElse standard.Height <= 0 Then
+            size = area
+            Exit Sub
+        End If
+        Dim scale As Double = Math.Min(area.Width / standard.Width, area.Height / standard.Height)
+        size = New Size(CInt(standard.Width * scale), CInt(standard.Height * scale))
+    End Sub
+
+    ''' <summary>
+    ''' How many of the selection flags 1 to PixelCount are checked; the status notice is given
+    ''' once all are.
+    ''' </summary>
+    Friend Sub GetHostIndex(ByRef hostIndex As Integer)
+        hostIndex = 0
+        If ClipRegionHelpers.Checked Is Nothing Then Exit Sub
+        For i As Integer = 1 To Math.Min(ClipRegionHelpers.PixelCount, ClipRegionHelpers.Checked.GetUpperBound(0))
+            If ClipRegionHelpers.Checked(i) Then hostIndex += 1
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows percent done in status line 2.
+    ''' </summary>
+    Friend Sub ReportProgress(ByVal percent As Integer)
+        StatusLine.Update(2, Nothing, percent.ToString() & "%", Nothing, Nothing, Nothing)
+    End Sub
 End Module

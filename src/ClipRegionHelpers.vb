@@ -119,7 +119,7 @@ Module ClipRegionHelpers
 	Friend Const DragThreshold As Integer = 5
 	Friend Const MaxUndoSteps As Integer = 100
 	Friend Const ToolbarHeight As Integer = 38
-	Friend Const BorderWidth As Integer = 2
+	Friend BorderWidth As Integer = 2
 	Friend Const BorderHeight As Integer = 2
 	Friend Const MaxPrintWidth As Integer = 2560
 	Friend Const MaxPrintHeight As Integer = 2048

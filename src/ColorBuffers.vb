@@ -5,7 +5,7 @@ Module ColorBuffers
     Friend Icons As MarkerIcons
     Friend IsInitialized As Boolean
     Friend MainWindow As MainForm
-    Friend MarkerForm As Form
+    Friend MarkerForm As PageEditorForm
     Friend Mode As Integer
     Friend ReloadRequested As Boolean
     Friend WipeMode As Integer

@@ -59,7 +59,7 @@ Module ConfigurationHelper
             LibraryWriter.SaveLibrary()
             UserSettings.Save()
             PlayLog.Reset()
-            StatusBar.SetState(3, 0)
+            ProjectInfo.ToolBarHost.ShowStatus(3)
 
         End If
 

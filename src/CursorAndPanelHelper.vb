@@ -53,7 +53,7 @@ Friend Module CursorAndPanelHelper
 		Dim currentItem As Integer = ClipRegionHelpers.CurrentItem
 		Dim modeWidth As Integer
 		Dim modeName As String = Nothing
-		DeactivateHelper.GetModeName(mode, modeName)
+		DeactivateHelper.GetMessageText(mode, modeName)
 		' Only modes 90 and 91 set a width. Any other mode stores 0.
 		Select Case mode
 			Case 90
@@ -85,12 +85,12 @@ Friend Module CursorAndPanelHelper
 				PreviewRefresher.Refresh(2)
 			End If
 		End If
-		SelectionSync.Update()
+		ProjectInfo.ToolBarHost.UpdateToolBarStates()
 		If DrawTileImage.IsTiled Then
 			ConfigurationHelper.ApplyOptions(itemIndex, False)
 		End If
 		If DrawTileImage.IsTiled = False Then
-			ToolPanel.ShowTool(itemIndex, False)
+			LSD_Module1.RefreshViews(itemIndex, False)
 		End If
 		If DrawTileImage.IsTiled = False Then
 			CanvasFlags.NeedsRepaint = True

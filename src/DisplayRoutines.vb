@@ -447,8 +447,8 @@ Module DisplayRoutines
         RecordHeader.Revision = revision + 1.0F
         TimingSettings.StartTime = 0
         ScrollState.Offset = 0
-        LineMetrics.Reset(0)
-        RangeMeasure.ClearCache(0)
+        PreviewRenderer.AllocateLineArrays(0)
+        PreviewRenderer.InitializeTextStyles(0)
     End Sub
 
     Friend Sub GetCellBounds(ByVal layer As Integer, ByVal cellIndex As Integer, ByRef bounds As Rectangle)

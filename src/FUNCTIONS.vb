@@ -117,7 +117,7 @@ Friend Module WindowHelpers
 
         If Not DrawTileImage.IsVisualized Then
 
-            ResultUpdater.UpdateNextResults()
+            SearchHelpers.RefreshResults()
 
         End If
 

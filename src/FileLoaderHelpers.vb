@@ -68,7 +68,7 @@ ReadFailed:
             TimerState.CheckTimer.Interval = 100
             TimerState.CheckTimer.Enabled = True
 
-            StatusBarHelpers.SetStatus(1, 0, 1)
+            ProjectInfo.ToolBarHost.ShowStatus(1)
         End If
     End Sub
 

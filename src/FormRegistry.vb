@@ -1,5 +1,5 @@
 Module FormRegistry
     Friend Preview As PrintPreviewForm
     Friend StartupDone As Boolean
-    Friend ToolWindow As Form
+    Friend ToolWindow As PaletteForm
 End Module

@@ -10,4 +10,26 @@ Module Frame
         End If
         ClipRegionHelpers.HasSelection = ClipRegionHelpers.SelectedCount > 0
     End Sub
+
+    ''' <summary>
+    ''' The frame border width (ClipRegionHelpers.BorderWidth) that the layers' borders take.
+    ''' </summary>
+    Friend Sub SetBorderWidth(ByVal width As Integer)
+        ClipRegionHelpers.BorderWidth = width
+    End Sub
+
+    ''' <summary>
+    ''' The item (kind 1) whose file is path, compared without case; Integer.MinValue when no item
+    ''' has that file.
+    ''' </summary>
+    Friend Sub LookupItem(ByVal path As String, ByVal kind As Integer, ByRef id As Integer)
+        id = Integer.MinValue
+        If kind <> 1 OrElse ClipRegionHelpers.ClipPaths Is Nothing Then Exit Sub
+        For i As Integer = 1 To ClipRegionHelpers.ClipPaths.GetUpperBound(0)
+            If String.Equals(ClipRegionHelpers.ClipPaths(i), path, StringComparison.OrdinalIgnoreCase) Then
+                id = i
+                Exit Sub
+            End If
+        Next
+    End Sub
 End Module

@@ -11,7 +11,7 @@ Module Gui
     Friend Sub ApplyPendingUpdates(ByVal updateSetlist As Boolean, ByVal updateButtons As Boolean, ByVal updateVisualisation As Boolean)
 
         If updateSetlist Then
-            SetlistPanel.UpdateSetlist()
+            PlaylistView.Refresh()
         End If
         If updateButtons Then MainFormHelpers.ConfigureButtons()
 
@@ -39,7 +39,7 @@ Module Gui
             If PlaybackState.IsPlaying Then PreviewRefresher.Refresh(2)
         End If
 
-        SelectionSync.Update()
+        ProjectInfo.ToolBarHost.UpdateToolBarStates()
 
         With ProjectInfo.ToolBarHost
             ' AutoScrollPosition reads back negative but is set positive, so subtracting Y turns

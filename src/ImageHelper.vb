@@ -50,7 +50,7 @@ Module ImageHelper
 
     Friend Sub RunMainCycle()
         Dim blinkNow As Boolean = False
-        StateManager.SetFlags(False, True, True)
+        Gui.ApplyPendingUpdates(False, True, True)
         '--------------------------
         ' MOUSE CURSOR POSITION
         '--------------------------

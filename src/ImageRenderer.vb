@@ -158,14 +158,14 @@ Restart:
             TimingState.MainWindow.ActivateWindow()
         End If
 
-        ToolbarHelpers.UpdateToolbar(False, True, True)
+        Gui.ApplyPendingUpdates(False, True, True)
         LegendHelpers.Reset()
         GridHelpers.Reset()
         RulerHelpers.Reset()
         MediaPlaybackHelpers.DisposeResources()
         SelectionTools.HideAll()
-        ViewHelpers.Reset()
-        MessageBarHelpers.ShowStatus(3, 0)
+        DisplayRoutines.ResetPositions()
+        ProjectInfo.ToolBarHost.ShowStatus(3)
         ' The flag is set last, after every reset has run.
         FormRegistry.StartupDone = True
     End Sub

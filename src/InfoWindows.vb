@@ -1,3 +1,3 @@
 Module InfoWindows
-    Friend InfoWindow As Form
+    Friend InfoWindow As MessageForm
 End Module

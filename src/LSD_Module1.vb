@@ -40,7 +40,7 @@ Module LSD_Module1
         End If
 
         AudioPlayback.RefreshStatus()
-        NotificationHelper.NotifyChange(2, 0)
+        CommandStates.SetState(2, 0)
 
     End Sub
 
@@ -102,7 +102,7 @@ Module LSD_Module1
     ''' </summary>
     Sub RebuildAll()
         PageCacheTools.ClearCache()
-        CellPainter.Reset()
+        ReleaseResources()
         LabelCache.Rebuild()
         MainViewHost.Current.ResetScroll()
         ThumbnailCache.Rebuild()
@@ -204,7 +204,7 @@ Module LSD_Module1
             ClipRegionHelpers.Graphics2.SetClip(bounds, CombineMode.Exclude)
             RectangleHelpers.Deflate(2, bounds)
             If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
-                CellPainter.DrawFrame(item, cellRect, bounds)
+                DrawFrame(cellRect)
                 If ClipRegionHelpers.clipEnabled Then
                     NameUtils.ApplyMatches(3, item, 1)
                 End If

@@ -103,7 +103,7 @@ Partial Class MainForm2
 		If Not ctl.Enabled Then
 			index += 1
 		End If
-		HelpViewer.Current.ShowTopic(ctl, 1, False, 47, index)
+		IconOverlay.Instance.ShowIcon(ctl, 1, False, 47, index)
 	End Sub
 
 	Friend Sub HandleMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OverlayPanel.MouseDown

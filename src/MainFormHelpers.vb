@@ -121,7 +121,7 @@ Module MainFormHelpers
         Dim primaryFailed As Boolean
         ' Both checks always run, and each failure shows its own message, so the user can see two
         ' boxes.
-        Call ValidationChecks.CheckPrimary(itemCode, primaryFailed)
+        Call PictureLoader.LoadRtfDocument(itemCode, primaryFailed)
         If primaryFailed = True Then
             MsgBox(ValidationTexts.PrimaryWarning, MsgBoxStyle.Exclamation)
         End If

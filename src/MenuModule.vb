@@ -217,7 +217,7 @@ scoreboarderr2:
 		ClipRegionHelpers.Graphics2.SetClip(clipRegion, System.Drawing.Drawing2D.CombineMode.Replace)
 		ClipRegionHelpers.Graphics2.SetClip(clip, System.Drawing.Drawing2D.CombineMode.Intersect)
 		If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
-			Call CellRenderer.DrawCell(cell, clip)
+			Call CellGeometry.DrawCell(4, cell, ExportState.CurrentLayer, ClipRegionHelpers.Graphics2.Clip)
 			Call RedrawHelpers.RedrawItem(cell, clip)
 			Call CellOverlay.DrawOverlay(cell)
 		End If

@@ -21,11 +21,13 @@ Partial Class MessageForm
     Friend WithEvents EntryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents TipsPanel As System.Windows.Forms.Panel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.MessageLabel = New System.Windows.Forms.Label
         Me.EntryTextBox = New System.Windows.Forms.TextBox
         Me.OkButton = New System.Windows.Forms.Button
         Me.CancelButton = New System.Windows.Forms.Button
+        Me.TipsPanel = New System.Windows.Forms.Panel
         Me.SuspendLayout()
         '
         'MessageLabel
@@ -60,6 +62,14 @@ Partial Class MessageForm
         Me.CancelButton.TabIndex = 3
         Me.CancelButton.Text = "Cancel"
         '
+        'TipsPanel
+        '
+        Me.TipsPanel.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.TipsPanel.Name = "TipsPanel"
+        Me.TipsPanel.Size = New System.Drawing.Size(300, 40)
+        Me.TipsPanel.TabIndex = 4
+        Me.TipsPanel.Visible = False
+        '
         'MessageForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
@@ -68,6 +78,7 @@ Partial Class MessageForm
         Me.Controls.Add(Me.EntryTextBox)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.TipsPanel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

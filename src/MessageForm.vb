@@ -34,4 +34,15 @@ Friend Class MessageForm
         DialogResult = System.Windows.Forms.DialogResult.Cancel
         Close()
     End Sub
+
+    ''' <summary>
+    ''' Shows or hides the tips panel; a shown panel is brought to the front and repainted.
+    ''' </summary>
+    Friend Sub ShowTips(ByVal show As Boolean)
+        TipsPanel.Visible = show
+        If show Then
+            TipsPanel.BringToFront()
+            TipsPanel.Refresh()
+        End If
+    End Sub
 End Class

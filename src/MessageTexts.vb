@@ -7,4 +7,8 @@ Module MessageTexts
     Friend ScreenTooSmall As String
     Friend LeftOffset As Integer
     Friend Lengths As Integer()
+    ''' <summary>
+    ''' Texts by message number (85, 90 and 91 are asked for).
+    ''' </summary>
+    Friend Numbered(91) As String
 End Module

@@ -489,13 +489,13 @@ Module MiscUtilities
 
         StatusBarHelper.RefreshIcons()
 
-        GridHelper.RefreshColumns()
+        CellGeometry.Recalculate()
 
         CoverHelper.Refresh()
 
         ProjectInfo.ToolBarHost.UpdateTreeMenu()
 
-        GridHelper.RefreshRows()
+        CellGeometry.Recalculate()
 
         IconOverlay.Instance.HideIcon()
 

@@ -26,6 +26,20 @@ Module PageCacheTools
 		Next i
 	End Sub
 
+	''' <summary>
+	''' Draws cached page page fitted into bounds: the page image, else its thumbnail; a page with
+	''' neither gets the placeholder.
+	''' </summary>
+	Friend Sub DrawPage(ByVal bounds As Rectangle, ByVal page As Integer)
+		Dim image As Image = ClipRegionHelpers.PageImages(page)
+		If image Is Nothing Then image = ClipRegionHelpers.PageThumbnails(page)
+		If image Is Nothing Then
+			PlaceholderPainter.Draw(bounds)
+		Else
+			ImageHelper.DrawImageFitted(bounds, image)
+		End If
+	End Sub
+
 	Friend Sub StartSession()
 		DocumentExportOptions.ExportedPages = DocumentExportOptions.ExportedPages + 1
 		If SessionOptions.AutoStart Then
@@ -64,25 +78,25 @@ Module PageCacheTools
 		' select and release on the extra panel. Any other group does nothing.
 		Select Case group
 			Case 1
-				TimingState.Owner.PrimaryPanel.SelectItem(index)
+				TimingState.Handlers.Group1.SelectItem(index)
 			Case 2
-				TimingState.Owner.SecondaryPanel.SelectItem(index)
+				TimingState.Handlers.Group2.SelectItem(index)
 			Case 3
-				TimingState.Owner.TertiaryPanel.SelectItem(index)
+				TimingState.Handlers.Group3.SelectItem(index)
 			Case 4
-				TimingState.Owner.MenuPanel.SelectItem(index)
+				TimingState.Handlers.Group4.SelectItem(index)
 			Case 5
-				TimingState.Owner.PrimaryPanel.ReleaseItem(index)
+				TimingState.Handlers.Group1.ReleaseItem(index)
 			Case 6
-				TimingState.Owner.SecondaryPanel.ReleaseItem(index)
+				TimingState.Handlers.Group2.ReleaseItem(index)
 			Case 7
-				TimingState.Owner.TertiaryPanel.ReleaseItem(index)
+				TimingState.Handlers.Group3.ReleaseItem(index)
 			Case 8
-				TimingState.Owner.MenuPanel.ReleaseItem(index)
+				TimingState.Handlers.Group4.ReleaseItem(index)
 			Case 9
-				TimingState.Owner.ExtraPanel.SelectItem(index)
+				TimingState.Handlers.Group5.SelectItem(index)
 			Case 10
-				TimingState.Owner.ExtraPanel.ReleaseItem(index)
+				TimingState.Handlers.Group5.ReleaseItem(index)
 		End Select
 	End Sub
 

@@ -17,8 +17,28 @@ Partial Class PageEditorForm
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
+    Friend WithEvents MarkerPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ShadowPicture As System.Windows.Forms.PictureBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.MarkerPicture = New System.Windows.Forms.PictureBox
+        Me.ShadowPicture = New System.Windows.Forms.PictureBox
         Me.SuspendLayout()
+        '
+        'MarkerPicture
+        '
+        Me.MarkerPicture.Location = New System.Drawing.Point(12, 12)
+        Me.MarkerPicture.Name = "MarkerPicture"
+        Me.MarkerPicture.Size = New System.Drawing.Size(100, 100)
+        Me.MarkerPicture.TabIndex = 0
+        Me.MarkerPicture.TabStop = False
+        '
+        'ShadowPicture
+        '
+        Me.ShadowPicture.Location = New System.Drawing.Point(124, 12)
+        Me.ShadowPicture.Name = "ShadowPicture"
+        Me.ShadowPicture.Size = New System.Drawing.Size(100, 100)
+        Me.ShadowPicture.TabIndex = 1
+        Me.ShadowPicture.TabStop = False
         '
         'PageEditorForm
         '
@@ -29,6 +49,8 @@ Partial Class PageEditorForm
         Me.MinimizeBox = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Controls.Add(Me.MarkerPicture)
+        Me.Controls.Add(Me.ShadowPicture)
         Me.Name = "PageEditorForm"
         Me.Text = ""
         Me.ResumeLayout(False)

@@ -17,8 +17,16 @@ Partial Class PaletteForm
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
+    Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.DetailPanel = New System.Windows.Forms.Panel
         Me.SuspendLayout()
+        '
+        'DetailPanel
+        '
+        Me.DetailPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DetailPanel.Name = "DetailPanel"
+        Me.DetailPanel.TabIndex = 0
         '
         'PaletteForm
         '
@@ -26,6 +34,7 @@ Partial Class PaletteForm
         Me.ClientSize = New System.Drawing.Size(200, 240)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.ShowInTaskbar = False
+        Me.Controls.Add(Me.DetailPanel)
         Me.Name = "PaletteForm"
         Me.Text = ""
         Me.ResumeLayout(False)

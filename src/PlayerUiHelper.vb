@@ -86,7 +86,7 @@ Friend Module PlayerUiHelper
 		If visibleArea.Width >= 1 AndAlso visibleArea.Height >= 1 Then
 			' The background goes first so regions paint over it, and the overlay goes last on top
 			' of them.
-			BackgroundPainter.FillBackground(visibleArea)
+			EntryHelpers.PaintUncovered(visibleArea)
 			Dim regionIndex As Integer
 			' Regions are indexed from 1. Each intersection is disposed because a Region holds a
 			' GDI handle.
@@ -186,7 +186,7 @@ Friend Module PlayerUiHelper
 				PreviewRefresher.Refresh(2)
 			End If
 		End If
-		SelectionSync.Update()
+		ProjectInfo.ToolBarHost.UpdateToolBarStates()
 
 		With ProjectInfo.ToolBarHost
 			' AutoScrollPosition reads back negative but must be set positive. Scrolled 100 with

@@ -1,3 +1,3 @@
 Module PlayerWindows
-    Friend FloatingPlayer As Form
+    Friend FloatingPlayer As Form_music
 End Module

@@ -12,5 +12,5 @@ Module ProjectInfo
     Friend FormSize As Size
     Friend HostForm As MainForm
     Friend MainView As MainForm
-    Friend Viewer As Form
+    Friend Viewer As PreviewForm
 End Module

@@ -103,7 +103,7 @@ Friend Module ScreenUtilities
 
     Friend Sub ShowTextEntryDialog(ByVal itemIndex As Integer, ByVal pageIndex As Integer, ByVal fieldIndex As Integer)
         Dim caption As String = Nothing
-        DeactivateHelper.GetText(85, caption)
+        DeactivateHelper.GetMessageText(85, caption)
         TimingSettings.MessageDialog = New MessageForm()
         With TimingSettings.MessageDialog
             .Text = caption

@@ -10,7 +10,7 @@ Friend Class SessionInitializer
     Friend Sub ResetStatus()
         ScaleTracker.Label = ""
         InfoPanel.IsOpen = False
-        StatusBar.Clear()
+        TimingState.MainWindow.ClearStatus()
     End Sub
 
     'Inizializzazione dei percorsi usati dal programma
@@ -132,7 +132,7 @@ Friend Class SessionInitializer
     Friend Sub RefreshAndUnlock()
         MainView.Redraw()
         SidePanel.Redraw()
-        CellRenderer.Render()
+        PlayerUiHelper.ClipToVisibleRegion()
         UpdateState.IsLocked = False
     End Sub
 

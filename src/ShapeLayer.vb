@@ -44,4 +44,18 @@ Friend Class ShapeLayer
     Friend Sub HandleMouseUp(ByVal index As Integer, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
         DragState.IsDragging = False
     End Sub
+
+    ''' <summary>
+    ''' Selecting a shape's control by its name selects the shape, without starting a drag.
+    ''' </summary>
+    Friend Sub SelectItem(ByVal index As Integer)
+        ClipRegionHelpers.SelectedShape = index
+    End Sub
+
+    ''' <summary>
+    ''' Releasing it ends any drag, as the mouse-up does.
+    ''' </summary>
+    Friend Sub ReleaseItem(ByVal index As Integer)
+        DragState.IsDragging = False
+    End Sub
 End Class

@@ -106,6 +106,21 @@ Friend Module TextDrawing
         format = Nothing
     End Sub
 
+    ''' <summary>
+    ''' The area item text takes on the page: its size in the item's font (ClipRegionHelpers.Item*
+    ''' of the item holding text), from the item's layout position, grown by margin on every side.
+    ''' </summary>
+    Friend Sub MeasureBounds(ByVal text As String, ByVal margin As Integer, ByRef bounds As Rectangle)
+        Dim index As Integer = Array.IndexOf(ClipRegionHelpers.ItemText, text)
+        Dim style As FontStyle = FontStyle.Regular
+        If ClipRegionHelpers.ItemBold(index) Then style = style Or FontStyle.Bold
+        If ClipRegionHelpers.ItemItalic(index) Then style = style Or FontStyle.Italic
+        Using textFont As New Font(ClipRegionHelpers.ItemFontName(index), ClipRegionHelpers.ItemFontSize(index), style)
+            bounds = New Rectangle(ClipRegionHelpers.ItemBounds(index).Location, TextRenderer.MeasureText(text, textFont))
+        End Using
+        bounds.Inflate(margin, margin)
+    End Sub
+
     Friend Sub AnimateTransition(ByVal transitionIndex As Integer, ByRef finished As Boolean)
         Dim angle As Single
         Dim picture As Bitmap

@@ -15,6 +15,18 @@ Module ThreadHelper
     End Sub
 
     ''' <summary>
+    ''' Adds clip, the part of region regionIndex just drawn, to the area to repaint
+    ''' (ClipRegionHelpers.DirtyRegion). clip is copied, not kept.
+    ''' </summary>
+    Friend Sub QueueRegion(ByVal regionIndex As Integer, ByVal clip As Region)
+        If ClipRegionHelpers.DirtyRegion Is Nothing Then
+            ClipRegionHelpers.DirtyRegion = clip.Clone()
+        Else
+            ClipRegionHelpers.DirtyRegion.Union(clip)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Chooses which of the document's keys the next StreamDecoder.Attach deciphers with.
     ''' </summary>
     Friend Sub SelectKey(ByVal index As Integer)

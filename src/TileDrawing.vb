@@ -42,7 +42,7 @@ Module TileDrawing
             ClipRegionHelpers.Graphics2.SetClip(cellRectangle, CombineMode.Exclude)
             RectangleHelpers.Deflate(2, cellRectangle)
             If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
-                FramePainter.DrawFrame(styleIndex, frameRectangle, cellRectangle)
+                LSD_Module1.DrawFrame(frameRectangle)
                 If ClipRegionHelpers.clipEnabled Then
                     NameUtils.ApplyMatches(1, styleIndex, 1)
                 End If

@@ -14,4 +14,14 @@ Partial Module ViewRenderer
         DrawTileImage.IsSuspended = False
         DrawTileImage.NeedsRedraw = True
     End Sub
+
+    ''' <summary>
+    ''' A line command holds its flags as "1"/"0" characters from character position on: text,
+    ''' value, locked. A missing character leaves its flag False.
+    ''' </summary>
+    Friend Sub ParseFlags(ByVal position As Integer, ByVal command As String, ByRef hasText As Boolean, ByRef hasValue As Boolean, ByRef isLocked As Boolean)
+        hasText = Mid(command, position, 1) = "1"
+        hasValue = Mid(command, position + 1, 1) = "1"
+        isLocked = Mid(command, position + 2, 1) = "1"
+    End Sub
 End Module

@@ -85,7 +85,7 @@ Friend Module ViewerUtilities
             End If
             MiscUtilities.ComputeFormBounds(layoutForm, areaBounds, toolBarBounds, sideBounds, bottomBounds)
             ProjectInfo.ToolBarHost.SetToolBarBounds(toolBarBounds)
-            StatusBars.Host.ResetLayout()
+            PageCacheTools.ResetLayout()
             With DisplaySettings.TopPanel
                 .Bounds = toolBarBounds
                 .Visible = True

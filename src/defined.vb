@@ -64,7 +64,7 @@ Friend Module TextLayout
         ' Any runtime error is logged. Resources are then released with further errors ignored,
         ' and failure is reported through LoadFailed.
         On Error GoTo ErrorHandler
-        LayoutSection.BeginLoad()
+        GridHelpers.Reset()
         failed = False
         ResourceLoader.OpenResource(8, headerStream, headerReader)
         ' With an empty list the method returns with failed still False and nothing read.
@@ -267,7 +267,7 @@ last:
             reader = New BinaryReader(CryptoState.CipherStream)
             stream.Position = FontStyleTable.SectionOffsets(section) - 619
             Select Case section
-                Case 1 : StandardFormat.ReadHeader(reader)
+                Case 1 : ImageHelper.ReadHeader(reader)
                 Case 2 : TableSection.Read(reader, section)
                 Case 3 : TableSection.Read(reader, section)
                 Case 4 : TableSection.Read(reader, section)
