@@ -35,17 +35,17 @@ Module AppWindowActions
     Friend Sub ShowMainWindow(ByVal selectContents As Boolean, ByVal showFirstPage As Boolean)
         TimingState.ScreenGrabForm.EnableControls(True)
         WindowState2.ToolsForm.ResetView()
-        WindowState2.ToolsForm.UpdateButtons(False, 0, False, False)
+        WindowState2.ToolsForm.ApplyChanges(False, 0, False, False)
         Dim Position As Integer
         ' The position is read before the display flags and status change, and that position is
         ' what ApplyRule uses.
         ChartDataModule.GetPlaybackPosition(Position)
         WindowLayoutHelper.SetDisplayFlags(True, False, False, False)
         CommandStates.SetState(11, 4)
-        WindowState2.ToolsForm.UpdateButtons(False, 0, True, True)
+        WindowState2.ToolsForm.ApplyChanges(False, 0, True, True)
         Rules.Apply(1, Position, 1)
         If selectContents Then
-            TimingState.ScreenGrabForm.ContentsList.Select()
+            ProjectInfo.ToolBarHost.ContentTree.Select()
         End If
         If showFirstPage Then
             ConfigurationHelper.ApplyOptions(1, True)

@@ -392,23 +392,23 @@ Err0:
     Friend Sub CollapseOrExpand(ByVal collapse As Boolean, ByVal showSelected As Boolean)
 
         TimingState.Clock.SetPaused(True)
-        WindowState2.Editor.BeginUpdate()
+        ProjectInfo.ToolBarHost.ContentTree.BeginUpdate()
 
-        WindowState2.Editor.UpdateView(False, 0, False, False)
+        WindowState2.Editor.ApplyChanges(False, 0, False, False)
         Dim selectedIndex As Integer
         SelectionHelpers.GetSelectedIndex(selectedIndex)
         WindowLayoutHelper.SetDisplayFlags(False, True, False, False)
 
         'Redraw
         CommandStates.SetState(11, 4)
-        WindowState2.Editor.UpdateView(False, 0, True, True)
+        WindowState2.Editor.ApplyChanges(False, 0, True, True)
 
         Rules.Apply(1, selectedIndex, 2)
-        If collapse Then WindowState2.Editor.ItemTree.Select()
+        If collapse Then ProjectInfo.ToolBarHost.ContentTree.Select()
         If showSelected Then MeterView.ShowSelection(1)
 
         If OptionsPanel.Instance IsNot Nothing Then OptionsPanel.Instance.CollapseCheck.Checked = True
-        WindowState2.Editor.ItemTree.Select()
+        ProjectInfo.ToolBarHost.ContentTree.Select()
 
     End Sub
 

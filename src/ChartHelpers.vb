@@ -116,9 +116,9 @@ Friend Module ChartHelpers
         CommandStates.SetState(11, 3)
 
 
-        WindowState2.Dialog.PositionBar.Value = WindowState2.Dialog.PositionBar.Minimum
+        WindowState2.Dialog.PageScrollBar.Value = WindowState2.Dialog.PageScrollBar.Minimum
 
-        WindowState2.Dialog.SetPosition(False, 0, False, True)
+        WindowState2.Dialog.ApplyChanges(False, 0, False, True)
 
         If FileTypeExtensions.FileExtensions Then
             Call Rules.Apply(1, 0, 1)

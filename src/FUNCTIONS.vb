@@ -341,7 +341,7 @@ ErrorHandler:
         Rules.Apply()
 
         With MediaPlayerNative.ViewerWindow
-            .ScrollPanel.AutoScrollPosition = New Point(0, .ContentAnchor.Top - .ScrollPanel.AutoScrollPosition.Y)
+            .viewport.AutoScrollPosition = New Point(0, .CanvasPanel.Top - .viewport.AutoScrollPosition.Y)
         End With
 
         AudioPlayback.RefreshStatus()

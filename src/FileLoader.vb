@@ -43,9 +43,9 @@ OpenFile:
         ProjectInfo.MainView.LoadTree(treeLoaded)
         ' The tree expands only when it loaded and holds at least one node. And evaluates both
         ' sides.
-        WindowState2.IsMaximized = treeLoaded And ProjectInfo.MainView.StructureTree.Nodes.Count > 0
+        WindowState2.IsMaximized = treeLoaded And ProjectInfo.ToolBarHost.ContentTree.Nodes.Count > 0
         If WindowState2.IsMaximized Then
-            ProjectInfo.MainView.ExpandTree()
+            ProjectInfo.ToolBarHost.ContentTree.ExpandAll()
         End If
         StatusHelper.UpdateStatus()
         Exit Sub

@@ -6,14 +6,14 @@ Module HandToolActions
     ''' path); showSelected shows the selection.
     ''' </summary>
     Friend Sub SetMode(ByVal selectTree As Boolean, ByVal showSelected As Boolean)
-        WindowState2.Editor.UpdateView(False, 0, False, False)
+        WindowState2.Editor.ApplyChanges(False, 0, False, False)
         Dim selectedIndex As Integer
         SelectionHelpers.GetSelectedIndex(selectedIndex)
         WindowLayoutHelper.SetDisplayFlags(False, False, False, True)
         CommandStates.SetState(11, 4)
-        WindowState2.Editor.UpdateView(False, 0, True, True)
+        WindowState2.Editor.ApplyChanges(False, 0, True, True)
         Rules.Apply(1, selectedIndex, 4)
-        If selectTree Then WindowState2.Editor.ItemTree.Select()
+        If selectTree Then ProjectInfo.ToolBarHost.ContentTree.Select()
         If showSelected Then MeterView.ShowSelection(1)
     End Sub
 End Module

@@ -107,7 +107,7 @@ Module LSD_Module1
         MainViewHost.Current.ResetScroll()
         ThumbnailCache.Rebuild()
         MainViewHost.Current.UpdateLayout()
-        MainViewHost.Current.RedrawAll()
+        MainViewHost.Current.Redraw()
     End Sub
 
     ''' <summary>

@@ -5,6 +5,8 @@ Partial Friend Class MainForm
     Friend WithEvents PauseRepeatButton As System.Windows.Forms.Button
     Friend WithEvents PrintPauseButton As System.Windows.Forms.Button
     Friend WithEvents IconList As System.Windows.Forms.ImageList
+    Friend WithEvents PrimaryImages As System.Windows.Forms.ImageList
+    Friend WithEvents SecondaryImages As System.Windows.Forms.ImageList
     Friend WithEvents PageScrollBar As System.Windows.Forms.VScrollBar
     Friend WithEvents ContentPanel2 As System.Windows.Forms.Panel
     Friend WithEvents BrowseButton As System.Windows.Forms.Button
@@ -63,6 +65,8 @@ Partial Friend Class MainForm
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.IconList = New System.Windows.Forms.ImageList(Me.components)
+        Me.PrimaryImages = New System.Windows.Forms.ImageList(Me.components)
+        Me.SecondaryImages = New System.Windows.Forms.ImageList(Me.components)
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me.components)
         Me.AutoSaveTimer = New System.Windows.Forms.Timer(Me.components)
         Me.SlotTips = New System.Windows.Forms.ToolTip(Me.components)
@@ -145,6 +149,7 @@ Partial Friend Class MainForm
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
 
         Me.viewport.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.viewport.AutoScroll = True
         Me.FooterPanel.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.FooterPanel.Height = 40
         Me.SidePanel.Dock = System.Windows.Forms.DockStyle.Right

@@ -19,6 +19,11 @@ Partial Friend Class MainForm
     Friend WithEvents TagBox As ActionControl
     Friend WithEvents CommandPanel2 As ControlGroup
     Friend WithEvents StatusTimer As System.Windows.Forms.Timer
+    ' Which parts of the view are shown.
+    Friend ShowLines As Boolean = True
+    Friend ShowMarkers As Boolean = True
+    Friend ShowImages As Boolean = True
+    Friend ShowSections As Boolean = True
 
     Friend Sub ResizeToFit(ByVal mode As Integer, _
                         ByVal extra As Integer)
@@ -163,6 +168,41 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
     Friend Sub Redraw()
         Invalidate(True)
+    End Sub
+
+    ''' <summary>
+    ''' Back to the top of the page and of the scrolled fields.
+    ''' </summary>
+    Friend Sub ResetScroll()
+        PageScrollBar.Value = PageScrollBar.Minimum
+        viewport.AutoScrollPosition = Point.Empty
+    End Sub
+
+    ''' <summary>
+    ''' The item tree is read from the open document, just past its header, in the layout
+    ''' LibraryData.ReadFolderTree reads; loaded stays False when the read fails.
+    ''' </summary>
+    Friend Sub LoadTree(ByRef loaded As Boolean)
+        Dim maxDepth As Integer
+        loaded = False
+        ProjectInfo.ToolBarHost.ClearTree()
+        LibraryData.ReadFolderTree(SplineKnotsX.Reader, ShapeLibraryPaths.LibraryVersion, ProjectInfo.ToolBarHost.ContentTree, maxDepth)
+        loaded = True
+    End Sub
+
+    Friend Sub EnableControls(ByVal enable As Boolean)
+        For Each ctl As System.Windows.Forms.Control In Controls
+            ctl.Enabled = enable
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Scrolls the page to the item's position (clamped to the scroll range) and shows it in
+    ''' display mode mode.
+    ''' </summary>
+    Friend Sub ShowItem(ByVal position As Integer, ByVal mode As Integer)
+        PageScrollBar.Value = Math.Max(PageScrollBar.Minimum, Math.Min(PageScrollBar.Maximum, position))
+        SetDisplayMode(mode)
     End Sub
 
     Friend Sub RebuildOverlay()
@@ -586,6 +626,23 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     Friend Sub ArrangeOptions()
         OptionsPanel.Bounds = ConfirmButton.Bounds
         OptionsPanel.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' The pop-up panels (options, playlist, library) are this window's menus: they lie over the
+    ''' page as the options panel does, and a shown one stays in front.
+    ''' </summary>
+    Friend Sub ArrangeMenus()
+        For Each menuPanel As System.Windows.Forms.Panel In New System.Windows.Forms.Panel() {OptionsPanel, PlaylistPanel, LibraryPanel}
+            menuPanel.Bounds = ConfirmButton.Bounds
+            If menuPanel.Visible Then menuPanel.BringToFront()
+        Next
+    End Sub
+
+    Friend Sub HideMenu()
+        OptionsPanel.Visible = False
+        PlaylistPanel.Visible = False
+        LibraryPanel.Visible = False
     End Sub
 
     Friend Sub UpdateOptions()

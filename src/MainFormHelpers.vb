@@ -70,11 +70,11 @@ Module MainFormHelpers
 
         '------ pannello grafico
 
-        With MediaPlayerNative.EditorForm.ScrollPanel
+        With MediaPlayerNative.EditorForm.viewport
             ' AutoScrollPosition reads back negative but must be set positive. Top minus it is the
             ' anchor's offset in the scrolled content, so the anchor lands at the top. For
             ' example, Top 50 with the view scrolled 300 gives 350.
-            .AutoScrollPosition = New Point(0, MediaPlayerNative.EditorForm.AnchorControl.Top - .AutoScrollPosition.Y)
+            .AutoScrollPosition = New Point(0, MediaPlayerNative.EditorForm.CanvasPanel.Top - .AutoScrollPosition.Y)
         End With
 
     End Sub

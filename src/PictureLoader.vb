@@ -405,10 +405,10 @@ Module PictureLoader
         stream.Close()
         stream = Nothing
 
-        FormHost.Editor.NotesBox.Rtf = box.Rtf
+        FormHost.Editor.NotesTextBox.Rtf = box.Rtf
         If ViewOptions.ShowNotes Then
-            FormHost.Editor.NotesPanel.Visible = True
-            FormHost.Editor.NotesPanel.BringToFront()
+            FormHost.Editor.NotesTextBox.Visible = True
+            FormHost.Editor.NotesTextBox.BringToFront()
         End If
         failed = False
         ' Jumps over LoadFailed so that failed stays False on success.

@@ -78,14 +78,14 @@ Friend Module PlayfieldLogic
             If ClipRegionHelpers.ActiveWindow = 2 Then
                 ScoreUpdater.PaintGlyph(selectedIndex, True)
             End If
-            WindowState2.ViewerForm.RefreshView(False, 0, False, True)
+            WindowState2.ViewerForm.ApplyChanges(False, 0, False, True)
             StatusPanel.Refresh(2)
         End If
 
         If ClipRegionHelpers.DataChanged Then
             CellGeometry.Recalculate()
             ScoreUpdater.PaintGlyph(selectedIndex, True)
-            WindowState2.ViewerForm.RefreshView(False, 0, False, True)
+            WindowState2.ViewerForm.ApplyChanges(False, 0, False, True)
             CellRenderer.GetFirstVisibleIndex(firstIndex)
             ' When data changed, the status panel refreshes only while the first visible index is
             ' at most 1 and below PixelCount.
@@ -98,10 +98,10 @@ Friend Module PlayfieldLogic
             CellRenderer.GetFirstVisibleIndex(firstIndex)
             If firstIndex < ClipRegionHelpers.PixelCount Then
                 If ClipRegionHelpers.ActiveWindow = 1 Then
-                    WindowState2.ViewerForm.InputBox.Select()
+                    WindowState2.ViewerForm.InputTextBox.Select()
                 End If
                 If ClipRegionHelpers.ActiveWindow = 2 Then
-                    TimingState.EditorForm.InputBox.Select()
+                    TimingState.EditorForm.InputTextBox.Select()
                 End If
             End If
         End If

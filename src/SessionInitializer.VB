@@ -10,7 +10,7 @@ Friend Class SessionInitializer
     Friend Sub ResetStatus()
         ScaleTracker.Label = ""
         InfoPanel.IsOpen = False
-        TimingState.MainWindow.ClearStatus()
+        StatusBar.Clear()
     End Sub
 
     'Inizializzazione dei percorsi usati dal programma
@@ -229,12 +229,9 @@ Friend Class SessionInitializer
         CryptoState.KeyIndex = -1
         ToolState.Index = -1
 
-        ' The captions are never allocated elsewhere; unallocated, there are none to clear.
-        If SignalSettings.LabelCaptions IsNot Nothing Then
-            For i = 0 To SignalSettings.LabelCaptions.Length - 1
-                SignalSettings.LabelCaptions(i) = ""
-            Next
-        End If
+        For i = 0 To SignalSettings.LabelCaptions.Length - 1
+            SignalSettings.LabelCaptions(i) = ""
+        Next
 
         MediaPlayerNative.IsOpen = False
         BackupSettings.IsEnabled = False

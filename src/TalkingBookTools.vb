@@ -52,10 +52,10 @@ Module TalkingBookTools
         Dim ScreenWidth As Integer
         ' The bitmap takes its size from the picture box client area and its resolution from
         ' MainGraphics.
-        ScreenWidth = TimingState.ScreenGrabForm.MainPictureBox.ClientRectangle.Width
-        ScreenHeight = TimingState.ScreenGrabForm.MainPictureBox.ClientRectangle.Height
+        ScreenWidth = TimingState.ScreenGrabForm.viewport.ClientRectangle.Width
+        ScreenHeight = TimingState.ScreenGrabForm.viewport.ClientRectangle.Height
         'Create the bmp correctly within the MainPictureBox
-        ImageSettings.GrabBitmap = New System.Drawing.Bitmap(ScreenWidth, ScreenHeight, TimingState.ScreenGrabForm.MainGraphics)
+        ImageSettings.GrabBitmap = New System.Drawing.Bitmap(ScreenWidth, ScreenHeight, ClipRegionHelpers.Graphics2)
         'Create the graphics object from the bitmap to allow 'very' fast sizing of bitmap
         GrabGraphic = Graphics.FromImage(ImageSettings.GrabBitmap)
         'Set the faster mode for stretching and compressing the bitmaps as the screen is grabbed
@@ -78,7 +78,7 @@ Module TalkingBookTools
     Friend Sub Grab_Screen(ByVal target As Bitmap, ByVal g As Graphics, ByVal area As Integer)
         Dim source As Point = Screen.PrimaryScreen.Bounds.Location
         If area = 2 Then
-            With TimingState.ScreenGrabForm.MainPictureBox
+            With TimingState.ScreenGrabForm.viewport
                 source = .PointToScreen(.ClientRectangle.Location)
             End With
         End If

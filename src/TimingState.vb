@@ -38,6 +38,7 @@ Module TimingState
     Friend Viewer As MainForm
     Friend EditorForm As MainForm
     Friend ScreenGrabForm As MainForm
+    Friend Panel1 As MeterPanel
     Friend SettingsForm As Form
     Friend TargetForm As Form
     Friend ViewerForm As MainForm

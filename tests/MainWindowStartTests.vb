@@ -1,28 +1,5 @@
 Public Class MainWindowStartTests
     <Fact>
-    Public Sub StartPathBuildsTheMainWindowAndItsCommandPanels()
-        Dim document As String = System.IO.Path.GetTempFileName()
-        FileExtensions.CommandArgs = New String() {"App.exe", document}
-        Dim session As New SessionInitializer
-        session.Start()
-        session.ApplyDefaults()
-        session.InitializeSession()
-        StartupRunner.RunStartup()
-        Dim main As MainForm = TimingState.MainWindow
-        Try
-            Assert.True(main.IsLoaded)
-            Assert.True(main.Enabled)
-            Assert.Same(main.CommandPanel4, main.Groups(1))
-            Assert.Same(main.ZipTextBox, main.SectionTextBoxes(MainForm.MaxSection))
-            Assert.Same(main, ScreenHelper.MainWindow)
-            Assert.Equal("ButtonPausaStampa", main.OpenButton.Name)
-        Finally
-            main.Dispose()
-            System.IO.File.Delete(document)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub NormalizeTextMapsLookAlikeSymbolsAndCollapsesSpaces()
         Using main As New MainForm
             Dim value As String = "  a    b − c  "

@@ -22,7 +22,7 @@ Public Class G4LibraryTests
             LibraryData.ReadFolderTree(reader, 3, tree, depth)
             Assert.Equal("Child", tree.Nodes(0).Nodes(0).Text.TrimEnd())
             Assert.Equal(1, depth)
-            Dim e As Exception = Record.Exception(Sub() LibraryData.ReadFolderTree(reader, 3, tree, depth))
+            Dim e As Exception = Xunit.Record.Exception(Sub() LibraryData.ReadFolderTree(reader, 3, tree, depth))
             Assert.Equal(4004, Microsoft.VisualBasic.Information.Err().Number)
         End Using
     End Sub
@@ -34,9 +34,9 @@ Public Class G4LibraryTests
         SignatureKeys.RsaProvider = Nothing
         Dim data As System.IO.MemoryStream = Nothing
         Using source As New System.IO.FileStream(path, System.IO.FileMode.Open)
-            Record.Exception(Sub() LibraryData.ReadSignedData(source, 0, 128, 300, data))
+            Xunit.Record.Exception(Sub() LibraryData.ReadSignedData(source, 0, 128, 300, data))
             Assert.Equal(1001, Microsoft.VisualBasic.Information.Err().Number)
-            Record.Exception(Sub() LibraryData.ReadSignedData(source, 0, 128, 72, data))
+            Xunit.Record.Exception(Sub() LibraryData.ReadSignedData(source, 0, 128, 72, data))
             Assert.Equal(1003, Microsoft.VisualBasic.Information.Err().Number)
         End Using
         Assert.Null(data)
@@ -49,7 +49,7 @@ Public Class G4LibraryTests
         SignatureHost.RsaProvider = Nothing
         Dim block As System.IO.MemoryStream = Nothing
         Using source As New System.IO.FileStream(path, System.IO.FileMode.Open)
-            Record.Exception(Sub() MiscUtilities.ExtractVerifiedBlock(source, 0, 0, 1, 0, 0, 0, 0, 0, 72, 0, 0, block))
+            Xunit.Record.Exception(Sub() MiscUtilities.ExtractVerifiedBlock(source, 0, 0, 1, 0, 0, 0, 0, 0, 72, 0, 0, block))
             Assert.Equal(1003, Microsoft.VisualBasic.Information.Err().Number)
         End Using
         Assert.Null(block)
