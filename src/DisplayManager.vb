@@ -8,14 +8,19 @@ Module DisplayManager
 
     ''' <summary>
     ''' The image on show: the primary list's at IndexTable.ImageIndex, or the secondary list's at
-    ''' ExportState.ImageIndex, as ScreenUtilities.DrawCurrentImage picks it.
+    ''' ExportState.ImageIndex, as ScreenUtilities.DrawCurrentImage picks it; Nothing when there is none.
     ''' </summary>
     Friend Sub LoadCurrentImage(ByRef image As Image)
+        Dim list As ImageList, index As Integer
+        image = Nothing
+        ' With no main window, or no such image in its list, nothing is on show.
+        If ColorBuffers.MainWindow Is Nothing Then Exit Sub
         If ClipRegionHelpers.ShowPrimaryImage Then
-            image = ColorBuffers.MainWindow.PrimaryImages.Images(IndexTable.ImageIndex)
+            list = ColorBuffers.MainWindow.PrimaryImages : index = IndexTable.ImageIndex
         Else
-            image = ColorBuffers.MainWindow.SecondaryImages.Images(ExportState.ImageIndex)
+            list = ColorBuffers.MainWindow.SecondaryImages : index = ExportState.ImageIndex
         End If
+        If index >= 0 AndAlso index < list.Images.Count Then image = list.Images(index)
     End Sub
 
     ''' <summary>

@@ -1,4 +1,3 @@
-' Hangs now: the dialog never reports IsPrintReady, so the modal dialog is never closed (see the closing note).
 Public Class PrintJobTests
     Private Shared Function PdfCount(ByVal folder As String) As Integer
         If Not IO.Directory.Exists(folder) Then Return 0
