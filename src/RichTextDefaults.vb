@@ -6,7 +6,7 @@ Module RichTextDefaults
     Friend Languages As LanguageWords()
     Friend Palettes As ItemPalette()
     Friend Parameters As Single()
-    Friend Styles As TextRenderModule.ControlStyle()
+    Friend Styles(500) As TextRenderModule.ControlStyle
 
     ''' <summary>
     ''' One language's word list, one word a line of its file.
