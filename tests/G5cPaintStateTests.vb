@@ -1,6 +1,4 @@
 Public Class G5cPaintStateTests
-    ' Job 11: Prepare limits painting to the item's grid box and Restore puts back the clip the
-    ' paint started with.
     <Fact>
     Public Sub SelectionIsSetAndHidden()
         SelectionTools.SetSelection(3)
