@@ -1,9 +1,4 @@
 Public Class PrintSetupTests
-    Private Shared Function PdfCount(ByVal folder As String) As Integer
-        If Not IO.Directory.Exists(folder) Then Return 0
-        Return IO.Directory.GetFiles(folder, "*.pdf").Length
-    End Function
-
     <Fact>
     Public Sub ScaledSizeKeepsFourFifthsOfTheWidthOrNarrowsToTheHeight()
         Using dialog As New MainForm2
