@@ -1,19 +1,8 @@
 Module HandToolActions
     ''' <summary>
-    ''' Enters the fourth display mode, as AppWindowActions.ShowMainWindow and
-    ''' AudioUtilities.CollapseOrExpand enter the first and second: display flags, redraw, then the
-    ''' mode's rule for the selected item. selectTree gives the item tree the focus (the Enter key
-    ''' path); showSelected shows the selection.
+    ''' Enters the fourth display mode.
     ''' </summary>
     Friend Sub SetMode(ByVal selectTree As Boolean, ByVal showSelected As Boolean)
-        WindowState2.Editor.ApplyChanges(False, 0, False, False)
-        Dim selectedIndex As Integer
-        SelectionHelpers.GetSelectedIndex(selectedIndex)
-        WindowLayoutHelper.SetDisplayFlags(False, False, False, True)
-        CommandStates.SetState(11, 4)
-        WindowState2.Editor.ApplyChanges(False, 0, True, True)
-        Rules.Apply(1, selectedIndex, 4)
-        If selectTree Then ProjectInfo.ToolBarHost.ContentTree.Select()
-        If showSelected Then MeterView.ShowSelection(1)
+        ObjectMoveActions.EnterMode(4, selectTree, showSelected)
     End Sub
 End Module
