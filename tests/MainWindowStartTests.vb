@@ -1,3 +1,6 @@
+' The program keeps its state in modules shared by all tests, so the test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class MainWindowStartTests
     <Fact>
     Public Sub NormalizeTextMapsLookAlikeSymbolsAndCollapsesSpaces()

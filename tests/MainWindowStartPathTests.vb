@@ -1,0 +1,47 @@
+Public Class MainWindowStartPathTests
+    ' Job 1: the start path (SessionInitializer, RunStartup) on a document given as argument 1. The
+    ' document is refused with a message box, which the timer answers; the main window stays built.
+    <Fact>
+    Public Sub StartPathBuildsTheMainWindowAndItsCommandPanels()
+        Dim document As String = System.IO.Path.GetTempFileName()
+        System.IO.File.WriteAllText(document, "not a document")
+        FileExtensions.CommandArgs = New String() {"App.exe", document}
+        Dim messages As New List(Of String)
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If box.Modal Then
+                                            messages.Add(box.Text)
+                                            box.Close()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        ' As at a real start, no main window exists yet (an earlier test may have left one).
+        TimingState.MainWindow = Nothing
+        Dim session As New SessionInitializer
+        session.Start()
+        session.ApplyDefaults()
+        session.InitializeSession()
+        StartupRunner.RunStartup()
+        answer.Stop()
+        Dim main As MainForm = TimingState.MainWindow
+        Try
+            Assert.Equal(1, messages.Count)
+            Assert.True(main.IsLoaded)
+            Assert.True(main.Enabled)
+            Assert.Same(main.CommandPanel4, main.Groups(1))
+            Assert.Same(main.ZipTextBox, main.SectionTextBoxes(MainForm.MaxSection))
+            Assert.Same(main, ScreenHelper.MainWindow)
+            Assert.Equal("ButtonPausaStampa", main.OpenButton.Name)
+        Finally
+            ' The program's own timers end only with the process; later tests need them stopped.
+            For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
+                If running IsNot Nothing Then running.Dispose()
+            Next
+            main.Dispose()
+            System.IO.File.Delete(document)
+        End Try
+    End Sub
+
+End Class
