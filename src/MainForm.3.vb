@@ -433,6 +433,10 @@ Partial Friend Class MainForm
         BookLoader.ShowOpenDialog()
     End Sub
 
+    Friend Sub helpButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles helpButton.Click
+        LibraryData.ShowTutorialDialog()
+    End Sub
+
     Friend Sub MediaPlayer_PositionChange(ByVal sender As Object, ByVal e As AxWMPLib._WMPOCXEvents_PositionChangeEvent) Handles MediaPlayer.PositionChange
     End Sub
 

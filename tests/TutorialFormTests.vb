@@ -1,9 +1,30 @@
 Public Class TutorialFormTests
+    ' Job 18: the main window's help button opens the tour over it; Cancel closes it and the
+    ' window's panels come back.
     <Fact>
-    Public Sub CancelClosesTheTourWithCancel()
-        Using tour As New TutorialForm()
-            tour.CancelButton_Click(Nothing, EventArgs.Empty)
-            Assert.Equal(DialogResult.Cancel, tour.DialogResult)
+    Public Sub HelpButtonOpensTheTourAndCancelClosesIt()
+        Using main As New MainForm()
+            TimingState.MainWindow = main
+            main.PrepareStartup()
+            main.PlaylistPanel.Visible = True
+            Dim shown As Boolean
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        Dim tour As TutorialForm = ProjectFileMetadata.TutorialWindow
+                                        If tour Is Nothing OrElse Not tour.Visible Then Exit Sub
+                                        answer.Stop()
+                                        shown = Not main.PlaylistPanel.Visible AndAlso PreviewWindows.Preview.Visible
+                                        tour.CancelButton.PerformClick()
+                                    End Sub
+            answer.Start()
+            main.helpButton.PerformClick()
+            answer.Dispose()
+            Assert.True(shown)
+            Assert.Null(ProjectFileMetadata.TutorialWindow)
+            Assert.True(main.PlaylistPanel.Visible)
+            For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
+                If running IsNot Nothing Then running.Dispose()
+            Next
         End Using
     End Sub
 
