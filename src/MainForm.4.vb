@@ -182,6 +182,14 @@ Partial Friend Class MainForm
 
         CanvasPanel2.BringToFront()
 
+        ' The page meter (MeterPanel kind 23, named Panel1) fills the strip under the page.
+        TimingState.Panel1 = New MeterPanel(23, CanvasPanel2.ClientRectangle)
+        With TimingState.Panel1
+            .Dock = System.Windows.Forms.DockStyle.Fill
+            .Track.Dock = System.Windows.Forms.DockStyle.Fill
+            .Parent = CanvasPanel2
+        End With
+
         Dim i As Integer
         For i = 1 To SectionTextBoxes.Length - 1
             With SectionTextBoxes(i)

@@ -145,6 +145,8 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         TimingState.SecondDisplay = New PlayerDisplay(viewport)
         MediaPlayerNative.Mixer = New AudioMixer
         TimingSettings.Player = New PositionPlayer(MediaPlayer)
+        ' The page meter (TimingState.Panel1) previews, goes to and commits pages on the viewer.
+        ProjectInfo.Viewer = New PreviewForm
         StartTimer()
         StartSecondaryTimer()
         Show()

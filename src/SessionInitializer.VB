@@ -289,6 +289,10 @@ Friend Class SessionInitializer
         EffectDefaults.WasMuted = False
         ' Options 29, 58, 59 and 84 enable the sliders; all options start on.
         EffectDefaults.Options = Enumerable.Repeat(True, 85).ToArray()
+        ' Every command starts enabled; the debug flag (16) and the option flags start off.
+        EffectDefaults.CommandEnabled = Enumerable.Repeat(True, 85).ToArray()
+        EffectDefaults.Flags = New Boolean(16) {}
+        EffectDefaults.OptionFlags = New Boolean(23) {}
         ' The knob pictures of the slider panel live on the print set-up form.
         PrintLayout.ActivePrinterSetup = New MainForm2
         ImageCounter.ChangingVolume = 0

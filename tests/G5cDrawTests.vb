@@ -109,4 +109,23 @@ Public Class G5cDrawTests
             Assert.Equal(Rectangle.Empty, ClipRegionHelpers.LayerBounds(2))
         End Using
     End Sub
+
+    ' Job 11: Prepare limits painting to the item's grid box and Restore puts back the clip the
+    ' paint started with.
+    <Fact>
+    Public Sub PrepareAndRestorePairAroundAPaint()
+        SetGrid()
+        ReDim ToolbarStrings.Lists(1)
+        ToolbarStrings.Lists(1).Column = 1 : ToolbarStrings.Lists(1).Row = 1
+        ToolbarStrings.Lists(1).ColumnSpan = 1 : ToolbarStrings.Lists(1).RowSpan = 1
+        Using screen As New Bitmap(40, 40)
+            ClipRegionHelpers.Graphics2 = Graphics.FromImage(screen)
+            ClipRegionHelpers.Graphics2.SetClip(New Rectangle(0, 0, 30, 30))
+            RegionPainter.Prepare(5, 1)
+            Assert.Equal(New RectangleF(10, 20, 10, 20), ClipRegionHelpers.Graphics2.ClipBounds)
+            RegionPainter.Restore(0, 0)
+            Assert.Equal(New RectangleF(0, 0, 30, 30), ClipRegionHelpers.Graphics2.ClipBounds)
+            ClipRegionHelpers.Graphics2.Dispose()
+        End Using
+    End Sub
 End Class

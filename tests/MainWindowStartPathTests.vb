@@ -35,11 +35,7 @@ Public Class MainWindowStartPathTests
             Assert.Same(main, ScreenHelper.MainWindow)
             Assert.Equal("ButtonPausaStampa", main.OpenButton.Name)
         Finally
-            ' The program's own timers end only with the process; later tests need them stopped.
-            For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
-                If running IsNot Nothing Then running.Dispose()
-            Next
-            main.Dispose()
+            StartedWindows.DisposeStarted(main)
             System.IO.File.Delete(document)
         End Try
     End Sub

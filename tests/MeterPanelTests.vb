@@ -72,4 +72,23 @@ Public Class MeterPanelTests
         End Using
         IO.File.Delete(media)
     End Sub
+
+    <Fact>
+    Public Sub TheStartedMainWindowHoldsThePageMeterUnderThePageAndADragThereChangesThePage()
+        PageNavigation.PageTotal = 10
+        StartedWindows.StartMainWindow()
+        Try
+            Dim meter As MeterPanel = TimingState.Panel1
+            Assert.Same(TimingState.MainWindow.CanvasPanel2, meter.Parent)
+            ' The track's left end is page 1, its right end (width - 11) page 10.
+            Dim rightEnd As Integer = meter.Track.ClientSize.Width - 11
+            meter.HandleMouseDown(meter.Track, Press(10, 22))
+            Assert.Equal(1, ProjectInfo.Viewer.PendingPage)
+            meter.HandleMouseMove(meter.Track, Press(rightEnd, 22))
+            meter.HandleMouseUp(meter.Track, Press(rightEnd, 22))
+            Assert.Equal(10, CellValue.CellText)
+        Finally
+            StartedWindows.DisposeStarted(TimingState.MainWindow)
+        End Try
+    End Sub
 End Class

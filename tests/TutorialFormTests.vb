@@ -3,9 +3,8 @@ Public Class TutorialFormTests
     ' window's panels come back.
     <Fact>
     Public Sub HelpButtonOpensTheTourAndCancelClosesIt()
-        Using main As New MainForm()
-            TimingState.MainWindow = main
-            main.PrepareStartup()
+        Dim main As MainForm = StartedWindows.StartMainWindow()
+        Try
             main.PlaylistPanel.Visible = True
             Dim shown As Boolean
             Dim answer As New Timer With {.Interval = 200}
@@ -22,10 +21,9 @@ Public Class TutorialFormTests
             Assert.True(shown)
             Assert.Null(ProjectFileMetadata.TutorialWindow)
             Assert.True(main.PlaylistPanel.Visible)
-            For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
-                If running IsNot Nothing Then running.Dispose()
-            Next
-        End Using
+        Finally
+            StartedWindows.DisposeStarted(main)
+        End Try
     End Sub
 
     <Fact>

@@ -1,0 +1,25 @@
+Friend Module StartedWindows
+    ' The session starts before the main window exists (an earlier test may have left one), then
+    ' the window is made and prepared as StartupRunner.RunStartup does.
+    Friend Function StartMainWindow() As MainForm
+        TimingState.MainWindow = Nothing
+        Dim session As New SessionInitializer
+        session.Start()
+        session.ApplyDefaults()
+        session.InitializeSession()
+        TimingState.MainWindow = New MainForm
+        TimingState.MainWindow.PrepareStartup()
+        Return TimingState.MainWindow
+    End Function
+
+    ' A started main window's timers are made at run time and end only with the process; a test
+    ' that started one stops them before disposing it, so later tests get no ticks on a disposed
+    ' window.
+    Friend Sub DisposeStarted(ByVal main As MainForm)
+        For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
+            If running IsNot Nothing Then running.Dispose()
+        Next
+        TimingSettings.ActiveTimer = Nothing
+        main.Dispose()
+    End Sub
+End Module
