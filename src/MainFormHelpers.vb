@@ -37,15 +37,15 @@ Module MainFormHelpers
 
         ' Regular is zero, so OR-ing it in changes nothing. The result is Bold, Italic, Bold and
         ' Italic, or Regular.
-        With MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex)
+        With RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex)
 
             buttonFont = New Font(.Separator, ClipRegionHelpers.FontSize, CType(IIf(.Sorted, Drawing.FontStyle.Bold Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular) Or IIf(.Reversed, Drawing.FontStyle.Italic Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular), Drawing.FontStyle))
         End With
 
         With TimingState.MainWindow.RepeatButton
             .Bounds = ClipRegionHelpers.PrimaryBounds
-            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).LegendColor
-            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).HighlightColor
+            .BackColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).LegendColor
+            .ForeColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).HighlightColor
             ' Both buttons share this one Font instance.
             .Font = buttonFont
             .Text = MessageTexts.RepeatCaption
@@ -55,8 +55,8 @@ Module MainFormHelpers
 
         With TimingState.MainWindow.ConfirmButton
             .Bounds = ClipRegionHelpers.SecondaryBounds
-            .BackColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).LegendColor
-            .ForeColor = MeasurementSet.LabelStyles(ClipRegionHelpers.StyleIndex).HighlightColor
+            .BackColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).LegendColor
+            .ForeColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).HighlightColor
             .Font = buttonFont
             .Text = ButtonTexts.ConfirmCaption
             .BringToFront()

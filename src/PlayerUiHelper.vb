@@ -47,12 +47,12 @@ Friend Module PlayerUiHelper
 		previousButton = New System.Drawing.Rectangle(bounds.Left + 1 + gap, bounds.Top + verticalOffset, buttonWidth, buttonHeight)
 		nextButton = New System.Drawing.Rectangle(bounds.Right - gap - buttonWidth, bounds.Top + verticalOffset, buttonWidth, buttonHeight)
 		FontSizing.GetFontSize(styleIndex, 2, fontSize)
-		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, previousButton, MeasurementSet.LabelStyles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
-		With MeasurementSet.LabelStyles(styleIndex)
+		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, previousButton, RichTextDefaults.Styles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
+		With RichTextDefaults.Styles(styleIndex)
 			TextPainter.DrawText(Gui.StripMnemonics(MessageTexts.PreviousCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, previousButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
-		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, nextButton, MeasurementSet.LabelStyles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
-		With MeasurementSet.LabelStyles(styleIndex)
+		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, nextButton, RichTextDefaults.Styles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
+		With RichTextDefaults.Styles(styleIndex)
 			TextPainter.DrawText(Gui.StripMnemonics(ButtonTexts.NextCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, nextButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
 		' Hit areas and font size are recorded only while clipping is enabled, otherwise earlier

@@ -8,7 +8,8 @@ Module ProjectInfo
     ''' SessionFile saves indices 1 to 8. Index 0 is not stored in the session.
     ''' </summary>
     Friend ProjectList(8) As String
-    Friend AboutWindow As Form
+    ' Nothing in the program shows the about window, so it stays hidden.
+    Friend AboutWindow As New Form
     Friend FormSize As Size
     Friend HostForm As MainForm
     Friend MainView As MainForm
