@@ -1,32 +1,43 @@
 Public Class G4DocumentTests
-    Private Shared Function ReaderOver(ByVal text As String) As System.IO.BinaryReader
-        Return New System.IO.BinaryReader(New System.IO.MemoryStream((New System.Text.ASCIIEncoding()).GetBytes(text)))
-    End Function
-
+    ' Job 9: LoadFile refuses a missing file, an unknown header and, without the maker's cipher, a
+    ' document of a known header; each refusal shows one message, closes the file and leaves no
+    ' current document. The header list is the test's own (the program's list is not shipped).
     <Fact>
-    Public Sub HeaderCheckGivesTheMatchingIndexOrMinusOne()
-        Dim headers() As String = {"OLD/1/", "DOC/2/", "DOC/3/"}
-        Dim kind, lastIndex As Integer
-        Dim reader As System.IO.BinaryReader = ReaderOver("DOC/3/rest")
-        HeaderChecker.CheckHeader(reader, headers, kind, lastIndex)
-        Assert.Equal(2, kind)
-        Assert.Equal(2, lastIndex)
-        Assert.Equal(6L, reader.BaseStream.Position)
-
-        HeaderChecker.CheckHeader(ReaderOver("XYZ/3/rest"), headers, kind, lastIndex)
-        Assert.Equal(-1, kind)
-        HeaderChecker.CheckHeader(ReaderOver("DO"), headers, kind, lastIndex)
-        Assert.Equal(-1, kind)
-        HeaderChecker.CheckHeader(ReaderOver("DOC/3/"), Nothing, kind, lastIndex)
-        Assert.Equal(-1, kind)
-    End Sub
-
-    <Fact>
-    Public Sub EncipheredDocumentsAreRefusedWithoutTheMakersCipher()
+    Public Sub LoadFileRefusesMissingUnknownAndEncipheredDocuments()
+        Dim messages As New List(Of String)
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If box.Modal Then
+                                            messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
+                                            box.Close()
+                                        End If
+                                    Next
+                                End Sub
+        VersionPaths2.VersionSuffixes = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
+        EffectDefaults.Flags = New Boolean(16) {}
         CipherSettings.Algorithm = Nothing
-        Dim canRead As Boolean = True
-        EncryptionCheck.CanRead(canRead)
-        Assert.False(canRead)
+        ScaleTracker.CurrentFile = ""
+        Dim missing As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "no-such-document")
+        Dim unknown As String = System.IO.Path.GetTempFileName()
+        Dim enciphered As String = System.IO.Path.GetTempFileName()
+        System.IO.File.WriteAllText(unknown, "XYZ/1/body")
+        System.IO.File.WriteAllText(enciphered, "DOC/2/body")
+        answer.Start()
+        Try
+            FileLoader.LoadFile(missing)
+            FileLoader.LoadFile(unknown)
+            FileLoader.LoadFile(enciphered)
+        Finally
+            answer.Dispose()
+            System.IO.File.Delete(unknown)
+            System.IO.File.Delete(enciphered)
+        End Try
+        Assert.Equal(3, messages.Count)
+        Assert.EndsWith(" " & missing, messages(0))
+        Assert.EndsWith(" " & unknown, messages(1))
+        Assert.StartsWith(" " & enciphered & vbCrLf, messages(2))
+        Assert.Equal("", ScaleTracker.CurrentFile)
     End Sub
 
     <Fact>
