@@ -247,7 +247,7 @@ Partial Friend Class MainForm
 			hasLabel = (cellKind = 1 Or cellKind = 2)
 			Dim labelSlot, textIndex As Integer
 			Dim styles() As TextRenderModule.ControlStyle = RichTextDefaults.Styles
-			Dim styleIndex As Integer = ClipRegionHelpers.CurrentStyle
+			Dim styleIndex As Integer = EditorState.CurrentStyle
 
 			' Only style kind 2 supplies all five slot texts, and only when no cell is current.
 			If cell = 0 AndAlso styles(styleIndex).DividerY = 2 Then

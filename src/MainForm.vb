@@ -538,7 +538,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     Friend Sub BuildCaptionTable(ByVal rebuild As Boolean)
         If Not rebuild AndAlso TimingSettings.Captions IsNot Nothing Then Exit Sub
         Dim captions() As String = Nothing
-        If RichTextDefaults.Styles IsNot Nothing Then captions = RichTextDefaults.Styles(ClipRegionHelpers.CurrentStyle).Captions
+        If RichTextDefaults.Styles IsNot Nothing Then captions = RichTextDefaults.Styles(EditorState.CurrentStyle).Captions
         If captions Is Nothing Then captions = New String() {}
         TimingSettings.Captions = CType(captions.Clone(), String())
     End Sub

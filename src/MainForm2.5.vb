@@ -427,12 +427,12 @@ Failed:
 		For i = 1 To ChartDefaults.Pages(CellValue.CellText).SeriesCount
 			SeriesPainter.ClearSeries(i)
 		Next
-		RegionPainter.Prepare(5, ClipRegionHelpers.CurrentStyle)
+		RegionPainter.Prepare(5, EditorState.CurrentStyle)
 		LayerPainter.Reset(4)
 		For i = 1 To ClipRegionHelpers.RegionCount
 			j = 1
 			Do
-				If ClipRegionHelpers.RegionX(i) = ToolbarStrings.Styles(ClipRegionHelpers.CurrentStyle).PointX(j) AndAlso ClipRegionHelpers.RegionY(i) = ToolbarStrings.Styles(ClipRegionHelpers.CurrentStyle).PointY(j) Then
+				If ClipRegionHelpers.RegionX(i) = ToolbarStrings.Styles(EditorState.CurrentStyle).PointX(j) AndAlso ClipRegionHelpers.RegionY(i) = ToolbarStrings.Styles(EditorState.CurrentStyle).PointY(j) Then
 					' The stored region is cloned so the clone can be disposed without touching
 					' the stored one. Only the first matching style point is used, and a region
 					' with no match among 1..MinimumExtent is not filled.
