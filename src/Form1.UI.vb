@@ -1,6 +1,7 @@
 Module StartupRunner
 	Friend Sub Main()
 		Dim session As New SessionInitializer
+		PageCacheTools.EnsureMinimumScreenSize()
 		FileExtensions.CommandArgs = Environment.GetCommandLineArgs()
 		session.Start()
 		session.ApplyDefaults()

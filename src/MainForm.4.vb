@@ -329,7 +329,7 @@ Partial Friend Class MainForm
 
         TextMetrics.Measure(AudioInterop.SavedBounds, textbox_width_calculated, textbox_height_calculated)
 
-        Screenwindowsize = PreviewSettings.WorkingArea
+        Screenwindowsize = PreviewSettings.ScreenArea
 
         If textbox_width_calculated > Screenwindowsize.Width Then
             textbox_width_calculated = Screenwindowsize.Width

@@ -485,8 +485,8 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' The window spans the whole width of the working area, keeping its top and height.
     ''' </summary>
     Friend Sub ExpandToRow(ByRef bounds As Rectangle)
-        bounds.X = PreviewSettings.WorkingArea.Left
-        bounds.Width = PreviewSettings.WorkingArea.Width
+        bounds.X = PreviewSettings.ScreenArea.Left
+        bounds.Width = PreviewSettings.ScreenArea.Width
     End Sub
 
     ''' <summary>

@@ -62,7 +62,7 @@ Friend Class SessionInitializer
         PlaybackState.IsPlaying = False
         WindowState2.IsVisible = False
         MenuState.IsOpen = False
-        ChartLayout.FitsScreen = PreviewSettings.DisplaySize.Width >= 940 And PreviewSettings.DisplaySize.Height >= 630
+        ChartLayout.FitsScreen = PreviewSettings.ScreenArea.Width >= 940 And PreviewSettings.ScreenArea.Height >= 630
         PlayerGlobals.IsLargeScreen = ChartLayout.FitsScreen
         DragState.IsDragging = False
         WindowState2.IsMaximized = False
@@ -196,7 +196,7 @@ Friend Class SessionInitializer
         PlaybackState.IsPlaying = False
         WindowState2.IsVisible = True
         MenuState.IsOpen = False
-        ChartLayout.FitsScreen = PreviewSettings.DisplaySize.Width >= 940 And PreviewSettings.DisplaySize.Height >= 630
+        ChartLayout.FitsScreen = PreviewSettings.ScreenArea.Width >= 940 And PreviewSettings.ScreenArea.Height >= 630
         PlayerGlobals.IsLargeScreen = ChartLayout.FitsScreen
         AudioInterop.PanelBounds = area
         BackupSettings.SavedCount = 126

@@ -20,6 +20,7 @@ Public Class MainWindowStartPathTests
         ' As at a real start, no main window exists yet (an earlier test may have left one).
         TimingState.MainWindow = Nothing
         Dim session As New SessionInitializer
+        PageCacheTools.EnsureMinimumScreenSize()
         session.Start()
         session.ApplyDefaults()
         session.InitializeSession()
@@ -28,6 +29,9 @@ Public Class MainWindowStartPathTests
         Dim main As MainForm = TimingState.MainWindow
         Try
             Assert.Equal(1, messages.Count)
+            ' The large layout follows the screen's working area (940 by 630 at least).
+            Dim screen As Rectangle = SystemInformation.WorkingArea
+            Assert.Equal(screen.Width >= 940 AndAlso screen.Height >= 630, ChartLayout.FitsScreen)
             Assert.True(main.IsLoaded)
             Assert.True(main.Enabled)
             Assert.Same(main.CommandPanel4, main.Groups(1))
