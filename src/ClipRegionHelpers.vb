@@ -458,7 +458,7 @@ Module ClipRegionHelpers
 	Friend LastIndex As Integer
 	Friend HoverIndex As Integer
 	Friend SelectMode As Integer
-	Friend SelectedIndex As Integer
+	Friend SelectedIndex As Integer = NoSelection
 	Friend SelectedEntry As Integer
 	Friend SelectedStyle As Integer
 	Friend SelectedTile As Integer

@@ -111,7 +111,7 @@ Module DglViewerHelpers
             If (WindowState2.IsMaximizedView = True) Then
                 frm.WindowState = System.Windows.Forms.FormWindowState.Normal
             End If
-            frm.DesktopBounds = AudioInterop.SavedBounds
+            frm.DesktopBounds = WindowBounds.SavedBounds
             ' Layout is reapplied only if its version changed, and the applied version is recorded
             ' so it is not repeated.
             If (ChartLayout.LayoutVersion <> LayoutSync.AppliedVersion) Then
@@ -126,7 +126,7 @@ Module DglViewerHelpers
 
             ' If the saved bounds exceed the screen area in either dimension, the form is shrunk
             ' to fit.
-            If AudioInterop.SavedBounds.Width > PreviewSettings.ScreenArea.Width OrElse AudioInterop.SavedBounds.Height > PreviewSettings.ScreenArea.Height Then
+            If WindowBounds.SavedBounds.Width > PreviewSettings.ScreenArea.Width OrElse WindowBounds.SavedBounds.Height > PreviewSettings.ScreenArea.Height Then
                 If (DrawTileImage.gblnInVB = True) Then
                     ScreenHelper.MainForm.FitToScreen()
                 End If
@@ -156,7 +156,7 @@ Module DglViewerHelpers
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
                 ' Bounds are set while the form is Normal, so a later restore from maximized
                 ' returns to the saved bounds.
-                frm.DesktopBounds = AudioInterop.SavedBounds
+                frm.DesktopBounds = WindowBounds.SavedBounds
                 frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 frm.Visible = True
                 OverlayHost.OverlayWindow.Visible = False
@@ -181,7 +181,7 @@ Module DglViewerHelpers
                 frm.Visible = False
                 frm.WindowState = System.Windows.Forms.FormWindowState.Normal
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
-                frm.DesktopBounds = AudioInterop.SavedBounds
+                frm.DesktopBounds = WindowBounds.SavedBounds
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
                 frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 frm.Visible = True

@@ -327,7 +327,7 @@ Partial Friend Class MainForm
         Dim textbox_height_calculated As Integer
         Dim offset_y As Integer
 
-        TextMetrics.Measure(AudioInterop.SavedBounds, textbox_width_calculated, textbox_height_calculated)
+        TextMetrics.Measure(WindowBounds.SavedBounds, textbox_width_calculated, textbox_height_calculated)
 
         Screenwindowsize = PreviewSettings.ScreenArea
 
@@ -357,7 +357,7 @@ Partial Friend Class MainForm
 
             WindowSizing.AddBorders(border_difference_x, border_difference_y, NewControlSize, defaultsize)
 
-            form_offset = ClipboardState.Anchor
+            form_offset = ClipboardState.SavedLocation
 
             client_size = New System.Drawing.Size(defaultsize.Width - border_difference_x, defaultsize.Height - border_difference_y)
             LayoutHelper.CenterInClient(client_size, NewControlSize, new_window_location)
@@ -365,7 +365,7 @@ Partial Friend Class MainForm
             offset_x = new_window_location.X - form_offset.X
             offset_y = new_window_location.Y - form_offset.Y
 
-            controla_new_location = AudioInterop.SavedBounds.Location
+            controla_new_location = WindowBounds.SavedBounds.Location
             controla_new_location.Offset(-offset_x, -offset_y)
 
             If controla_new_location.X < Screenwindowsize.Left Then
@@ -402,7 +402,7 @@ Partial Friend Class MainForm
 
         Loop
 
-        AudioInterop.SavedBounds = DesktopBounds
+        WindowBounds.SavedBounds = DesktopBounds
 
     End Sub
 

@@ -5,7 +5,7 @@ Module RestoreHandler
     Friend Sub FromMaximized()
         With TimingState.MainWindow
             .WindowState = FormWindowState.Normal
-            If Not AudioInterop.SavedBounds.IsEmpty Then .DesktopBounds = AudioInterop.SavedBounds
+            If Not WindowBounds.SavedBounds.IsEmpty Then .DesktopBounds = WindowBounds.SavedBounds
         End With
         WindowState2.IsMaximizedView = False
     End Sub

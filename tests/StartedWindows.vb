@@ -1,8 +1,9 @@
 Friend Module StartedWindows
-    ' The session starts before the main window exists (an earlier test may have left one), then
-    ' the window is made and prepared as StartupRunner.RunStartup does.
+    ' As StartupRunner.Main: the screen check and the session start before the main window exists
+    ' (an earlier test may have left one), then the window is made and prepared as RunStartup does.
     Friend Function StartMainWindow() As MainForm
         TimingState.MainWindow = Nothing
+        PageCacheTools.EnsureMinimumScreenSize()
         Dim session As New SessionInitializer
         session.Start()
         session.ApplyDefaults()
