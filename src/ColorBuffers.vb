@@ -1,5 +1,6 @@
 Module ColorBuffers
-    Friend CaptionImage As ImageList
+    ' The palette's caption pictures, keyed by name; none are shipped, so captions show no picture.
+    Friend CaptionImage As New ImageList
     Friend ChannelMode As Integer
     Friend ForeColors As Color()
     Friend Icons As MarkerIcons

@@ -63,11 +63,10 @@ Public Class MainWindowStartTests
     ' Job 3: a size drag (SC_SIZE, WM_ENTERSIZEMOVE, WM_EXITSIZEMOVE) ends at a new size: the
     ' size/move frame takes the window's bounds, the page gets a new overlay (ResizeToFit) and the
     ' window repaints (HandlePaint). Back in windowed view, saved bounds larger than the screen are
-    ' fitted to it (FitToScreen). The tools palette is already open, as after the first relayout.
+    ' fitted to it (FitToScreen). The first relayout opens the tools palette over the window.
     <Fact>
     Public Sub ASizeDragRelaysTheWindowOutAndTooLargeBoundsFitTheScreen()
         Dim main As MainForm = StartedWindows.StartMainWindow()
-        ToolWindows.PaletteWindow = New PagedToolbarForm()
         Try
             Dim overlay As PictureBox = main.OverlayBox
             Send(main, 274, 61440)
@@ -80,6 +79,7 @@ Public Class MainWindowStartTests
             Assert.NotSame(overlay, main.OverlayBox)
             Assert.Same(main.ConfirmButton, main.OverlayBox.Parent)
             Assert.True(PaintCounter.Count > paints)
+            Assert.Same(main, ToolWindows.PaletteWindow.Owner)
             WindowBounds.SavedBounds = New Rectangle(Point.Empty, PreviewSettings.ScreenArea.Size + New Size(200, 100))
             ViewModes.SetMode(33)
             Assert.True(PreviewSettings.ScreenArea.Contains(main.DesktopBounds))
