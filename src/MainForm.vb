@@ -135,7 +135,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         WindowState2.ViewerForm = Me
         IndexTable.TitleSource = TitleLabel
         IndexTable.StatusLabel = StatusLabel
-        ' One toolbar host serves both names; ApplyLayout moves its tool panel onto this window.
+        ' One toolbar host serves both names; ViewerUtilities.ApplyLayout attaches it to this window.
         ProjectInfo.ToolBarHost = New ToolBarHostForm
         MediaPlayerNative.PlayerHost = ProjectInfo.ToolBarHost
         ScreenHelper.Main = ProjectInfo.ToolBarHost.ContentTree

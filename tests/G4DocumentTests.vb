@@ -5,15 +5,6 @@ Public Class G4DocumentTests
     <Fact>
     Public Sub LoadFileRefusesMissingUnknownAndEncipheredDocuments()
         Dim messages As New List(Of String)
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                        If box.Modal Then
-                                            messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
-                                            box.Close()
-                                        End If
-                                    Next
-                                End Sub
         VersionPaths2.VersionSuffixes = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
         EffectDefaults.Flags = New Boolean(16) {}
         CipherSettings.Algorithm = Nothing
@@ -23,7 +14,7 @@ Public Class G4DocumentTests
         Dim enciphered As String = System.IO.Path.GetTempFileName()
         System.IO.File.WriteAllText(unknown, "XYZ/1/body")
         System.IO.File.WriteAllText(enciphered, "DOC/2/body")
-        answer.Start()
+        Dim answer As Timer = StartedWindows.AnswerMessageBoxes(messages)
         Try
             FileLoader.LoadFile(missing)
             FileLoader.LoadFile(unknown)

@@ -7,16 +7,7 @@ Public Class MainWindowStartPathTests
         System.IO.File.WriteAllText(document, "not a document")
         FileExtensions.CommandArgs = New String() {"App.exe", document}
         Dim messages As New List(Of String)
-        Dim answer As New Timer With {.Interval = 200}
-        AddHandler answer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                        If box.Modal Then
-                                            messages.Add(box.Text)
-                                            box.Close()
-                                        End If
-                                    Next
-                                End Sub
-        answer.Start()
+        Dim answer As Timer = StartedWindows.AnswerMessageBoxes(messages)
         ' As at a real start, no main window exists yet (an earlier test may have left one).
         TimingState.MainWindow = Nothing
         Dim session As New SessionInitializer
@@ -25,10 +16,11 @@ Public Class MainWindowStartPathTests
         session.ApplyDefaults()
         session.InitializeSession()
         StartupRunner.RunStartup()
-        answer.Stop()
+        answer.Dispose()
         Dim main As MainForm = TimingState.MainWindow
         Try
             Assert.Equal(1, messages.Count)
+            Assert.EndsWith(" " & document, messages(0))
             ' The large layout follows the screen's working area (940 by 630 at least).
             Dim screen As Rectangle = SystemInformation.WorkingArea
             Assert.Equal(screen.Width >= 940 AndAlso screen.Height >= 630, ChartLayout.FitsScreen)
