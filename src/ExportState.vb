@@ -20,5 +20,6 @@ Module ExportState
     Friend MarkerIndex As Integer
     Friend PageIndex As Integer
     Friend Position As Integer
-    Friend ExportForm As Form
+    ' The window of command 13; the first commit names no class or content for it.
+    Friend ExportForm As New Form
 End Module

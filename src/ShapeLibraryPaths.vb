@@ -30,5 +30,6 @@ Module ShapeLibraryPaths
     Friend NeedsReload As Boolean
     Friend PreviousRequested As Boolean
     Friend UseDefault As Boolean
-    Friend LibraryForm As Form
+    ' The window of command 15; the first commit names no class or content for it.
+    Friend LibraryForm As New Form
 End Module

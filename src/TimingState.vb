@@ -39,7 +39,8 @@ Module TimingState
     Friend EditorForm As MainForm
     Friend ScreenGrabForm As MainForm
     Friend Panel1 As MeterPanel
-    Friend SettingsForm As Form
+    ' The window of command 14; the first commit names no class or content for it.
+    Friend SettingsForm As New Form
     Friend TargetForm As Form
     Friend ViewerForm As MainForm
     Friend Owner As Form
