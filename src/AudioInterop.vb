@@ -5,7 +5,6 @@ Module AudioInterop
     Friend IsMuted As Boolean
     Friend OverlayForm As Form
     Friend PanelBounds As Rectangle
-    Friend SavedBounds As Rectangle
     Friend SelectedPath As String
     Friend SliderAnchor As Rectangle
     Friend SliderBounds As Rectangle

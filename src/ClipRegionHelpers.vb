@@ -445,7 +445,6 @@ Module ClipRegionHelpers
 	Friend ActiveRegionPath As GraphicsPath
 	Friend CurrentCell As Integer
 	Friend CurrentKind As Integer
-	Friend CurrentStyle As Integer
 	Friend CurrentIndex As Integer
 	Friend CurrentItem As Integer
 	Friend CurrentEntry As Integer

@@ -1,5 +1,4 @@
 Module ClipboardState
-    Friend Anchor As Point
     Friend position As Integer
     Friend SavedLocation As Point
     Friend Saved As IDataObject

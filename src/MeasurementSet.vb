@@ -2,7 +2,6 @@ Module MeasurementSet
     Friend ButtonBack As Color
     Friend CancelButtonColor As Color
     Friend GuideColor As Color
-    Friend LabelStyles As TextRenderModule.ControlStyle()
     Friend Labels As TextRenderModule.LabelStyle()
     Friend SampleIndex As Integer
     Friend SampleTotal As Short

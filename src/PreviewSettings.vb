@@ -1,6 +1,5 @@
 Module PreviewSettings
     Friend Instance As New SliderSetting
-    Friend DisplaySize As Size
     Friend EventCount As Integer
     Friend FrameTop As Integer
     Friend HighlightColor As Color
@@ -16,6 +15,5 @@ Module PreviewSettings
     Friend TargetShiftY As Integer
     Friend UpdateCount As Integer
     Friend WorkArea As Rectangle
-    Friend WorkingArea As Rectangle
     Friend Zoom As Integer
 End Module
