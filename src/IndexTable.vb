@@ -6,6 +6,5 @@ Module IndexTable
     Friend MarkerIndex As Integer
     Friend StatusLabel As Label
     Friend TitleSource As Control
-    Friend TitleTextBox As TextBox
     Friend Images(50) As Image
 End Module

@@ -4,7 +4,6 @@ Module ShapeFileFormat
     Friend LayerCodes As Integer()
     Friend RecordCount As Integer
     Friend SessionDataFile2 As String
-    Friend SessionFileName As String
     Friend Styles As TextRenderModule.HatchStyle()
     Friend Shapes As ShapeEntry()
 

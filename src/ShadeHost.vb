@@ -1,3 +1,0 @@
-Module ShadeHost
-    Friend ShadeForm As Form
-End Module

@@ -1,3 +1,0 @@
-Module StartupMarker
-    Friend MarkerFileName As String
-End Module
