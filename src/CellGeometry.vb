@@ -14,59 +14,43 @@ Module CellGeometry
     ''' The grid columns and rows an item spans, from its kind's table.
     ''' </summary>
     Friend Sub GetGridSpan(ByVal itemKind As Integer, ByVal index As Integer, ByRef firstColumn As Integer, ByRef firstRow As Integer, ByRef lastColumn As Integer, ByRef lastRow As Integer)
-        ' Each kind reads a different item table. The end column and row are start plus span. Any
-        ' other kind leaves all four at 0.
+        ' Each kind reads a different item table; the end column and row are start plus span. Any
+        ' other kind gives 0 for all four.
+        Dim column, row, columnSpan, rowSpan As Integer
         Select Case itemKind
             Case 1
                 With FontCatalog.Items(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    column = .Column : row = .Row : columnSpan = .ColumnSpan : rowSpan = .RowSpan
                 End With
             Case 2
                 With TableDefaults.Columns(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
+                    column = .X : row = .Y : columnSpan = .Width : rowSpan = .Height
                 End With
             Case 3
                 With ScaleItems.Items(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
+                    column = .X : row = .Y : columnSpan = .Width : rowSpan = .Height
                 End With
             Case 4
                 With SlideStore.Records(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
+                    column = .X : row = .Y : columnSpan = .Width : rowSpan = .Height
                 End With
             Case 5
                 With ToolbarStrings.Lists(index)
-                    firstColumn = .Column
-                    firstRow = .Row
-                    lastColumn = firstColumn + .ColumnSpan
-                    lastRow = firstRow + .RowSpan
+                    column = .Column : row = .Row : columnSpan = .ColumnSpan : rowSpan = .RowSpan
                 End With
             Case 6
                 With MeasurementSet.Labels(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
+                    column = .X : row = .Y : columnSpan = .Width : rowSpan = .Height
                 End With
             Case 7
                 With RichTextDefaults.Controls(index)
-                    firstColumn = .X
-                    firstRow = .Y
-                    lastColumn = firstColumn + .Width
-                    lastRow = firstRow + .Height
+                    column = .X : row = .Y : columnSpan = .Width : rowSpan = .Height
                 End With
         End Select
+        firstColumn = column
+        firstRow = row
+        lastColumn = column + columnSpan
+        lastRow = row + rowSpan
     End Sub
 
     Friend Sub GetCellBounds(ByVal kind As Integer, ByVal index As Integer, ByRef left As Single, ByRef top As Single, ByRef width As Single, ByRef height As Single)
