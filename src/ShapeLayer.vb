@@ -13,19 +13,20 @@ Friend Class ShapeLayer
     ''' Fills shape index's area (ClipRegionHelpers.ShapeFills) in its colour, when it lies on this layer.
     ''' </summary>
     Friend Sub DrawShape(ByVal index As Integer, ByVal g As Graphics)
-        If ClipRegionHelpers.ShapeLayers(index) <> Layer Then Exit Sub
-        Using brush As New SolidBrush(Color.FromArgb(ClipRegionHelpers.ShapeColors(index)))
-            g.FillRegion(brush, ClipRegionHelpers.ShapeFills(index))
-        End Using
+        FillOnLayer(index, g, ClipRegionHelpers.ShapeFills)
     End Sub
 
     ''' <summary>
     ''' Fills shape index's outline (ClipRegionHelpers.ShapeOutlines) in its colour, when it lies on this layer.
     ''' </summary>
     Friend Sub DrawOutline(ByVal index As Integer, ByVal g As Graphics)
+        FillOnLayer(index, g, ClipRegionHelpers.ShapeOutlines)
+    End Sub
+
+    Private Sub FillOnLayer(ByVal index As Integer, ByVal g As Graphics, ByVal areas() As Region)
         If ClipRegionHelpers.ShapeLayers(index) <> Layer Then Exit Sub
         Using brush As New SolidBrush(Color.FromArgb(ClipRegionHelpers.ShapeColors(index)))
-            g.FillRegion(brush, ClipRegionHelpers.ShapeOutlines(index))
+            g.FillRegion(brush, areas(index))
         End Using
     End Sub
 
