@@ -201,9 +201,11 @@ Partial Friend Class MainForm
         Next
         Me.viewport.Controls.AddRange(New System.Windows.Forms.Control() {Me.OkButton, Me.CloseButton, Me.ButtonPressed, Me.CanvasPanel, Me.ControlPanel})
 
-        Me.FooterPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.CancelButton, Me.BrowseButton, Me.saveButton, Me.helpButton, Me.footerButton, Me.searchBox})
+        Me.FooterPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.CancelButton, Me.BrowseButton, Me.saveButton, Me.footerButton, Me.searchBox})
         Me.SidePanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.DrawForDeafButton, Me.PrimaryButton, Me.ResumePlayForDeafButton})
-        Me.ContentPanel3.Controls.Add(Me.ExitButton)
+        ' The top bar stays when the toolbars take the footer's place, so the help button is there.
+        Me.helpButton.Location = New System.Drawing.Point(80, 0)
+        Me.ContentPanel3.Controls.AddRange(New System.Windows.Forms.Control() {Me.ExitButton, Me.helpButton})
         Me.ContainerPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.RewindPauseButton, Me.PauseResumeButton, Me.PrintPauseButton, Me.PauseRepeatButton, Me.GhostButton1, Me.GhostButton2})
 
         Me.RepeatButton.Visible = False

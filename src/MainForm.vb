@@ -135,7 +135,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         WindowState2.ViewerForm = Me
         IndexTable.TitleSource = TitleLabel
         IndexTable.StatusLabel = StatusLabel
-        ' One toolbar host serves both names; ViewerUtilities.ApplyLayout attaches it to this window.
+        ' One toolbar host serves both names; ViewerUtilities.ApplyLayout attaches it to this window once shown.
         ProjectInfo.ToolBarHost = New ToolBarHostForm
         MediaPlayerNative.PlayerHost = ProjectInfo.ToolBarHost
         ScreenHelper.Main = ProjectInfo.ToolBarHost.ContentTree
@@ -150,6 +150,9 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         StartTimer()
         StartSecondaryTimer()
         Show()
+        ' The windowed view comes back to the bounds the window is first shown with.
+        WindowBounds.SavedBounds = DesktopBounds
+        ViewerUtilities.ApplyLayout(LayoutMode.Current)
     End Sub
 
     Friend Sub HideScreenInfo()
@@ -577,14 +580,17 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ApplyChanges(False, False, False, True)
     End Sub
 
+    ''' <summary>
+    ''' The laid-out window fills the screen: without border in full screen, else maximized, the
+    ''' view mode (3) that ApplyLayout records next.
+    ''' </summary>
     Friend Sub SetFullScreen(ByVal fullScreen As Boolean)
         If fullScreen Then
             FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-            WindowState = FormWindowState.Maximized
         Else
             FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
-            WindowState = FormWindowState.Normal
         End If
+        WindowState = FormWindowState.Maximized
     End Sub
 
     Friend Sub ArrangeToolbars()

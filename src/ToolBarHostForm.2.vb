@@ -421,8 +421,10 @@ Partial Friend Class ToolBarHostForm
     ''' The host form itself stays off screen; its tool panel is shown on the given form.
     ''' </summary>
     Friend Sub AttachTo(ByVal host As Form, ByVal kind As Integer)
+        ' The panel takes the host's left edge; the host's filling controls keep the rest.
         ToolPanel.Parent = host
-        ToolPanel.BringToFront()
+        ToolPanel.Dock = DockStyle.Left
+        ToolPanel.SendToBack()
     End Sub
 
     Friend Sub SetToolBarBounds(ByVal bounds As Rectangle)

@@ -78,6 +78,9 @@ Public Class MeterPanelTests
         PageNavigation.PageTotal = 10
         StartedWindows.StartMainWindow()
         Try
+            ' The text parts under the page show in the text layout (3).
+            TimingState.MainWindow.SetDisplayMode(3, 3)
+            TimingState.MainWindow.ArrangeLayout(False)
             Dim meter As MeterPanel = TimingState.Panel1
             Assert.Same(TimingState.MainWindow.CanvasPanel2, meter.Parent)
             ' The track's left end is page 1, its right end (width - 11) page 10.

@@ -55,16 +55,28 @@ Public Class ToolBarHostFormTests
         End Using
     End Sub
 
+    ' Job 17: the started main window holds the toolbar host's panel (ApplyLayout) in place of its
+    ' own footer; the first mode button turns full screen on, the layout button back to maximized.
+    ' (A click has toggled Pushed when the handler runs.)
     <Fact>
-    Public Sub FooterButtonShowsAndHidesTheMainWindowFooter()
-        Using host As New ToolBarHostForm(), main As New MainForm()
-            TimingState.MainWindow = main
-            DepthCounter.ShowFooter = False
-            host.ToolBar_ButtonClick(host.EditToolBar, New ToolBarButtonClickEventArgs(host.FooterButton))
-            Assert.True(DepthCounter.ShowFooter)
-            host.ToolBar_ButtonClick(host.EditToolBar, New ToolBarButtonClickEventArgs(host.FooterButton))
-            Assert.False(DepthCounter.ShowFooter)
-        End Using
+    Public Sub TheStartedWindowHoldsTheToolbarsWhoseModeButtonsSwitchFullScreen()
+        Dim main As MainForm = StartedWindows.StartMainWindow()
+        Try
+            Dim host As ToolBarHostForm = ProjectInfo.ToolBarHost
+            Assert.Same(main, host.ToolPanel.Parent)
+            Assert.False(main.FooterPanel.Visible)
+            host.FirstButton.Pushed = True
+            host.ToolBar_ButtonClick(host.KeyboardToolBar, New ToolBarButtonClickEventArgs(host.FirstButton))
+            Assert.Equal(FormBorderStyle.None, main.FormBorderStyle)
+            Assert.True(ViewState.IsFullScreen)
+            host.LayoutButton.Pushed = True
+            host.ToolBar_ButtonClick(host.LayoutToolBar, New ToolBarButtonClickEventArgs(host.LayoutButton))
+            Assert.Equal(FormBorderStyle.Sizable, main.FormBorderStyle)
+            Assert.True(WindowState2.IsMaximizedView)
+            Assert.False(host.FirstButton.Pushed)
+        Finally
+            StartedWindows.DisposeStarted(main)
+        End Try
     End Sub
 
     <Fact>
