@@ -727,8 +727,9 @@ Partial Friend Class PagedToolbarForm
 		'this will be the standard and default resizing
 		NameUtils.PlaceForm(2, 4, Me, ClipRegionHelpers.pageHeader)
 		
-		'Now let's resize the form
+		'Now let's resize the form and move it from the designer's (0, -10000) to its place
 		Me.Size = ClipRegionHelpers.pageHeader.Size
+		Me.Location = ClipRegionHelpers.pageHeader.Location
 		
 		'here is the fuction that will resize every control in the form.
 		ResizeControls()

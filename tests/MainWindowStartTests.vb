@@ -80,6 +80,7 @@ Public Class MainWindowStartTests
             Assert.Same(main.ConfirmButton, main.OverlayBox.Parent)
             Assert.True(PaintCounter.Count > paints)
             Assert.Same(main, ToolWindows.PaletteWindow.Owner)
+            Assert.True(PreviewSettings.ScreenArea.Contains(ToolWindows.PaletteWindow.Bounds))
             WindowBounds.SavedBounds = New Rectangle(Point.Empty, PreviewSettings.ScreenArea.Size + New Size(200, 100))
             ViewModes.SetMode(33)
             Assert.True(PreviewSettings.ScreenArea.Contains(main.DesktopBounds))
