@@ -80,6 +80,18 @@ Public Class ToolBarHostFormTests
     End Sub
 
     <Fact>
+    Public Sub FooterButtonShowsAndHidesTheMainWindowFooter()
+        Using host As New ToolBarHostForm(), main As New MainForm()
+            TimingState.MainWindow = main
+            DepthCounter.ShowFooter = False
+            host.ToolBar_ButtonClick(host.EditToolBar, New ToolBarButtonClickEventArgs(host.FooterButton))
+            Assert.True(DepthCounter.ShowFooter)
+            host.ToolBar_ButtonClick(host.EditToolBar, New ToolBarButtonClickEventArgs(host.FooterButton))
+            Assert.False(DepthCounter.ShowFooter)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WindowsKeysStopAtTheSecurityCheck()
         Using host As New ToolBarHostForm()
             Dim windowsKey As New KeyEventArgs(Keys.LWin)
