@@ -428,6 +428,8 @@ Partial Friend Class ToolBarHostForm
     End Sub
 
     Friend Sub SetToolBarBounds(ByVal bounds As Rectangle)
+        ' Given bounds replace the left-edge docking of AttachTo.
+        ToolPanel.Dock = DockStyle.None
         ToolPanel.Bounds = bounds
     End Sub
 
