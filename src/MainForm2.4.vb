@@ -129,13 +129,15 @@ Partial Friend Class MainForm2
 
                 'Select the current paper size
                 If PrimaryComboBox.Items.Count > 0 Then
-                    sizeText = .DefaultPageSettings.PaperSize.ToString
+                    sizeText = .DefaultPageSettings.PaperSize.PaperName
                     index = 0
                     found = False
                     ' Positions count in the same order the combo items were added, so index
-                    ' matches the combo row. Sizes are compared by their ToString text.
+                    ' matches the combo row. Sizes are compared by name: under Mono the default
+                    ' paper's kind and width differ from its entry in the list, whose first entry
+                    ' (Custom) has no size to print on.
                     For Each paperSize In .PrinterSettings.PaperSizes
-                        If paperSize.ToString = sizeText Then
+                        If paperSize.PaperName = sizeText Then
                             PrimaryComboBox.SelectedIndex = index
                             found = True
                             Exit For

@@ -24,7 +24,6 @@ Public Class PrintJobTests
                                   Next
                                   dialog.TertiaryComboBox.SelectedItem = "PDF"
                                   papers = dialog.PrimaryComboBox.Items.Count
-                                  dialog.PrimaryComboBox.SelectedItem = "A4"
                                   dialog.PrintButton.PerformClick()
                                   dialog.ApplyButton.PerformClick()
                               End Sub
