@@ -421,15 +421,16 @@ Partial Friend Class ToolBarHostForm
     ''' The host form itself stays off screen; its tool panel is shown on the given form.
     ''' </summary>
     Friend Sub AttachTo(ByVal host As Form, ByVal kind As Integer)
-        ' The panel takes the host's left edge; the host's filling controls keep the rest.
+        ' The panel takes the host's left edge, in front of what the host leaves at its corner;
+        ' the host's docked controls keep the rest.
         ToolPanel.Parent = host
-        ToolPanel.Dock = DockStyle.Left
-        ToolPanel.SendToBack()
+        host.Padding = New Padding(ToolPanel.Width, 0, 0, 0)
+        ToolPanel.SetBounds(0, 0, ToolPanel.Width, host.ClientSize.Height)
+        ToolPanel.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left
+        ToolPanel.BringToFront()
     End Sub
 
     Friend Sub SetToolBarBounds(ByVal bounds As Rectangle)
-        ' Given bounds replace the left-edge docking of AttachTo.
-        ToolPanel.Dock = DockStyle.None
         ToolPanel.Bounds = bounds
     End Sub
 

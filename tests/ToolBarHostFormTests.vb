@@ -65,6 +65,11 @@ Public Class ToolBarHostFormTests
             Dim host As ToolBarHostForm = ProjectInfo.ToolBarHost
             Assert.Same(main, host.ToolPanel.Parent)
             Assert.False(main.FooterPanel.Visible)
+            ' Nothing of the window lies over a toolbar it shows, so its buttons can be clicked.
+            For Each bar As Control In host.ToolPanel.Controls
+                Dim corner As Point = host.ToolPanel.Location + bar.Location + New Size(1, 1)
+                If bar.Visible AndAlso main.ClientRectangle.Contains(corner) Then Assert.Same(host.ToolPanel, main.GetChildAtPoint(corner, GetChildAtPointSkip.Invisible))
+            Next
             host.FirstButton.Pushed = True
             host.ToolBar_ButtonClick(host.KeyboardToolBar, New ToolBarButtonClickEventArgs(host.FirstButton))
             Assert.Equal(FormBorderStyle.None, main.FormBorderStyle)
