@@ -103,15 +103,20 @@ Module DglViewerHelpers
         End If
         ' Mode 4 is windowed, 3 maximized and 2 full screen, matching SetViewMode. The flags read
         ' here still describe the mode being left. Any other mode changes nothing.
+        ' Under Mono a window manager keeps a shown form maximized whatever state it is given, and
+        ' drops that state for a hidden one: the form leaves it hidden, and is maximized shown.
         If (viewMode = 4) Then
             If (ViewState.IsFullScreen = True) Then
+                frm.Visible = False
                 frm.WindowState = System.Windows.Forms.FormWindowState.Normal
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
             End If
             If (WindowState2.IsMaximizedView = True) Then
+                frm.Visible = False
                 frm.WindowState = System.Windows.Forms.FormWindowState.Normal
             End If
             frm.DesktopBounds = WindowBounds.SavedBounds
+            frm.Visible = True
             ' Layout is reapplied only if its version changed, and the applied version is recorded
             ' so it is not repeated.
             If (ChartLayout.LayoutVersion <> LayoutSync.AppliedVersion) Then
@@ -157,8 +162,8 @@ Module DglViewerHelpers
                 ' Bounds are set while the form is Normal, so a later restore from maximized
                 ' returns to the saved bounds.
                 frm.DesktopBounds = WindowBounds.SavedBounds
-                frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 frm.Visible = True
+                frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 OverlayHost.OverlayWindow.Visible = False
             End If
         End If
@@ -183,8 +188,8 @@ Module DglViewerHelpers
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
                 frm.DesktopBounds = WindowBounds.SavedBounds
                 frm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
-                frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 frm.Visible = True
+                frm.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 OverlayHost.OverlayWindow.Visible = False
             End If
         End If
