@@ -59,6 +59,13 @@ Partial Friend Class MainForm
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' The timers made at run time stop with the window.
+        If disposing Then
+            For Each running As System.Windows.Forms.Timer In New System.Windows.Forms.Timer() {StatusTimer, PollTimer, TimingSettings.ActiveTimer}
+                If running IsNot Nothing Then running.Dispose()
+            Next
+            TimingSettings.ActiveTimer = Nothing
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

@@ -31,7 +31,7 @@ Public Class MainWindowStartPathTests
             Assert.Same(main, ScreenHelper.MainWindow)
             Assert.Equal("ButtonPausaStampa", main.OpenButton.Name)
         Finally
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
             System.IO.File.Delete(document)
         End Try
     End Sub

@@ -89,7 +89,7 @@ Public Class MainWindowStartTests
             WindowBounds.SavedBounds = Rectangle.Empty
             ToolWindows.PaletteWindow.Dispose()
             ToolWindows.PaletteWindow = Nothing
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
         End Try
     End Sub
 
@@ -113,7 +113,7 @@ Public Class MainWindowStartTests
             Assert.False(TrackData.CountPending)
             Assert.Equal("Clip / 0:05", IndexTable.StatusLabel.Text)
         Finally
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
             TrackData.PlayCounts = Nothing
             TrackData.StepPosition = 0
             TitleInfo.Caption = Nothing
@@ -154,8 +154,28 @@ Public Class MainWindowStartTests
             Assert.Equal("Open", dialogs(0))
         Finally
             answer.Dispose()
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
             System.IO.File.Delete(document)
+        End Try
+    End Sub
+
+    ' Job 7: closing the started window ends the program without rerunning the start-up, and its
+    ' run-time timers stop with it, so no tick reaches the disposed window.
+    <Fact>
+    Public Sub ClosingTheWindowEndsTheProgramAndStopsItsTimers()
+        Dim main As MainForm = StartedWindows.StartMainWindow()
+        Dim startups As Integer = Counters.StartupCount
+        Try
+            main.Close()
+            Assert.True(main.IsDisposed)
+            Assert.Equal(startups, Counters.StartupCount)
+            Dim stopAt As Date = Now.AddMilliseconds(300)
+            Do While Now < stopAt
+                Application.DoEvents()
+            Loop
+        Finally
+            ExitState.IsClosing = False
+            AppState.IsExiting = False
         End Try
     End Sub
 
@@ -183,7 +203,7 @@ Public Class MainWindowStartTests
             ClipRegionHelpers.CurrentCell = 0
             ScaleTracker.CurrentFile = Nothing
             PageState.CurrentPage = page
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
         End Try
     End Sub
 End Class

@@ -91,7 +91,7 @@ Public Class MeterPanelTests
             meter.HandleMouseUp(meter.Track, Press(rightEnd, 22))
             Assert.Equal(10, CellValue.CellText)
         Finally
-            StartedWindows.DisposeStarted(TimingState.MainWindow)
+            TimingState.MainWindow.Dispose()
         End Try
     End Sub
 End Class

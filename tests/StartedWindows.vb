@@ -13,17 +13,6 @@ Friend Module StartedWindows
         Return TimingState.MainWindow
     End Function
 
-    ' A started main window's timers are made at run time and end only with the process; a test
-    ' that started one stops them before disposing it, so later tests get no ticks on a disposed
-    ' window.
-    Friend Sub DisposeStarted(ByVal main As MainForm)
-        For Each running As Timer In {main.StatusTimer, main.PollTimer, TimingSettings.ActiveTimer}
-            If running IsNot Nothing Then running.Dispose()
-        Next
-        TimingSettings.ActiveTimer = Nothing
-        main.Dispose()
-    End Sub
-
     ' Answers the program's message boxes: a running timer closes each modal box and keeps its
     ' message text (Mono's message box holds it in msgbox_text).
     Friend Function AnswerMessageBoxes(ByVal messages As List(Of String)) As Timer

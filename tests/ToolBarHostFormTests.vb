@@ -80,7 +80,7 @@ Public Class ToolBarHostFormTests
             Assert.True(WindowState2.IsMaximizedView)
             Assert.False(host.FirstButton.Pushed)
         Finally
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
         End Try
     End Sub
 

@@ -22,7 +22,7 @@ Public Class TutorialFormTests
             Assert.Null(ProjectFileMetadata.TutorialWindow)
             Assert.True(main.PlaylistPanel.Visible)
         Finally
-            StartedWindows.DisposeStarted(main)
+            main.Dispose()
         End Try
     End Sub
 
