@@ -252,7 +252,7 @@ Friend Module AudioUtilities
                         ChecksumHolder.Instance = Nothing
                     End If
                 End If
-                If ChartLayout.IsAnimated = False Then GoTo Finish
+                If ChartLayout.IsAnimated = False Then GoTo Failed
 
                 'Spawn process
                 encoder = New Process
@@ -292,7 +292,7 @@ Friend Module AudioUtilities
                         ChecksumHolder.Instance = Nothing
                     End If
                 End If
-                If SpeexEncoderCheck.IsValid = False Then GoTo Finish
+                If SpeexEncoderCheck.IsValid = False Then GoTo Failed
 
                 'Spawn
                 encoder = New Process

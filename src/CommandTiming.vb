@@ -10,7 +10,7 @@ Module CommandTiming
         Profiler.Record(2, ImageFormatSettings.BytesWritten, section)
         Dim elapsed, currentTicks As Long
         HighResTimer.QueryCounter(currentTicks)
-        elapsed = CInt(currentTicks - ClockState.StartTicks)
+        elapsed = currentTicks - ClockState.StartTicks
         totalTicks = totalTicks + elapsed
         ArchiveSettings.IsArchiveEnabled = False
     End Sub

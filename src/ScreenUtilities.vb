@@ -40,8 +40,8 @@ Friend Module ScreenUtilities
             Return
         End If
         If result <> 0 Then
-            deviceId = Integer.MinValue
             MediaPlaybackHelpers.ReportMciError(deviceId, MciMessages.CommandNames(2), result)
+            deviceId = Integer.MinValue
         End If
     End Sub
 

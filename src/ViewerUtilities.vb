@@ -195,6 +195,10 @@ Friend Module ViewerUtilities
             position = Array.IndexOf(ColorPalette2.GroupNames, groupName)
             If position <> -1 Then
                 itemIndex = Array.IndexOf(CellSizing.ItemNames, itemName)
+                ' Only an item of the requested group counts (the name arrays are parallel).
+                Do While itemIndex <> -1 AndAlso ColorPalette2.GroupNames(itemIndex) <> groupName
+                    itemIndex = Array.IndexOf(CellSizing.ItemNames, itemName, itemIndex + 1)
+                Loop
                 If itemIndex <> -1 Then
                     catalogStream.Position = AudioLayout.Offsets(itemIndex)
                     ReDim data(AudioData.Lengths(itemIndex) - 1)
@@ -209,13 +213,12 @@ Friend Module ViewerUtilities
                     ' ".spx" extension.
                     audioPath = System.IO.Path.ChangeExtension(tempPath, ".spx")
                     System.IO.File.Move(tempPath, audioPath)
-                    Exit Sub
+                    GoTo CleanUp
                 End If
             End If
         End If
 ClearResult:
         audioPath = ""
-        Exit Sub
 CleanUp:
         On Error Resume Next
         If catalogStream IsNot Nothing Then
@@ -229,10 +232,10 @@ CleanUp:
             tempStream.Close()
             tempStream = Nothing
         End If
-        GoTo ClearResult
-' Every runtime error resumes at CleanUp, which closes the streams and then clears audioPath.
+        Exit Sub
+' Every runtime error resumes at ClearResult, which clears audioPath and then closes the streams.
 ErrorHandler:
-        Resume CleanUp
+        Resume ClearResult
     End Sub
 
     ''' <summary>

@@ -99,11 +99,12 @@ Friend Module Writer
 			If baseName.Length > 8 Then
 				baseName = baseName.Substring(0, 8)
 			End If
-			CopyToTempWav = Path.GetTempPath() & TimingState.TempPrefix & baseName & ".wav "
+			CopyToTempWav = Path.GetTempPath() & TimingState.TempPrefix & baseName & ".wav"
 		Loop While File.Exists(CopyToTempWav)
-		' Copy errors are ignored, and the path is returned whether or not the copy succeeded.
+		' A failed copy returns an empty path.
 		On Error Resume Next
 		File.Copy(sourcePath, CopyToTempWav, True)
+		If Err.Number <> 0 Then CopyToTempWav = ""
 		On Error GoTo 0
 	End Function
 

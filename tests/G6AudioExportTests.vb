@@ -26,6 +26,40 @@ Public Class G6AudioExportTests
         File.Delete(outputPath) : File.Delete(source)
     End Sub
 
+    ' Job 14: a clip is taken from the requested group's item, and the catalog is closed again
+    ' after a found and a missing name (no open handle keeps it from being opened exclusively).
+    <Fact>
+    Public Sub ClipComesFromTheRequestedGroupAndTheCatalogIsClosed()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(folder)
+        Dim catalog As String = Path.Combine(folder, "audiofile2.dat")
+        Using writer As New BinaryWriter(File.Create(catalog))
+            writer.Write(System.Text.Encoding.ASCII.GetBytes("GLmediatools/File audio per descrizione comandi"))
+            writer.Write(CShort(2))
+            ' Groups "a" and "b" each hold an item "x": clips {1, 2} and {3, 4, 5}.
+            For Each entry As Short() In {New Short() {81, 82, 85, 2}, New Short() {83, 84, 87, 3}}
+                writer.Write(entry(0)) : writer.Write(entry(1)) : writer.Write(1S) : writer.Write(1S)
+                writer.Write(CInt(entry(2))) : writer.Write(CInt(entry(3)))
+            Next
+            writer.Write(System.Text.Encoding.ASCII.GetBytes("axbx"))
+            writer.Write(New Byte() {1, 2, 3, 4, 5})
+        End Using
+        Dim saved() As String = {DrawTileImage.InstallFolder, frameTick.AudioFolder}
+        DrawTileImage.InstallFolder = folder : frameTick.AudioFolder = ""
+        PathSeparators.GroupNameOffsets = Nothing
+        Dim clip As String = Nothing
+        ViewerUtilities.ExtractAudioSegment("b-x", clip)
+        Assert.Equal(New Byte() {3, 4, 5}, File.ReadAllBytes(clip))
+        File.Delete(clip)
+        File.Open(catalog, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        ViewerUtilities.ExtractAudioSegment("c-x", clip)
+        Assert.Equal("", clip)
+        File.Open(catalog, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        PathSeparators.GroupNameOffsets = Nothing
+        DrawTileImage.InstallFolder = saved(0) : frameTick.AudioFolder = saved(1)
+        Directory.Delete(folder, True)
+    End Sub
+
     <Fact>
     Public Sub ExportFailsWhenTheBlockIsShortOrTheEncoderIsNotTheCheckedOne()
         Dim source As String = SourceFile(1000)

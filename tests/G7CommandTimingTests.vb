@@ -20,17 +20,19 @@ Public Class G7CommandTimingTests
         End Using
     End Sub
 
-    ' Job 13: the ticks since ClockState.StartTicks are added to the running total, the written
-    ' bytes are counted for the section, and archiving is switched off.
+    ' Job 13: the ticks since ClockState.StartTicks (five minutes ago) are added to the running
+    ' total, the written bytes are counted for the section, and archiving is switched off.
     <Fact>
     Public Sub ElapsedTicksAddToTheTotalAndArchivingStops()
+        Dim fiveMinutes As Long = 300 * Diagnostics.Stopwatch.Frequency
         HighResTimer.QueryCounter(ClockState.StartTicks)
+        ClockState.StartTicks -= fiveMinutes
         ArchiveSettings.IsArchiveEnabled = True
         ImageFormatSettings.BytesWritten = 40
         TimingState.Timings(3) = 2
         Dim total As Long = 1000
         CommandTiming.AccumulateElapsed(3, total)
-        Assert.True(total >= 1000)
+        Assert.True(total >= 1000 + fiveMinutes)
         Assert.Equal(42, TimingState.Timings(3))
         Assert.False(ArchiveSettings.IsArchiveEnabled)
     End Sub
