@@ -112,7 +112,7 @@ Module RunLengthScaler
                 ' Each pass rescales from the unscaled lengths, using Long so the product cannot
                 ' overflow. For example, lengths 30000, 30000 and 40000 (total 100000) with target
                 ' 80000 become 24000, 24000 and 32000.
-                SegmentTable.Lengths(i) = CInt(CLng(lengths(i)) * CLng(target) \ total)
+                SegmentTable.Lengths(i) = CInt(CLng(lengths(i)) * CLng(target) \ originalTotal)
                 If SegmentTable.Lengths(i) < 1 Then
                     SegmentTable.Lengths(i) = 1
                 End If
@@ -181,9 +181,9 @@ Module RegionRenderer
         End If
         CellFiller.FillCell(itemIndex, cellRect)
         RenderUtilities.DrawBorderStyled(itemIndex, cellRect)
-        ' The clone is disposed right after queueing, so the queue must not hold on to it after
+        ' The copy is disposed right after queueing, so the queue must not hold on to it after
         ' the call.
-        Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip.Clone()
+        Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip
         ThreadHelper.QueueRegion(regionIndex, clipCopy)
         clipCopy.Dispose()
         clipCopy = Nothing

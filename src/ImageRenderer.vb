@@ -58,14 +58,12 @@ Module ImageRenderer
             Next
         End If
 
-Restart:
         For i = 1 To ClipRegionHelpers.ItemCount
             code = ClipRegionHelpers.ItemKinds(i)
             Select Case code
                 Case 4, 5, 6, 7
                     value = ClipRegionHelpers.ItemValues(i)
                     TransitionTable.ApplyTransition(code, value, mode, changed)
-                    GoTo Restart
             End Select
         Next
 

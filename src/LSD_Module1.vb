@@ -244,8 +244,8 @@ Module LSD_Module1
                 If kind = 0 Then
                     ImageHelper.DrawImageFitted(imageRect, ClipRegionHelpers.SlotImages(slot))
                 End If
-                CellPainter.FillCaption(BannerSettings.DividerColor, captionRect)
                 ClipRegionHelpers.Graphics2.SetClip(savedClip, CombineMode.Replace)
+                CellPainter.FillCaption(BannerSettings.DividerColor, captionRect)
                 savedClip.Dispose()
                 savedClip = Nothing
             End If

@@ -321,7 +321,7 @@ Friend Module ScoreUpdater
     Friend Sub DrawScaledImage(ByVal itemIndex As Integer)
         Dim bounds As Rectangle
         Dim oldInterpolation As InterpolationMode
-        Dim slotIndex As Integer = ClipRegionHelpers.SlotRow(itemIndex)
+        Dim slotIndex As Integer = ClipRegionHelpers.SlotOf(itemIndex)
         Dim imageIndex As Integer = ClipRegionHelpers.ImageIndex(itemIndex)
         SearchHelpers.GetImageBounds(slotIndex, bounds)
         ' The current modes are saved so that the slot's interpolation and pixel offset do not

@@ -117,6 +117,7 @@ GroupFound:
         matrix = New System.Drawing.Drawing2D.Matrix()
         matrix.RotateAt(angle, center)
         region.Transform(matrix)
+        matrix.Dispose()
     End Sub
 
     Friend Sub PaintRectangles(ByVal firstRectangle As System.Drawing.Rectangle, ByVal secondRectangle As System.Drawing.Rectangle)

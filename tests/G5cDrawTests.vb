@@ -128,4 +128,72 @@ Public Class G5cDrawTests
             ClipRegionHelpers.Graphics2.Dispose()
         End Using
     End Sub
+
+    ' Job 11: a layer's items of kinds 4 to 7 are each applied once; in mode 11 kinds 5 and 6
+    ' drop their entries from the first list.
+    <Fact>
+    Public Sub ApplyModeAppliesEachLayerItemOnce()
+        ReDim LayerStore.Layers(1)
+        ClipRegionHelpers.LayerCount = 1
+        ClipRegionHelpers.ItemCount = 2
+        ClipRegionHelpers.ItemKinds(1) = 5 : ClipRegionHelpers.ItemValues(1) = 7
+        ClipRegionHelpers.ItemKinds(2) = 6 : ClipRegionHelpers.ItemValues(2) = 8
+        ClipRegionHelpers.FirstCodes = New Integer() {0, 5, 6}
+        ClipRegionHelpers.FirstTargets = New Integer() {0, 7, 8}
+        ClipRegionHelpers.FirstCount = 2
+        ClipRegionHelpers.MarkerCount = 0 : ClipRegionHelpers.PendingKind = 0 : ClipRegionHelpers.EntryCount = 0
+        Dim run = System.Threading.Tasks.Task.Run(Sub() StyleHelpers.ApplyMode(11))
+        Assert.True(run.Wait(5000))
+        Assert.Equal(0, ClipRegionHelpers.FirstCount)
+        ClipRegionHelpers.ItemCount = 0
+    End Sub
+
+    ' Job 11: an image cell draws its picture above the caption strip, which is filled whole
+    ' below it.
+    <Fact>
+    Public Sub ImageCellFillsItsCaptionBelowThePicture()
+        SetGrid()
+        ReDim ScaleItems.Items(1)
+        ScaleItems.Items(1).Width = 4 : ScaleItems.Items(1).Height = 5
+        ReDim ItemStore.Items(1)
+        ItemStore.Items(1).ImageName = "cover"
+        ClipRegionHelpers.ItemIndexes(1) = 1
+        ClipRegionHelpers.ImageSlots = New Integer() {0, 1}
+        ClipRegionHelpers.ImageClipRects = New Rectangle() {Rectangle.Empty, New Rectangle(0, 0, 40, 45)}
+        ClipRegionHelpers.ImageKinds(1) = 0
+        BannerSettings.DividerColor = Color.Blue
+        Using screen As New Bitmap(40, 100), picture As New Bitmap(4, 4)
+            ClipRegionHelpers.SlotImages(1) = picture
+            ClipRegionHelpers.Graphics2 = Graphics.FromImage(screen)
+            Using clip As New Region(New Rectangle(0, 0, 40, 100))
+                LSD_Module1.PaintCell(1, clip)
+            End Using
+            ClipRegionHelpers.Graphics2.Dispose()
+            ClipRegionHelpers.SlotImages(1) = Nothing
+            Assert.Equal(Color.Blue.ToArgb(), screen.GetPixel(20, 80).ToArgb())
+        End Using
+    End Sub
+
+    ' Job 11: an item's scaled image is drawn in the box of the slot the item sits in.
+    <Fact>
+    Public Sub ScaledImageIsDrawnInItsSlotBox()
+        ClipRegionHelpers.SlotOf = New Integer() {0, 2}
+        ClipRegionHelpers.SlotRow = New Integer() {0, 3, 1}
+        ClipRegionHelpers.ImageIndex = New Integer() {0, 1}
+        ReDim FontCatalog.Slots(3)
+        FontCatalog.Slots(2).X = 10 : FontCatalog.Slots(2).Y = 10
+        FontCatalog.Slots(2).Width = 10 : FontCatalog.Slots(2).Height = 10
+        Using screen As New Bitmap(30, 30), picture As New Bitmap(2, 2)
+            Using g As Graphics = Graphics.FromImage(picture)
+                g.Clear(Color.Red)
+            End Using
+            ClipRegionHelpers.Images(1) = picture
+            ClipRegionHelpers.Graphics2 = Graphics.FromImage(screen)
+            ScoreUpdater.DrawScaledImage(1)
+            ClipRegionHelpers.Graphics2.Dispose()
+            ClipRegionHelpers.Images(1) = Nothing
+            Assert.Equal(Color.Red.ToArgb(), screen.GetPixel(15, 15).ToArgb())
+            Assert.Equal(0, screen.GetPixel(5, 5).A)
+        End Using
+    End Sub
 End Class
