@@ -234,7 +234,7 @@ Module LSD_Module1
                 ' The clip is saved and restored so the caption and later drawing are not limited
                 ' to the image rectangle. The copy is disposed because a Region holds GDI
                 ' resources.
-                Dim savedClip As Region = ClipRegionHelpers.Graphics2.Clip.Clone()
+                Dim savedClip As Region = ClipRegionHelpers.Graphics2.Clip
                 ClipRegionHelpers.Graphics2.SetClip(ClipRegionHelpers.ImageClipRects(index), CombineMode.Intersect)
                 kind = ClipRegionHelpers.ImageKinds(slot)
                 ' Kind 0 draws a bitmap and any other kind draws a cached page.

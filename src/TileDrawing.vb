@@ -76,7 +76,7 @@ Module TileDrawing
         If drawOverlay Then
             ' The overlay gets its own copy of the current clip, which is disposed once the
             ' overlay returns.
-            Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip.Clone()
+            Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip
             OverlayPainter.DrawOverlay(tileIndex, clipCopy)
             clipCopy.Dispose()
             clipCopy = Nothing
