@@ -251,6 +251,7 @@ ErrorHandler:
         Dim fntButton As Font
         Dim blnKeepPlaying As Boolean
         Dim fntField As Font
+        Dim fntOldField, fntOldButton As Font
         Dim fstStyle As FontStyle
         Dim intStyle, I As Integer
 
@@ -304,6 +305,8 @@ ErrorHandler:
                 fntField = New Font(.Separator, ClipRegionHelpers.FieldFontSize, fstStyle)
                 fntButton = New Font(.Separator, ClipRegionHelpers.ButtonFontSize, fstStyle)
             End With
+            fntOldField = TimingState.MainWindow.SectionTextBoxes(1).Font
+            fntOldButton = TimingState.MainWindow.Buttons(1).Font
 
             For I = 1 To ClipRegionHelpers.FieldCount
                 With TimingState.MainWindow.SectionTextBoxes(I)
@@ -323,6 +326,9 @@ ErrorHandler:
                     .Visible = True
                 End With
             Next I
+            ' A replaced font is disposed once no field or button holds it; the form's font is kept.
+            If fntOldField IsNot TimingState.MainWindow.Font AndAlso Not TimingState.MainWindow.SectionTextBoxes.Any(Function(box) box IsNot Nothing AndAlso box.Font Is fntOldField) Then fntOldField.Dispose()
+            If fntOldButton IsNot TimingState.MainWindow.Font AndAlso Not TimingState.MainWindow.Buttons.Any(Function(btn) btn IsNot Nothing AndAlso btn.Font Is fntOldButton) Then fntOldButton.Dispose()
 
             If TimingState.MainWindow.OptionsPanel.Visible Then
                 TimingState.MainWindow.ArrangeOptions()

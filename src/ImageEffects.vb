@@ -47,7 +47,7 @@ Friend Module ImageEffects
     End Sub
 
     Friend Sub ReadStateValue(ByVal index As Integer, ByRef value As Integer)
-        value = TableData.Values(1)
+        value = TableData.Values(index)
     End Sub
 
     Friend Sub ApplyTransition(ByVal mode As Integer, ByVal amount As Single)

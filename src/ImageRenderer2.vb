@@ -57,9 +57,9 @@ Module ImageRenderer2
 					ConfigurationHelper.ApplyOptions(targetIndex, True)
 					GoTo nextSong
 				End If
-				If HoldState.IsHolding Then
-					' Keeps the UI responsive while holding; leaves only once this flag is
-					' cleared.
+				If SliderState.IsDragging Then
+					' Keeps the UI responsive while the page meter is held; its release clears
+					' both flags.
 					Do
 						System.Windows.Forms.Application.DoEvents()
 					Loop Until PaletteBuffers.IsPaletteLoaded = False

@@ -234,7 +234,9 @@ Partial Friend Class MeterPanel
 	Friend Sub CreateBackBuffer()
 		With Track
 			' Bitmap throws when the client width or height is 0.
-			BackBuffer = New Bitmap(.ClientRectangle.Width, .ClientRectangle.Height, .CreateGraphics())
+			Using windowGraphics As Graphics = .CreateGraphics()
+				BackBuffer = New Bitmap(.ClientRectangle.Width, .ClientRectangle.Height, windowGraphics)
+			End Using
 		End With
 		BufferGraphics = Graphics.FromImage(BackBuffer)
 		With BufferGraphics
@@ -356,6 +358,7 @@ Partial Friend Class MeterPanel
 
 	Friend Sub ResetPendingState()
 		If Track.MeterKind = 23 AndAlso Not DrawTileImage.IsBusy Then
+			SliderState.IsDragging = False
 			PaletteBuffers.IsPaletteLoaded = False
 		End If
 		' IsDirty is cleared before the commit calls, so a re-entrant mouse-up cannot commit
@@ -542,7 +545,9 @@ Partial Friend Class MeterPanel
 				fillColor = ActiveColor
 			End If
 		End If
-		BufferGraphics.FillRectangle(New SolidBrush(trackColor), TrackBounds)
+		Using trackBrush As New SolidBrush(trackColor)
+			BufferGraphics.FillRectangle(trackBrush, TrackBounds)
+		End Using
 		Dim flags As Integer
 		Dim textSize As SizeF
 		Dim textHeight As Integer
@@ -550,7 +555,9 @@ Partial Friend Class MeterPanel
 		' The fill runs from the track's left edge to the knob's left edge. It relies on
 		' UpdateKnobBounds having run above.
 		If showFill Then
-			BufferGraphics.FillRectangle(New SolidBrush(fillColor), New Rectangle(TrackBounds.Left, TrackBounds.Top, KnobBounds.Left - TrackBounds.Left, TrackBounds.Height))
+			Using fillBrush As New SolidBrush(fillColor)
+				BufferGraphics.FillRectangle(fillBrush, New Rectangle(TrackBounds.Left, TrackBounds.Top, KnobBounds.Left - TrackBounds.Left, TrackBounds.Height))
+			End Using
 		End If
 		hot = IsPointInTrack(MouseX, MouseY) Or IsDirty
 		If kind = 22 Then
@@ -646,6 +653,7 @@ Partial Friend Class MeterPanel
 			text = PageNavigation.PageTotal.ToString()
 			textFont = New Font("Arial", 8.0F, FontStyle.Regular)
 			textSize = BufferGraphics.MeasureString(text, textFont)
+			textFont.Dispose()
 			textWidth = CInt(textSize.Width)
 			textHeight = CInt(textSize.Height)
 			' The total label is centred on the last track pixel and pushed left to stay inside.
@@ -668,6 +676,7 @@ Partial Friend Class MeterPanel
 			text = TimeFormat.FormatSeconds(TimingSettings.Player.Position) & " / " & TimeFormat.FormatSeconds(MediaTimes.Duration)
 			textFont = New Font("Arial", 8.0F, FontStyle.Regular)
 			textSize = BufferGraphics.MeasureString(text, textFont)
+			textFont.Dispose()
 			textWidth = CInt(textSize.Width)
 			textHeight = CInt(textSize.Height)
 			textLeft = TrackBounds.Right - 1 - textWidth \ 2
@@ -686,6 +695,7 @@ Partial Friend Class MeterPanel
 		If Caption <> "" Then
 			textFont = New Font("Arial", 8.0F, FontStyle.Regular)
 			textSize = BufferGraphics.MeasureString(Caption, textFont)
+			textFont.Dispose()
 			textWidth = CInt(textSize.Width)
 			textHeight = CInt(textSize.Height)
 			' The caption is centred on the cursor plus 2 px, with its centre kept within the

@@ -94,4 +94,42 @@ Public Class MeterPanelTests
             TimingState.MainWindow.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PlaybackWaitsWhileThePageMeterIsHeldAndGoesOnAfterItsRelease()
+        Dim media As String = IO.Path.GetTempFileName()
+        PageNavigation.PageTotal = 10
+        StartedWindows.StartMainWindow()
+        Dim release As New Timer With {.Interval = 100}
+        Try
+            TimingState.MainWindow.SetDisplayMode(3, 3)
+            TimingState.MainWindow.ArrangeLayout(False)
+            Dim meter As MeterPanel = TimingState.Panel1
+            ' A stopped medium, with auto-play off, ends the wait at once (result 4).
+            AutoPlay.IsEnabled = False
+            TimingState.MainWindow.MediaPlayer.URL = media
+            TimingState.MainWindow.MediaPlayer.Ctlcontrols.stop()
+            ImageFormatSettings.IsCompressed = True
+            WindowState2.IsReady = True
+            frameTick.ItemCount = 1
+            AddHandler release.Tick, Sub()
+                                         release.Stop()
+                                         meter.HandleMouseUp(meter.Track, Press(10, 22))
+                                     End Sub
+            Dim result As Integer
+            meter.HandleMouseDown(meter.Track, Press(10, 22))
+            release.Start()
+            ' Held, the wait lasts until the release and then moves to the chosen page (1).
+            ImageRenderer2.WaitForPlayback(1, 1, 1, 1, -1, result)
+            Assert.Equal(1, result)
+            ' Released, it holds no more.
+            ImageRenderer2.WaitForPlayback(1, 1, 1, 1, -1, result)
+            Assert.Equal(4, result)
+        Finally
+            release.Dispose()
+            AutoPlay.IsEnabled = True
+            TimingState.MainWindow.Dispose()
+            IO.File.Delete(media)
+        End Try
+    End Sub
 End Class
