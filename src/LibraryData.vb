@@ -221,9 +221,9 @@ Module LibraryData
     'show the tutorial dialog with its preview window
     Friend Sub ShowTutorialDialog()
 
-        Dim panelsVisible As Boolean
+        Dim panelsVisible() As Boolean
         DialogState.IsShowing = True
-        panelsVisible = ScreenHelper.MainWindow.PlaylistPanel.Visible
+        panelsVisible = {ScreenHelper.MainWindow.PlaylistPanel.Visible, ScreenHelper.MainWindow.LibraryPanel.Visible, ScreenHelper.MainWindow.OptionsPanel.Visible}
         ScreenHelper.MainWindow.PlaylistPanel.Visible = False 'main window playlist visible option
         ScreenHelper.MainWindow.LibraryPanel.Visible = False 'main window library visible option
         ScreenHelper.MainWindow.OptionsPanel.Visible = False 'main window options visible option
@@ -251,9 +251,9 @@ Module LibraryData
 
         TabDisplay.UpdateTabs()
         ScreenHelper.MainWindow.Invalidate()
-        ScreenHelper.MainWindow.PlaylistPanel.Visible = panelsVisible
-        ScreenHelper.MainWindow.LibraryPanel.Visible = panelsVisible
-        ScreenHelper.MainWindow.OptionsPanel.Visible = panelsVisible
+        ScreenHelper.MainWindow.PlaylistPanel.Visible = panelsVisible(0)
+        ScreenHelper.MainWindow.LibraryPanel.Visible = panelsVisible(1)
+        ScreenHelper.MainWindow.OptionsPanel.Visible = panelsVisible(2)
 
     End Sub
 

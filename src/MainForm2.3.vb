@@ -369,7 +369,7 @@ Partial Friend Class MainForm2
             .RotateTransform(270)
 
             Call e.Graphics.DrawString(label, _
-                labelFont, New System.Drawing.SolidBrush(System.Drawing.Color.Black), 0, 0)
+                labelFont, System.Drawing.Brushes.Black, 0, 0)
 
         End With
     End Sub

@@ -493,7 +493,9 @@ ErrorHandler:
         With OverlayPanel
             ' The bitmap matches the form's client size and uses the overlay panel's graphics for
             ' its resolution. Each call replaces Canvas and Graphics.
-            Me.Canvas = New Bitmap(Me.ClientRectangle.Width, Me.ClientRectangle.Height, .CreateGraphics())
+            Using overlayGraphics As System.Drawing.Graphics = .CreateGraphics()
+                Me.Canvas = New Bitmap(Me.ClientRectangle.Width, Me.ClientRectangle.Height, overlayGraphics)
+            End Using
         End With
         Graphics = System.Drawing.Graphics.FromImage(Canvas)
         With Graphics

@@ -29,13 +29,13 @@ Friend Class RtfOptionsForm
 
     Friend Sub UpdateMaximumSize()
         Dim minSize As System.Drawing.Size = MinimumSize
-        ' Integer division happens before the multiply: a 1920-wide area gives 1920 \ 5 * 3 =
+        ' The maximum is three fifths of the work area: a 1920-wide area gives 1920 * 3 \ 5 =
         ' 1152. The clamp below keeps the maximum from falling under the minimum.
-        Dim maxWidth As Integer = PreviewSettings.ScreenArea.Width \ 5 * 3
+        Dim maxWidth As Integer = PreviewSettings.ScreenArea.Width * 3 \ 5
         If maxWidth < minSize.Width Then
             maxWidth = minSize.Width
         End If
-        Dim maxHeight As Integer = PreviewSettings.ScreenArea.Height \ 5 * 3
+        Dim maxHeight As Integer = PreviewSettings.ScreenArea.Height * 3 \ 5
         If maxHeight < minSize.Height Then
             maxHeight = minSize.Height
         End If

@@ -231,9 +231,12 @@ Friend Module TextDrawing
         End If
         title = "  -  " & CallCounter.ReportTitle & " " & CellValue.CellText.ToString()
         ' The document title is cut so that title plus suffix fit in 40 characters. For example, a
-        ' 12-character suffix leaves room for 28. A suffix over 40 characters makes length
-        ' negative, which Substring rejects.
+        ' 12-character suffix leaves room for 28. A suffix over 40 characters leaves no room, so
+        ' the document title is left out.
         length = 40 - title.Length
+        If length < 0 Then
+            length = 0
+        End If
         If length > DocumentInfo.Title.Length Then
             length = DocumentInfo.Title.Length
         End If

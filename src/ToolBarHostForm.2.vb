@@ -190,6 +190,7 @@ Partial Friend Class ToolBarHostForm
         ReportButton.Enabled = EffectDefaults.CommandEnabled(28)
         Preview.Enabled = MainPanel.Enabled
         PreviewFrame.Enabled = MainPanel.Enabled
+        SetButtonImage(FooterButton, 0)
         SetButtonImage(SecondButton, 0)
         SetButtonImage(ThirdButton, 2)
         SetButtonImage(FourthButton, 4)

@@ -76,8 +76,8 @@ Partial Friend Class ToolBarHostForm
 
         For Each node In nodes
             With node
-                .BackColor = PreviewSettings2.BackgroundColor
-                .ForeColor = ThemeColors.TextColor
+                .BackColor = nodeBackColor
+                .ForeColor = nodeForeColor
                 ' The walk goes down only into nodes that have children, so leaf nodes end each
                 ' branch.
                 If .Nodes.Count > 0 Then

@@ -145,7 +145,7 @@ Partial Friend Class TutorialForm
         ' Centres the button panel horizontally over ViewArea. Example: Left 10, Width 800, panel
         ' 298 gives 10 + 251 = 261.
         panelLeft = rect.Left + (rect.Width - ButtonPanel.Width) \ 2
-        rect = RectangleToClient(ScreenHelper.TargetForm.viewport.RectangleToScreen(ScreenHelper.TargetForm.viewport.Bounds))
+        rect = RectangleToClient(ScreenHelper.TargetForm.RectangleToScreen(ScreenHelper.TargetForm.viewport.Bounds))
         Dim pageRegion As System.Drawing.Region
         Dim shadeRegion As System.Drawing.Region
         ButtonPanel.Location = New Point(panelLeft, rect.Top - 4)
@@ -279,7 +279,9 @@ Partial Friend Class TutorialForm
         End If
         highlightRect = _stepRects(_pageIndex)
         highlightRect.Inflate(4, 4)
-        e.Graphics.FillRegion(highlightBrush, New System.Drawing.Region(highlightRect))
+        Using highlightRegion As New System.Drawing.Region(highlightRect)
+            e.Graphics.FillRegion(highlightBrush, highlightRegion)
+        End Using
         highlightBrush.Dispose()
         highlightBrush = Nothing
     End Sub

@@ -368,7 +368,9 @@ Friend Class frmOrderUpdate
                 Case 4 : ChooseButton(TopButton) : Exit Sub
             End Select
         End If
-        PaintProgress(ShadowPanel.CreateGraphics)
+        Using panelGraphics As System.Drawing.Graphics = ShadowPanel.CreateGraphics
+            PaintProgress(panelGraphics)
+        End Using
     End Sub
 
     Friend Sub ToolBar_LostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles TopToolBar.LostFocus, SecondToolBar.LostFocus, ThirdToolBar.LostFocus, FourthToolBar.LostFocus

@@ -3,10 +3,13 @@ Public Class G4HelpWindowOpenTests
     Public Sub HelpWindowOpensOnTheSelectedTopicAndCancelClosesIt()
         FileTypeExtensions.FileExtensions = False : TopicTwoState.Selected = True
         BitmapCache.Selected = False : TopicFourState.Selected = False
+        PageCacheTools.EnsureMinimumScreenSize()
         Using form As New RtfOptionsForm()
             form.OptionTwoRtf = "{\rtf1 Topic two}"
             HelpState.ActiveForm = form
             form.Show()
+            ' The window can be made larger than its designed size.
+            Assert.True(form.MaximumSize.Width > form.MinimumSize.Width AndAlso form.MaximumSize.Height > form.MinimumSize.Height)
             Assert.True(form.OptionTwo.Checked)
             Assert.Equal("Topic two", form.ResultBox.Text.Trim())
             Assert.True(form.Enabled)

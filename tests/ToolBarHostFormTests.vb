@@ -33,6 +33,18 @@ Public Class ToolBarHostFormTests
     End Sub
 
     <Fact>
+    Public Sub TreeNodesTakeThePaletteColours()
+        ColorPalette2.PaletteColors.ForeColor = Color.Navy
+        ColorPalette2.PaletteColors.BackColor = Color.Ivory
+        Using host As New ToolBarHostForm()
+            Dim leaf As TreeNode = host.ContentTree.Nodes.Add("root").Nodes.Add("leaf")
+            host.ApplyNodeColors(-1, host.ContentTree.Nodes)
+            Assert.Equal(Color.Navy, leaf.ForeColor)
+            Assert.Equal(Color.Ivory, leaf.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ContextMenuItemsRunTheirTreeCommands()
         Using host As New ToolBarHostForm()
             Dim root As TreeNode = host.ContentTree.Nodes.Add("root")

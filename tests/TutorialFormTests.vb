@@ -1,26 +1,31 @@
 Public Class TutorialFormTests
     ' Job 18: the main window's help button opens the tour over it; Cancel closes it and the
-    ' window's panels come back.
+    ' window's panels come back as they were.
     <Fact>
     Public Sub HelpButtonOpensTheTourAndCancelClosesIt()
         Dim main As MainForm = StartedWindows.StartMainWindow()
         Try
             main.PlaylistPanel.Visible = True
-            Dim shown As Boolean
+            main.LibraryPanel.Visible = False
+            Dim shown, buttonsAtView As Boolean
             Dim answer As New Timer With {.Interval = 200}
             AddHandler answer.Tick, Sub()
                                         Dim tour As TutorialForm = ProjectFileMetadata.TutorialWindow
                                         If tour Is Nothing OrElse Not tour.Visible Then Exit Sub
                                         answer.Stop()
                                         shown = Not main.PlaylistPanel.Visible AndAlso PreviewWindows.Preview.Visible
+                                        ' The tour's buttons overlap the view area's top edge by 4 pixels.
+                                        buttonsAtView = tour.RectangleToScreen(tour.ButtonPanel.Bounds).Top = main.viewport.PointToScreen(Point.Empty).Y - 4
                                         tour.CancelButton.PerformClick()
                                     End Sub
             answer.Start()
             main.helpButton.PerformClick()
             answer.Dispose()
             Assert.True(shown)
+            Assert.True(buttonsAtView)
             Assert.Null(ProjectFileMetadata.TutorialWindow)
             Assert.True(main.PlaylistPanel.Visible)
+            Assert.False(main.LibraryPanel.Visible)
         Finally
             main.Dispose()
         End Try
