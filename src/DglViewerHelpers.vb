@@ -283,7 +283,7 @@ Module DglViewerHelpers
         End If
         ' Legacy formats and an unrecognised file (-1) skip the chunk reads. The offset, length,
         ' palette, kind, revision and image set outputs then keep the caller's values.
-        If (formatKind = 3) Then
+        If (isLegacy Or formatKind = 3) Then
             isLegacy = True
         ElseIf (formatKind <> -1) Then
             Call AudioPlayback.ReadWaveChunk(fileStream, 1, chunkBase, chunkStream, chunkReader)

@@ -247,26 +247,25 @@ Module DisplayRoutines
                     glyphWidth = widthRatio / unitsPerEm * fontSize
                     glyphHeight = heightRatio / unitsPerEm * fontSize
 
-                    ' A glyph that would cross the right edge is left out, and later characters
-                    ' are still tried.
-                    If glyphX + glyphWidth > originX + cellWidth - 1 Then
-                        Continue For
-                    End If
-                    ' penY never decreases, so once a glyph passes the bottom edge no later glyph
-                    ' can fit, and the loop ends.
-                    If glyphY + glyphHeight > originY + cellHeight - 1 Then
-                        Exit For
-                    End If
+                    ' A glyph that would cross the right edge is left out of the bounds, but the
+                    ' pen still moves past it, as in the drawing pass.
+                    If Not (glyphX + glyphWidth > originX + cellWidth - 1) Then
+                        ' penY never decreases, so once a glyph passes the bottom edge no later
+                        ' glyph can fit, and the loop ends.
+                        If glyphY + glyphHeight > originY + cellHeight - 1 Then
+                            Exit For
+                        End If
 
-                    If glyphFound Then
-                        WindowUtilities.ResetState(GlyphHeights.Outlines(glyphIndex))
+                        If glyphFound Then
+                            WindowUtilities.ResetState(GlyphHeights.Outlines(glyphIndex))
+                        End If
+                        If Not glyphFound Then
+                            WindowUtilities.ResetState(ClipRegionHelpers.DefaultOutline)
+                        End If
+                        GlyphPlacer.PlaceGlyph(glyphX, glyphY, glyphWidth, glyphHeight)
+                        OutlineTransform.Apply()
+                        ImageRenderer2.ComputeBounds(False, ClipRegionHelpers.GlyphOutline.XPoints, ClipRegionHelpers.GlyphOutline.YPoints, 1, UBound(ClipRegionHelpers.GlyphOutline.XPoints, 1), minX, minY, maxX, maxY)
                     End If
-                    If Not glyphFound Then
-                        WindowUtilities.ResetState(ClipRegionHelpers.DefaultOutline)
-                    End If
-                    GlyphPlacer.PlaceGlyph(glyphX, glyphY, glyphWidth, glyphHeight)
-                    OutlineTransform.Apply()
-                    ImageRenderer2.ComputeBounds(False, ClipRegionHelpers.GlyphOutline.XPoints, ClipRegionHelpers.GlyphOutline.YPoints, 1, UBound(ClipRegionHelpers.GlyphOutline.XPoints, 1), minX, minY, maxX, maxY)
 
                     ' After a glyph the pen moves by letterSpacing, or by gapBeforeSpace when a
                     ' space follows. The last character adds nothing.

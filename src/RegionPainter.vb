@@ -157,10 +157,11 @@ Module RegionPainter
             prevIndex += 1
             nextIndex += 1
         Next i
-        ' The last point's value comes from the last eliminated row. With fewer than two points
-        ' this reads index 0.
-        SplineKnotsX.Coefficients(pointCount) = SignalBuffers.TempX(pointCount - 1) / (SplineKnotsX.Coefficients(pointCount - 1) + 2.0F)
-        ReportLayout.RowHeights(pointCount) = SplineSlopesY.TempY(pointCount - 1) / (ReportLayout.RowHeights(pointCount - 1) + 2.0F)
+        ' The last point's value comes from the last eliminated row and the end condition that
+        ' mirrors row 1 (twice the last value plus the one before it is 0). With fewer than two
+        ' points this reads index 0.
+        SplineKnotsX.Coefficients(pointCount) = -SignalBuffers.TempX(pointCount - 1) / (SplineKnotsX.Coefficients(pointCount - 1) + 2.0F)
+        ReportLayout.RowHeights(pointCount) = -SplineSlopesY.TempY(pointCount - 1) / (ReportLayout.RowHeights(pointCount - 1) + 2.0F)
         ' Back substitution runs from the end down and overwrites the elimination factors in
         ' place, so these arrays hold scratch values until the loop ends.
         For j = pointCount - 1 To 1 Step -1

@@ -67,6 +67,8 @@ Friend Module TextLayout
         GridHelpers.Reset()
         failed = False
         ResourceLoader.OpenResource(8, headerStream, headerReader)
+        ' The block's bytes are kept in RecordData.Blob, so its stream is closed at once.
+        ViewerUtilities.CloseStreamAndReader(headerStream, headerReader)
         ' With an empty list the method returns with failed still False and nothing read.
         If ListCache.Count <= 0 Then Exit Sub
         RecordStreams.Extract(1, RecordData.Blob, ListCache.Count, RecordKeys.Key, dataStream)
@@ -474,6 +476,8 @@ columnsFound:
             Next
         End If
 done:
+        If textFont IsNot Nothing Then textFont.Dispose()
+        If format IsNot Nothing Then format.Dispose()
     End Sub
     Sub EnsureCacheCapacity(ByVal mode As Integer, _
     ByVal size As Integer)

@@ -17,6 +17,32 @@ Public Class G5DocumentReadTests
         Assert.Equal(0, Err.Number)
     End Sub
 
+    ' Job 10: a legacy file (header kinds 1 and 2) is reported as such and its chunks are not
+    ' read: no header is read, nothing fails and the document state is kept.
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub ReadDglHeaderOfLegacyFileSkipsTheChunks(ByVal kind As Integer)
+        Dim legacy, v1, v2, reserved, headerRead, hasPage, pageRead As Boolean
+        Dim firstOffset, thirdOffset As Long
+        Dim firstLength, firstPalette, thirdLength, thirdPalette As Integer
+        Dim firstKind, thirdKind As Short
+        Dim revision As Byte = 7
+        Dim images As ResourceModule.ImageSet
+        VersionPaths2.VersionSuffixes = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, VersionPaths2.VersionSuffixes(kind) & New String("x"c, 1000))
+        Dim version As Integer = DocumentState.Version
+        DglViewerHelpers.ReadDglHeader(file, 1, legacy, v1, v2, reserved, headerRead, firstOffset, firstLength, firstPalette, firstKind, thirdOffset, thirdLength, thirdPalette, thirdKind, revision, hasPage, pageRead, images)
+        IO.File.Delete(file)
+        Assert.True(legacy)
+        Assert.Equal(kind = 1, v1)
+        Assert.Equal(kind = 2, v2)
+        Assert.False(headerRead)
+        Assert.Equal(7, revision)
+        Assert.Equal(version, DocumentState.Version)
+    End Sub
+
     ' The file cache hands out one copy per source, carrying the source's extension, and a
     ' second request for the same source reuses it.
     <Fact>

@@ -21,6 +21,57 @@ Public Class G5RegionDrawTests
         Assert.Equal(1, ClipRegionHelpers.QueuedLinks(2))
     End Sub
 
+    ' Job 11 (curves): a symmetric arch of three points gives symmetric second derivatives that meet both end
+    ' conditions (twice an end value plus its neighbour is 0) and the middle row: 2, -4, 2.
+    <Fact>
+    Public Sub SplineOfASymmetricArchIsSymmetric()
+        Spline.Initialize()
+        SplineData.PointCount = 3
+        PathPoints.Xs(1) = 0 : PathPoints.Xs(2) = 1 : PathPoints.Xs(3) = 0
+        VersionPaths2.ScaleTable(1) = 0 : VersionPaths2.ScaleTable(2) = 1 : VersionPaths2.ScaleTable(3) = 0
+        RichTextDefaults.Parameters(1) = 0 : RichTextDefaults.Parameters(2) = 1 : RichTextDefaults.Parameters(3) = 2
+        RegionPainter.ComputeSplineCoefficients()
+        For Each values As Single() In {SplineKnotsX.Coefficients, ReportLayout.RowHeights}
+            Assert.Equal(2.0F, values(1), 4)
+            Assert.Equal(-4.0F, values(2), 4)
+            Assert.Equal(2.0F, values(3), 4)
+        Next
+    End Sub
+
+    ' Job 11 (glyph-outline text): a flipped cell mirrors its glyphs within the bounds of the
+    ' glyphs it draws. In "iiiiXi" the X crosses the right edge and the pen moves past it, so the
+    ' last i is not drawn either; the four drawn i's (5 wide) fill x 10 to 30 flipped as unflipped.
+    <Fact>
+    Public Sub FlippedCellTextStaysWhereItIsDrawn()
+        Dim box As New ChartStyles.SeriesStyleArrays With {.ScalesX = {0, 0, 1, 1, 0}, .ScalesY = {0, 0, 0, 1, 1}}
+        ReDim ListCache.Items(1)
+        ListCache.Items(1).ActionText = "iiiiXi"
+        ListCache.Items(1).FontIndex = 1 : ListCache.Items(1).FontName = "F"
+        ListCache.Items(1).Height = 20 : ListCache.Items(1).Color = Color.Black.ToArgb()
+        ReDim FontCatalog.Styles(1) : FontCatalog.Styles(1).ScaleMode = 2
+        ReDim FontCatalog.Fonts(1)
+        ClipRegionHelpers.DisplayScale = 1 : FontSettings.Spacing = 0
+        PathSeparators.Codes = {0, AscW("i")} : GlyphFonts.FontIndexes = {0, 1} : GlyphFontNames.Names = {"", "F"}
+        GlyphUnits.Values = {0, 20} : GlyphBaselines.Values = {0, 0} : GlyphWidths.Values = {0, 5}
+        GlyphHeights.Values = {0, 10} : GlyphCellHeights.Values = {0, 10}
+        GlyphHeights.Outlines = {box, box} : ClipRegionHelpers.DefaultOutline = box
+        ClipRegionHelpers.ColumnPositions(0) = 10 - ClipRegionHelpers.BorderWidth
+        ClipRegionHelpers.RowPositions(0) = 10 - ClipRegionHelpers.BorderWidth
+        ReDim ClipRegionHelpers.CellBounds(9) : ClipRegionHelpers.CellBounds(1) = New Rectangle(0, 0, 30, 40)
+        ReDim ClipRegionHelpers.RowFirstCell(9) : ReDim ClipRegionHelpers.RowLastCell(9) : ReDim ClipRegionHelpers.CellScale(9)
+        ReDim ClipRegionHelpers.CellFirstColumn(9) : ReDim ClipRegionHelpers.CellLastColumn(9)
+        ClipRegionHelpers.RowCount = 0 : ClipRegionHelpers.CellCount = 1
+        ClipRegionHelpers.MarkerAngles = {0, 0} : ClipRegionHelpers.MarkerFlippedX = {False, True} : ClipRegionHelpers.MarkerFlippedY = {False, False}
+        ClipRegionHelpers.ZoomX = 1 : ClipRegionHelpers.ZoomY = 1
+        Using page As New Bitmap(60, 60)
+            ClipRegionHelpers.Graphics2 = Graphics.FromImage(page)
+            DisplayRoutines.DrawCellText(8, 1)
+            ClipRegionHelpers.Graphics2.Dispose()
+            Assert.Equal(Color.Black.ToArgb(), page.GetPixel(12, 15).ToArgb())
+            Assert.Equal(0, page.GetPixel(32, 15).A)
+        End Using
+    End Sub
+
     Private Shared Sub SetSteps(ByVal blockType As Integer, ByVal kinds() As Integer, ByVal xs() As Single, ByVal ys() As Single)
         With ClipRegionHelpers.Sequence
             .BlockType = {0, blockType}
