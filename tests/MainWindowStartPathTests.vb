@@ -1,5 +1,5 @@
 Public Class MainWindowStartPathTests
-    ' Job 1: the start path (SessionInitializer, RunStartup) on a document given as argument 1. The
+    ' The start path (SessionInitializer, RunStartup) on a document given as argument 1. The
     ' document is refused with a message box, which the timer answers; the main window stays built.
     <Fact>
     Public Sub StartPathBuildsTheMainWindowAndItsCommandPanels()

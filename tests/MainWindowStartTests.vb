@@ -60,7 +60,7 @@ Public Class MainWindowStartTests
         GetType(Form).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, args)
     End Sub
 
-    ' Job 3: a size drag (SC_SIZE, WM_ENTERSIZEMOVE, WM_EXITSIZEMOVE) ends at a new size: the
+    ' A size drag (SC_SIZE, WM_ENTERSIZEMOVE, WM_EXITSIZEMOVE) ends at a new size: the
     ' size/move frame takes the window's bounds, the page gets a new overlay (ResizeToFit) and the
     ' window repaints (HandlePaint). Back in windowed view, saved bounds larger than the screen are
     ' fitted to it (FitToScreen). The first relayout opens the tools palette over the window.
@@ -93,7 +93,7 @@ Public Class MainWindowStartTests
         End Try
     End Sub
 
-    ' Job 4, the part that runs without a document (no slot has media, so the command bars stay
+    ' Playback, the part that runs without a document (no slot has media, so the command bars stay
     ' hidden): the 100 ms step timer ends the finished step, counting its play, and redraws the
     ' status line from the playing title and position. The test sets what playback would.
     <Fact>
@@ -121,7 +121,7 @@ Public Class MainWindowStartTests
         End Try
     End Sub
 
-    ' Job 7: the Open button shows the open dialog, which the timer answers with a file that is
+    ' The Open button shows the open dialog, which the timer answers with a file that is
     ' no document; the loader refuses it with a message.
     <Fact>
     Public Sub TheOpenButtonOpensTheChosenFile()
@@ -159,7 +159,7 @@ Public Class MainWindowStartTests
         End Try
     End Sub
 
-    ' Job 7: closing the started window ends the program without rerunning the start-up, and its
+    ' Closing the started window ends the program without rerunning the start-up, and its
     ' run-time timers stop with it, so no tick reaches the disposed window.
     <Fact>
     Public Sub ClosingTheWindowEndsTheProgramAndStopsItsTimers()
@@ -179,7 +179,7 @@ Public Class MainWindowStartTests
         End Try
     End Sub
 
-    ' Job 8: refreshing the state rebuilds the caption of a page with no current cell (kind 4,
+    ' Refreshing the state rebuilds the caption of a page with no current cell (kind 4,
     ' cell -1): document name and page (SecondaryCaption), shown as the window's text; a status
     ' change clears the status text. Nothing in src sets the current cell yet; the test does.
     <Fact>

@@ -15,7 +15,7 @@ Public Class SummaryFormTests
         End Using
     End Sub
 
-    ' Job 23: a report title that fills the 40 characters alone leaves no room for the document
+    ' A report title that fills the 40 characters alone leaves no room for the document
     ' title, and the summary still opens.
     <Fact>
     Public Sub ALongReportTitleLeavesOutTheDocumentTitle()

@@ -67,7 +67,7 @@ Public Class ToolBarHostFormTests
         End Using
     End Sub
 
-    ' Job 17: the started main window holds the toolbar host's panel (ApplyLayout) in place of its
+    ' The started main window holds the toolbar host's panel (ApplyLayout) in place of its
     ' own footer; the first mode button turns full screen on, the layout button back to maximized.
     ' (A click has toggled Pushed when the handler runs.)
     <Fact>

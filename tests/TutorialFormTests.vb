@@ -1,5 +1,5 @@
 Public Class TutorialFormTests
-    ' Job 18: the main window's help button opens the tour over it; Cancel closes it and the
+    ' The main window's help button opens the tour over it; Cancel closes it and the
     ' window's panels come back as they were.
     <Fact>
     Public Sub HelpButtonOpensTheTourAndCancelClosesIt()

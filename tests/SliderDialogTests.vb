@@ -1,4 +1,4 @@
-Public Class G4SliderDialogTests
+Public Class SliderDialogTests
     <Fact>
     Public Sub SliderAppliesEachStepAndCancelRestoresTheOldValue()
         PreviewSettings.Instance.ApplySliderValue(5)

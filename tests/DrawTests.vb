@@ -1,4 +1,4 @@
-Public Class G5cDrawTests
+Public Class DrawTests
     Private Shared Sub SetGrid()
         For i As Integer = 0 To ClipRegionHelpers.MaxColumns
             ClipRegionHelpers.ColumnPositions(i) = i * 10
@@ -8,7 +8,7 @@ Public Class G5cDrawTests
         Next
     End Sub
 
-    ' Job 11: an item's box runs from its first grid column and row to the ones its span reaches;
+    ' An item's box runs from its first grid column and row to the ones its span reaches;
     ' kind 4 reads the cursor records and kind 1 the catalog items (CellBounds gives the edges).
     <Fact>
     Public Sub CellBoxesFollowTheGridSpans()
@@ -29,7 +29,7 @@ Public Class G5cDrawTests
         Assert.Equal(Rectangle.Empty, box)
     End Sub
 
-    ' Job 11: painting tests the clip first, and the back buffer reaches the screen only inside
+    ' Painting tests the clip first, and the back buffer reaches the screen only inside
     ' the clip.
     <Fact>
     Public Sub ClipTestAndRegionCopyKeepToTheClip()
@@ -69,7 +69,7 @@ Public Class G5cDrawTests
         Return stream
     End Function
 
-    ' Job 10: the embedded page's image set is read as the writers store lists: count, then name
+    ' The embedded page's image set is read as the writers store lists: count, then name
     ' and picture per image.
     <Fact>
     Public Sub ReadImageSetReadsNamesAndPictures()
@@ -110,7 +110,7 @@ Public Class G5cDrawTests
         End Using
     End Sub
 
-    ' Job 11: Prepare limits painting to the item's grid box and Restore puts back the clip the
+    ' Prepare limits painting to the item's grid box and Restore puts back the clip the
     ' paint started with.
     <Fact>
     Public Sub PrepareAndRestorePairAroundAPaint()
@@ -129,7 +129,7 @@ Public Class G5cDrawTests
         End Using
     End Sub
 
-    ' Job 11: a layer's items of kinds 4 to 7 are each applied once; in mode 11 kinds 5 and 6
+    ' A layer's items of kinds 4 to 7 are each applied once; in mode 11 kinds 5 and 6
     ' drop their entries from the first list.
     <Fact>
     Public Sub ApplyModeAppliesEachLayerItemOnce()
@@ -148,7 +148,7 @@ Public Class G5cDrawTests
         ClipRegionHelpers.ItemCount = 0
     End Sub
 
-    ' Job 11: an image cell draws its picture above the caption strip, which is filled whole
+    ' An image cell draws its picture above the caption strip, which is filled whole
     ' below it.
     <Fact>
     Public Sub ImageCellFillsItsCaptionBelowThePicture()
@@ -174,7 +174,7 @@ Public Class G5cDrawTests
         End Using
     End Sub
 
-    ' Job 11: an item's scaled image is drawn in the box of the slot the item sits in.
+    ' An item's scaled image is drawn in the box of the slot the item sits in.
     <Fact>
     Public Sub ScaledImageIsDrawnInItsSlotBox()
         ClipRegionHelpers.SlotOf = New Integer() {0, 2}

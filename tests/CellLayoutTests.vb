@@ -1,4 +1,4 @@
-Public Class W4aCellLayoutTests
+Public Class CellLayoutTests
     <Fact>
     Public Sub LayerViewSizeSetsEveryGridEdgeAndKeepsTheMinimumCell()
         CellLayout.Apply(24)

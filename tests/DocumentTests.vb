@@ -1,5 +1,5 @@
-Public Class G4DocumentTests
-    ' Job 9: LoadFile refuses a missing file, an unknown header and, without the maker's cipher, a
+Public Class DocumentTests
+    ' LoadFile refuses a missing file, an unknown header and, without the maker's cipher, a
     ' document of a known header; each refusal shows one message, closes the file and leaves no
     ' current document. The header list is the test's own (the program's list is not shipped).
     <Fact>

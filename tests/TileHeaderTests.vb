@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-Public Class G7TileHeaderTests
+Public Class TileHeaderTests
     Private Shared Function Read(ByVal data As Byte(), ByRef header As ChartStyles.SeriesStyleArrays) As Integer
         Try
             TileDrawing.ReadTileHeader(New BinaryReader(New MemoryStream(data)), header)

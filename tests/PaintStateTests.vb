@@ -1,5 +1,5 @@
-Public Class G5cPaintStateTests
-    ' Job 6: selecting sets the selected item; hiding drops the selection.
+Public Class PaintStateTests
+    ' Selecting sets the selected item; hiding drops the selection.
     <Fact>
     Public Sub SelectionIsSetAndHidden()
         SelectionTools.SetSelection(3)

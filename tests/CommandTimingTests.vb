@@ -1,7 +1,7 @@
 Imports Xunit
 
-Public Class G7CommandTimingTests
-    ' Job 13: commands 13, 14 and 15 open their window (restored if minimised); any other pending
+Public Class CommandTimingTests
+    ' Commands 13, 14 and 15 open their window (restored if minimised); any other pending
     ' command opens none.
     <Fact>
     Public Sub OnlyCommandsThirteenToFifteenOpenTheirWindow()
@@ -20,7 +20,7 @@ Public Class G7CommandTimingTests
         End Using
     End Sub
 
-    ' Job 13: the ticks since ClockState.StartTicks (five minutes ago) are added to the running
+    ' The ticks since ClockState.StartTicks (five minutes ago) are added to the running
     ' total, the written bytes are counted for the section, and archiving is switched off.
     <Fact>
     Public Sub ElapsedTicksAddToTheTotalAndArchivingStops()

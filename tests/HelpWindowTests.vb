@@ -1,4 +1,4 @@
-Public Class G4HelpWindowOpenTests
+Public Class HelpWindowOpenTests
     <Fact>
     Public Sub HelpWindowOpensOnTheSelectedTopicAndCancelClosesIt()
         FileTypeExtensions.FileExtensions = False : TopicTwoState.Selected = True

@@ -1,5 +1,5 @@
-Public Class G5RegionDrawTests
-    ' Job 6: queued kind-43 and kind-44 entries link to the position of their parent in the
+Public Class RegionDrawTests
+    ' Queued kind-43 and kind-44 entries link to the position of their parent in the
     ' selection list (structures through ListCache, units through FontCatalog).
     <Fact>
     Public Sub BuildLinkIndexesLinksQueuedEntriesToSelectedParents()
@@ -21,7 +21,7 @@ Public Class G5RegionDrawTests
         Assert.Equal(1, ClipRegionHelpers.QueuedLinks(2))
     End Sub
 
-    ' Job 11 (curves): a symmetric arch of three points gives symmetric second derivatives that meet both end
+    ' Curves: a symmetric arch of three points gives symmetric second derivatives that meet both end
     ' conditions (twice an end value plus its neighbour is 0) and the middle row: 2, -4, 2.
     <Fact>
     Public Sub SplineOfASymmetricArchIsSymmetric()
@@ -38,7 +38,7 @@ Public Class G5RegionDrawTests
         Next
     End Sub
 
-    ' Job 11 (glyph-outline text): a flipped cell mirrors its glyphs within the bounds of the
+    ' Glyph-outline text: a flipped cell mirrors its glyphs within the bounds of the
     ' glyphs it draws. In "iiiiXi" the X crosses the right edge and the pen moves past it, so the
     ' last i is not drawn either; the four drawn i's (5 wide) fill x 10 to 30 flipped as unflipped.
     <Fact>
@@ -84,7 +84,7 @@ Public Class G5RegionDrawTests
         End With
     End Sub
 
-    ' Job 11: a split step ends a segment; each entry is its rounded length plus 1.
+    ' A split step ends a segment; each entry is its rounded length plus 1.
     <Fact>
     Public Sub BuildSegmentLengthsSplitsAtKindTwoSteps()
         SetSteps(1, {0, 0, 2, 0}, {0, 0, 3, 3}, {0, 0, 4, 10})
@@ -116,7 +116,7 @@ Public Class G5RegionDrawTests
         Assert.True(ClipRegionHelpers.ScaleFactor < 1.0F)
     End Sub
 
-    ' Job 11 (preview overlay): the frame is the box around the marker and the shadow, both
+    ' Preview overlay: the frame is the box around the marker and the shadow, both
     ' placed and unplaced, one pixel wider and higher than their span.
     <Fact>
     Public Sub PreviewFrameEnclosesMarkerAndShadow()

@@ -1,4 +1,4 @@
-Public Class G4LibraryTests
+Public Class LibraryTests
     Private Shared Sub WriteText(ByVal writer As System.IO.BinaryWriter, ByVal text As String)
         Dim bytes As Byte() = (New System.Text.UnicodeEncoding()).GetBytes(text)
         writer.Write(bytes.Length)

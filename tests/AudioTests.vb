@@ -1,4 +1,4 @@
-Public Class G2AudioTests
+Public Class AudioTests
     <Fact>
     Public Sub OpeningTheLevelControlOpensTheMainVolumeControlThroughTheMixerAtLevelOne()
         DrawTileImage.UseScreenControl = False

@@ -1,4 +1,4 @@
-Public Class G4DialogTests
+Public Class DialogTests
     <Fact>
     Public Sub ChoicePromptShowsTheModeTextAndReturnsThePressedChoice()
         ClipRegionHelpers.IsActive = False

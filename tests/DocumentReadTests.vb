@@ -1,5 +1,5 @@
-Public Class G5DocumentReadTests
-    ' Job 10: a DGL file that cannot be opened is reported and cleaned up, and every output flag
+Public Class DocumentReadTests
+    ' A DGL file that cannot be opened is reported and cleaned up, and every output flag
     ' stays False.
     <Fact>
     Public Sub ReadDglHeaderOfMissingFileReadsNothing()
@@ -17,7 +17,7 @@ Public Class G5DocumentReadTests
         Assert.Equal(0, Err.Number)
     End Sub
 
-    ' Job 10: a legacy file (header kinds 1 and 2) is reported as such and its chunks are not
+    ' A legacy file (header kinds 1 and 2) is reported as such and its chunks are not
     ' read: no header is read, nothing fails and the document state is kept.
     <Theory>
     <InlineData(1)>

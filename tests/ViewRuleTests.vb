@@ -1,5 +1,5 @@
-Public Class G6cViewRuleTests
-    ' Job 13: clearing the selections in image mode leaves the image display mode (2) and the
+Public Class ViewRuleTests
+    ' Clearing the selections in image mode leaves the image display mode (2) and the
     ' image layout rule (3) in force; lines mode gives display mode 1 and rule 1.
     <Fact>
     Public Sub ResetSelectionsPicksTheDisplayModeAndRule()

@@ -1,4 +1,4 @@
-Public Class W4aLookupTests
+Public Class LookupTests
     <Fact>
     Public Sub PickedFileIsFoundAmongTheItemsIgnoringCase()
         Dim id As Integer

@@ -1,6 +1,6 @@
 Imports System.IO
 
-Public Class G6AudioExportTests
+Public Class AudioExportTests
     Private Shared Function SourceFile(ByVal size As Integer) As String
         Dim path As String = System.IO.Path.GetTempFileName()
         Dim data(size - 1) As Byte
@@ -26,7 +26,7 @@ Public Class G6AudioExportTests
         File.Delete(outputPath) : File.Delete(source)
     End Sub
 
-    ' Job 14: a clip is taken from the requested group's item, and the catalog is closed again
+    ' A clip is taken from the requested group's item, and the catalog is closed again
     ' after a found and a missing name (no open handle keeps it from being opened exclusively).
     <Fact>
     Public Sub ClipComesFromTheRequestedGroupAndTheCatalogIsClosed()
