@@ -1,5 +1,5 @@
 Friend Module GeometryHelper
-    Friend Sub ComputeOffsets(ByVal qualityIndex As Integer, ByRef visibleWidth As Integer, ByRef _
+    Friend Sub ComputeVisibleSize(ByVal qualityIndex As Integer, ByRef visibleWidth As Integer, ByRef _
                                visibleHeight As Integer)
 
         Dim intY, intX, intMargin As Integer
@@ -15,7 +15,7 @@ Friend Module GeometryHelper
         visibleHeight = ClipRegionHelpers.VisiblePixelsY(intY) + intMargin
     End Sub
 
-    Friend Sub TickAndNotify()
+    Friend Sub ReportHalfProgress()
         CellRenderer.ReportProgress(50)
     End Sub
 
@@ -35,23 +35,23 @@ ByVal weights As Single(), ByRef result As String)
         region.Union(rect)
     End Sub
 
-    Friend Sub BuildClipRegion(ByVal mouseX As Integer, ByVal pageIndex As Integer, ByRef clipRegion As Region)
+    Friend Sub BuildMarkerRegion(ByVal x As Integer, ByVal y As Integer, ByRef clipRegion As Region)
         ' Builds a small rounded marker from three overlapping rectangles:
-        Dim pntSource As New Rectangle(3, 1, 3, 7)
-        Dim pntBorder As New Rectangle(2, 2, 5, 5)
-        Dim pntTarget As New Rectangle(1, 3, 7, 3)
+        Dim rctTall As New Rectangle(3, 1, 3, 7)
+        Dim rctSquare As New Rectangle(2, 2, 5, 5)
+        Dim rctWide As New Rectangle(1, 3, 7, 3)
 
 
         ' Start with an empty region:
         clipRegion = New Region
         clipRegion.MakeEmpty()
 
-        AddRegion(clipRegion, pntSource)
-        AddRegion(clipRegion, pntBorder)
-        AddRegion(clipRegion, pntTarget)
+        AddRegion(clipRegion, rctTall)
+        AddRegion(clipRegion, rctSquare)
+        AddRegion(clipRegion, rctWide)
 
         ' Center the marker on the given point:
-        clipRegion.Translate(mouseX - 3, pageIndex - _
+        clipRegion.Translate(x - 3, y - _
                                 3)
     End Sub
 

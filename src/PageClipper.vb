@@ -4,7 +4,7 @@ Module PageClipper
     ''' </summary>
     Friend Sub AddPageArea(ByVal x As Integer, ByVal y As Integer, ByVal region As Region)
         Dim marker As Region = Nothing
-        GeometryHelper.BuildClipRegion(x, y, marker)
+        GeometryHelper.BuildMarkerRegion(x, y, marker)
         region.Union(marker)
         If ClipBuilder.LastArea IsNot Nothing Then ClipBuilder.LastArea.Dispose()
         ClipBuilder.LastArea = marker

@@ -89,7 +89,7 @@ Friend Module WindowHelpers
         FileTypeExtensions.CurrentExtension = VolumeInterop.Extensions(index)
     End Sub
 
-    Friend Sub IsNonBlank(ByVal strValue As String, ByRef blnHasText As Boolean)
+    Friend Sub CheckNonBlank(ByVal strValue As String, ByRef blnHasText As Boolean)
         If strValue Is Nothing OrElse strValue.Trim().Length <= 0 Then
             blnHasText = False
             Exit Sub
