@@ -11,8 +11,8 @@ Module ImageRenderer2
 		DrawingSurface.Canvas.DrawImage(image, bounds)
 	End Sub
 
-	Friend Sub TickCounter(ByVal index As Integer, ByRef advanced As Boolean)
-		RegionPainter.TryAdvanceCursor(index, advanced)
+	Friend Sub AdvanceCursor(ByVal cellId As Integer, ByRef reachedEnd As Boolean)
+		RegionPainter.TryAdvanceCursor(cellId, reachedEnd)
 	End Sub
 
 	''' <summary>
@@ -76,7 +76,7 @@ Module ImageRenderer2
 					LayoutManager.RecalculateLayout()
 					LSD_Module1.RefreshViews(CellValue.CellText, True)
 				End If
-				If AppOptions.Volume <> VolumeState.AppliedVolume Then LayerPainter.UpdateLayer(position, 2)
+				If AppOptions.Volume <> VolumeState.AppliedVolume Then LayerPainter.ApplyVolume(position, 2)
 				TimingState.MainWindow.UpdateButtons()
 				MediaPlayer.GetPlayState(playState)
 				If ClipRegionHelpers.IsAutoAdvance Then
@@ -108,7 +108,7 @@ outOfRange:
 		If index = -1 Then text = "-"
 	End Sub
 
-	Friend Sub InvalidateRegion(ByVal captionIndex As Integer, ByVal area As Rectangle)
+	Friend Sub DrawCaption(ByVal captionIndex As Integer, ByVal area As Rectangle)
 		WindowHelpers.DrawCenteredText(ClipRegionHelpers.Graphics2, ClipRegionHelpers.Captions(captionIndex), ThemeColors.TextColor, area)
 	End Sub
 
@@ -186,7 +186,7 @@ errorHandler:
 		ReDim SignalSettings.DelayTaps(0)
 	End Sub
 
-	Friend Sub ClipRegions()
+	Friend Sub PaintDirtyLayers()
 		Dim clip As Region
 		AudioPlayback.ResetFlags()
 		RenderFlags.IsClipping = True

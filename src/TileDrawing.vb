@@ -60,13 +60,13 @@ Module TileDrawing
         BackgroundPainter.FillBackground(styleIndex, cellRectangle)
         imageIndex = ClipRegionHelpers.TileImageIndex(tileIndex)
         ' The three branches below do not overlap: -1 gets a placeholder, a nonzero image kind
-        ' only invalidates the cell, and only kind 0 is drawn here and gets the overlay.
+        ' only gets its caption drawn, and only kind 0 is drawn here and gets the overlay.
         If imageIndex = -1 Then
             PlaceholderPainter.Draw(cellRectangle)
             drawOverlay = False
         End If
         If imageIndex <> -1 AndAlso ClipRegionHelpers.ImageKinds(imageIndex) <> 0 Then
-            ImageRenderer2.InvalidateRegion(imageIndex, cellRectangle)
+            ImageRenderer2.DrawCaption(imageIndex, cellRectangle)
             drawOverlay = False
         End If
         If imageIndex <> -1 AndAlso ClipRegionHelpers.ImageKinds(imageIndex) = 0 Then
