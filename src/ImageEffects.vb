@@ -19,10 +19,10 @@ Friend Module ImageEffects
         ' Name layout: the first character is skipped, characters 1-2 are a two-digit code, the
         ' rest is the control ID. For example, "x0512" gives code 5 (Group1 mouse up) and
         ' controlID 12. Non-numeric parts make CInt throw.
-        Dim langID As Integer = CInt(control.Name.Substring(1, 2))
+        Dim eventCode As Integer = CInt(control.Name.Substring(1, 2))
         Dim controlID As Integer = CInt(control.Name.Substring(3))
         ' Codes 1-4 and 9 are mouse down, 5-8 and 10 are mouse up. Any other code is ignored.
-        Select Case langID
+        Select Case eventCode
             Case 1
                 TimingState.Handlers.Group1.HandleMouseDown(controlID, e.Button, e.X, e.Y)
             Case 2
@@ -60,9 +60,9 @@ Friend Module ImageEffects
     End Sub
 
     Friend Sub DrawScaledBitmap(ByVal sourceBitmap As Bitmap, ByVal target As Graphics, ByVal destRect As Rectangle, ByVal brightness As Single)
-        Dim colorMatrix_Renamed As New System.Drawing.Imaging.ColorMatrix
+        Dim brightnessMatrix As New System.Drawing.Imaging.ColorMatrix
 
-        With colorMatrix_Renamed
+        With brightnessMatrix
             ' Scale red, green and blue by the same factor; alpha stays unchanged
             .Matrix00 = brightness
             .Matrix01 = 0
@@ -96,7 +96,7 @@ Friend Module ImageEffects
         Dim DestWidth As Integer
         Dim DestHeight As Integer
 
-        imgAttr.SetColorMatrix(colorMatrix_Renamed, Imaging.ColorMatrixFlag.Default, Imaging.ColorAdjustType.Bitmap)
+        imgAttr.SetColorMatrix(brightnessMatrix, Imaging.ColorMatrixFlag.Default, Imaging.ColorAdjustType.Bitmap)
 
         DestWidth = destRect.Width
         DestHeight = destRect.Height

@@ -295,12 +295,12 @@ Module LSD_Module1
 #Region "Set and Get .LSD File Data"
 
     ''' <summary>
-    ''' ReDim sets the upper bound, so the array ends up with p_errbuf + 1 bytes and keeps its
+    ''' ReDim sets the upper bound, so the array ends up with upperBound + 1 bytes and keeps its
     ''' existing contents.
     ''' </summary>
-    Sub GetLSDData(ByRef getbytes() As Byte, ByVal p_errbuf As Integer)
+    Sub ResizeBytes(ByRef bytes() As Byte, ByVal upperBound As Integer)
 
-        ReDim Preserve getbytes(p_errbuf)
+        ReDim Preserve bytes(upperBound)
 
     End Sub
 
