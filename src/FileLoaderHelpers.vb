@@ -14,29 +14,27 @@ Module FileLoaderHelpers
     End Sub
 
 
-    Friend Sub LoadFile(ByVal fileName As String, ByRef success As Boolean, ByRef errorText As String)
+    Friend Sub EncodeFileToSpeex(ByVal fileName As String, ByRef success As Boolean, ByRef outputPath As String)
 
         WindowState2.LoadCount += 1
 
         ' Any error goes to ReadFailed, which logs it. It then resumes at CloseAfterError to close
-        ' the streams and reports success False with empty text.
+        ' the streams and reports success False with an empty path.
         On Error GoTo ReadFailed
 
         Dim stream As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
         Dim reader As New BinaryReader(stream)
         ' The whole file length is handed to the parser.
-        Call AudioUtilities.ExportAudio(stream, reader, False, False, 0, CInt(stream.Length), 0, 0, 0, 0, 0, 0, 2, success, errorText)
+        Call AudioUtilities.ExportAudio(stream, reader, False, False, 0, CInt(stream.Length), 0, 0, 0, 0, 0, 0, 2, success, outputPath)
 
         reader.Close()
         stream.Close()
 
-        success = success
-        errorText = errorText
         Exit Sub
 
 LoadFailed:
         success = False
-        errorText = ""
+        outputPath = ""
         Exit Sub
 
 CloseAfterError:
