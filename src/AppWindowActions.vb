@@ -224,7 +224,7 @@ ErrorHandler:
     ''' </summary>
     Friend Sub FindSection(ByVal reader As BinaryReader, ByVal heading As String, ByRef version As Integer, ByRef found As Boolean, ByRef headerLength As Integer)
         Dim text As String = Nothing
-        BinaryCodec.ReadLengthPrefixedString(reader, heading.Length, text, version)
+        BinaryCodec.ReadFixedTextAndInt32(reader, heading.Length, text, version)
         found = (text = heading)
         headerLength = heading.Length + 4
     End Sub

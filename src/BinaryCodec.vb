@@ -32,7 +32,7 @@ Module BinaryCodec
     End Sub
 
     ' Reads an ASCII string of the given length followed by a 32-bit value
-    Friend Sub ReadLengthPrefixedString(ByVal reader As BinaryReader, ByVal length As Integer, ByRef text As String, ByRef value As Integer)
+    Friend Sub ReadFixedTextAndInt32(ByVal reader As BinaryReader, ByVal length As Integer, ByRef text As String, ByRef value As Integer)
         ' Exactly length + 4 bytes are read. For example, length 8 reads 12 bytes: text from bytes
         ' 0 to 7 and the value from bytes 8 to 11.
         Dim byteCount As Integer = length + 4
@@ -231,7 +231,7 @@ Module BinaryCodec
         MainForms.Viewer.CanvasPanel.Visible = True
     End Sub
 
-    Friend Sub ClearNodeIfEmpty()
+    Friend Sub EnsureNodeLabel()
         ' A Nothing label becomes empty and is not padded in the same call.
         If NodeLabel.Current Is Nothing Then
             NodeLabel.Current = ""

@@ -311,7 +311,7 @@ Module DglViewerHelpers
                 Call MiscUtilities.ExtractVerifiedBlock(fileStream, 1, 0, 0, 2, -1, ShapeBuffers.ShapeOffsets(2), PackedSizes.Values(2), 0, 0, SectionChecksums.Values(2), 0, pageStream)
                 pageStream.Position = 0
                 pageReader = New System.IO.BinaryReader(pageStream)
-                Call BinaryCodec.ReadLengthPrefixedString(pageReader, 9, signature, signatureVersion)
+                Call BinaryCodec.ReadFixedTextAndInt32(pageReader, 9, signature, signatureVersion)
                 ' A wrong signature or a version below 1 raises 2002, which goes through
                 ' ErrorHandler to CleanUp.
                 If (signature <> "DGL file/" OrElse signatureVersion < 1) Then
