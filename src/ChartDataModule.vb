@@ -214,15 +214,15 @@ MANAGE_ERROR:
     Friend Sub RedrawCell(ByVal cellIndex As Integer, ByVal fontIndex As Integer)
 
         Dim flipV As Boolean
-        Dim centerX As Single
+        Dim boxLeft As Single
         Dim flipH As Boolean
         Dim turns As Integer
         Dim pagesDone As Integer = DocumentExportOptions.ExportedPages
         Dim styles As ChartStyles.SeriesStyleArrays
         Dim isDefault As Boolean = FontCatalog.Fonts(fontIndex).StyleId = 0
-        Dim x1, x2, radiusY As Single
+        Dim x1, x2, boxBottom As Single
         Dim mirror, rotate As Boolean
-        Dim y1, centerY, y2 As Single
+        Dim y1, boxTop, y2 As Single
 
         CellBounds.GetCellBounds(cellIndex, fontIndex, x1, y1, x2, y2)
         TransformSettings.GetTransform(cellIndex, fontIndex, flipH, flipV, mirror, turns, rotate)
@@ -238,10 +238,10 @@ MANAGE_ERROR:
         ' The clip bounds are set before rendering so the page redraw stays inside this cell.
         ClipArea.SetBounds(x1, y1, x2, y2)
 
-        Dim radiusX As Single
+        Dim boxRight As Single
         If rotate Then
-            BoundsMath.GetCenter(x1, y1, x2, y2, centerX, centerY, radiusX, radiusY)
-            ScoreUpdater.RotatePoints(centerX, centerY, radiusX, radiusY, flipH, flipV, mirror, turns, ClipRegionHelpers.Outline.XPoints, ClipRegionHelpers.Outline.YPoints)
+            BoundsMath.NormalizeBox(x1, y1, x2, y2, boxLeft, boxTop, boxRight, boxBottom)
+            ScoreUpdater.RotatePoints(boxLeft, boxTop, boxRight, boxBottom, flipH, flipV, mirror, turns, ClipRegionHelpers.Outline.XPoints, ClipRegionHelpers.Outline.YPoints)
         End If
 
         CellBounds.ResetBounds()

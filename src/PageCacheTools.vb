@@ -122,7 +122,7 @@ Module PageCacheTools
 
 	Friend Sub ProcessPageLayout(ByVal pageIndex As Integer, ByVal itemIndex As Integer)
 		Dim flipVertical As Boolean
-		Dim pivotX As Single
+		Dim boxLeft As Single
 		Dim flipHorizontal As Boolean
 		Dim quarterTurns As Integer
 		Dim style As ChartStyles.SeriesStyleArrays
@@ -131,11 +131,11 @@ Module PageCacheTools
 		Dim right As Single
 		Counter.PageCount = Counter.PageCount + 1
 		useDefaultStyle = FontCatalog.Items(itemIndex).StyleId = 0
-		Dim spanY As Single
+		Dim boxBottom As Single
 		Dim swapAxes As Boolean
 		Dim rotate As Boolean
 		Dim top As Single
-		Dim pivotY As Single
+		Dim boxTop As Single
 		Dim bottom As Single
 		CellBounds.GetCellBounds(pageIndex, itemIndex, left, top, right, bottom)
 		TransformSettings.GetTransform(pageIndex, itemIndex, flipHorizontal, flipVertical, swapAxes, quarterTurns, rotate)
@@ -148,10 +148,10 @@ Module PageCacheTools
 			StyleHelpers.ApplyStyle(style, FontCatalog.Items(itemIndex).PrimaryValue, FontCatalog.Items(itemIndex).SecondaryValue)
 		End If
 		ClipArea.SetBounds(left, top, right, bottom)
-		Dim spanX As Single
+		Dim boxRight As Single
 		If rotate Then
-			BoundsMath.GetCenter(left, top, right, bottom, pivotX, pivotY, spanX, spanY)
-			ScoreUpdater.RotatePoints(pivotX, pivotY, spanX, spanY, flipHorizontal, flipVertical, swapAxes, quarterTurns, ClipRegionHelpers.Current.PointsX, ClipRegionHelpers.Current.PointsY)
+			BoundsMath.NormalizeBox(left, top, right, bottom, boxLeft, boxTop, boxRight, boxBottom)
+			ScoreUpdater.RotatePoints(boxLeft, boxTop, boxRight, boxBottom, flipHorizontal, flipVertical, swapAxes, quarterTurns, ClipRegionHelpers.Current.PointsX, ClipRegionHelpers.Current.PointsY)
 		End If
 		CellBounds.ResetBounds()
 		PageRenderer.DrawCell(pageIndex, itemIndex, 1)
