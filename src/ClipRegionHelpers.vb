@@ -827,11 +827,11 @@ Module ClipRegionHelpers
 	Friend HandImageName As String
 	Friend ShowMarker As Boolean
 	Friend UseFirstMarkerSet As Boolean
-	Friend COLORONOFF As Integer
-	Friend Color2OnOffCount As Integer
-	Friend Color1On1Off() As Integer
-	Friend Color0On1Off() As Boolean
-	Friend Color2OnOff() As Integer
+	Friend ObjectColorCount As Integer
+	Friend ThreeStateColorCount As Integer
+	Friend ObjectColorTypes() As Integer
+	Friend UsesSecondColor() As Boolean
+	Friend ObjectColorStates() As Integer
 	Friend VisiblePixelsX() As Integer
 	Friend VisiblePixelsY() As Integer
 	Friend DisplayMode As Integer

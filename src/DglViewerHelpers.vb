@@ -476,13 +476,13 @@ Redraw:
         Dim numObjectColors As Integer
         Dim pageColorsType As Integer = ClipRegionHelpers.CurrentPageColorsType
 
-        ' Types 1, 2 and 4 size the tables by COLORONOFF, and type 3 by COLOR2ONOFF. Any other
+        ' Types 1, 2 and 4 size the tables by ObjectColorCount, and type 3 by ThreeStateColorCount. Any other
         ' type leaves the size 0, so only entry 0 exists.
         If pageColorsType = 1 OrElse pageColorsType = 2 OrElse pageColorsType = 4 Then
-            numObjectColors = ClipRegionHelpers.COLORONOFF
+            numObjectColors = ClipRegionHelpers.ObjectColorCount
         End If
         If pageColorsType = 3 Then
-            numObjectColors = ClipRegionHelpers.Color2OnOffCount
+            numObjectColors = ClipRegionHelpers.ThreeStateColorCount
         End If
 
         ' ReDim drops the previous contents, and entries run from 0 to numObjectColors.
@@ -500,8 +500,8 @@ Redraw:
         If pageColorsType = 1 OrElse pageColorsType = 2 OrElse pageColorsType = 4 Then
 
             For i = 1 To numObjectColors
-                objectColorType = ClipRegionHelpers.Color1On1Off(i)
-                useSecondColor = ClipRegionHelpers.Color0On1Off(i)
+                objectColorType = ClipRegionHelpers.ObjectColorTypes(i)
+                useSecondColor = ClipRegionHelpers.UsesSecondColor(i)
 
                 If objectColorType = 1 Then
                     If useSecondColor = False Then
@@ -542,7 +542,7 @@ Redraw:
 
         If pageColorsType = 3 Then
             For i = 1 To numObjectColors
-                colorState = ClipRegionHelpers.Color2OnOff(i)
+                colorState = ClipRegionHelpers.ObjectColorStates(i)
                 If (colorState = 1) Then
                     foreColor = InvertForeground.Color
                     backColor = InvertBackground.Color
