@@ -332,7 +332,7 @@ Module ClipRegionHelpers
 	Friend IsDragging As Boolean
 	Friend DragMode As Integer
 	Friend IsResizing As Boolean
-	Friend pageHeader As Rectangle
+	Friend PagedToolbarBounds As Rectangle
 	Friend DragRectangle As Rectangle
 	Friend Const NoDrag As Integer = -1
 	Friend DragStartX As Integer

@@ -725,11 +725,11 @@ Partial Friend Class PagedToolbarForm
 		
 		'Downloads the Form to have the newset sizes.
 		'this will be the standard and default resizing
-		NameUtils.PlaceForm(2, 4, Me, ClipRegionHelpers.pageHeader)
+		NameUtils.PlaceForm(2, 4, Me, ClipRegionHelpers.PagedToolbarBounds)
 		
 		'Now let's resize the form and move it from the designer's (0, -10000) to its place
-		Me.Size = ClipRegionHelpers.pageHeader.Size
-		Me.Location = ClipRegionHelpers.pageHeader.Location
+		Me.Size = ClipRegionHelpers.PagedToolbarBounds.Size
+		Me.Location = ClipRegionHelpers.PagedToolbarBounds.Location
 		
 		'here is the fuction that will resize every control in the form.
 		ResizeControls()

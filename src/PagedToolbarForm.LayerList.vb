@@ -409,7 +409,7 @@ Partial Friend Class PagedToolbarForm
 
     Friend Sub HandleResize(ByVal Sender As Object, ByVal e As EventArgs)
         If isLoaded = True Then
-            ClipRegionHelpers.pageHeader.Size = DesktopBounds.Size
+            ClipRegionHelpers.PagedToolbarBounds.Size = DesktopBounds.Size
             ResizeControls()
         End If
     End Sub
