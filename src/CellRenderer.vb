@@ -40,11 +40,11 @@ Module CellRenderer
     ''' How many of the selection flags 1 to PixelCount are checked; the status notice is given
     ''' once all are.
     ''' </summary>
-    Friend Sub GetHostIndex(ByRef hostIndex As Integer)
-        hostIndex = 0
+    Friend Sub CountCheckedItems(ByRef checkedCount As Integer)
+        checkedCount = 0
         If ClipRegionHelpers.Checked Is Nothing Then Exit Sub
         For i As Integer = 1 To Math.Min(ClipRegionHelpers.PixelCount, ClipRegionHelpers.Checked.GetUpperBound(0))
-            If ClipRegionHelpers.Checked(i) Then hostIndex += 1
+            If ClipRegionHelpers.Checked(i) Then checkedCount += 1
         Next
     End Sub
 

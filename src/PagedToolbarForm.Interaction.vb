@@ -463,15 +463,15 @@ Partial Friend Class PagedToolbarForm
 	
 	Friend Sub ShowStatusMessage()
 		
-		Dim hostIndex As Integer
+		Dim checkedCount As Integer
 		Dim title As String
 		Dim wasNotified As Boolean
 		Dim windowCount As Integer = WindowState2.Count
 		
-		CellRenderer.GetHostIndex(hostIndex)
+		CellRenderer.CountCheckedItems(checkedCount)
 		
-		' Notices are considered only when hostIndex equals PixelCount.
-		If hostIndex = ClipRegionHelpers.PixelCount Then
+		' Notices are considered only when checkedCount equals PixelCount.
+		If checkedCount = ClipRegionHelpers.PixelCount Then
 			
 			' Each active slot marks itself notified. wasNotified keeps the earlier flag of the
 			' last active slot in this order.
