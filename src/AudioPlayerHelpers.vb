@@ -58,8 +58,8 @@ Module AudioPlayerHelpers
         FrameStats.Frames = LayoutStats.Passes + FontSettings.Spacing
     End Sub
 
-    Friend Function IsWhitespace(ByVal keyCode As Integer) As Boolean
-        Return keyCode = 32 Or keyCode = 13 Or keyCode = 10
+    Friend Function IsWhitespace(ByVal charCode As Integer) As Boolean
+        Return charCode = 32 Or charCode = 13 Or charCode = 10
     End Function
 
     Friend Sub CloseMedia()
