@@ -389,7 +389,7 @@ Err0:
 
     End Sub
 
-    Friend Sub CollapseOrExpand(ByVal collapse As Boolean, ByVal showSelected As Boolean)
+    Friend Sub EnterLayoutMode(ByVal selectTree As Boolean, ByVal showSelected As Boolean)
 
         TimingState.Clock.SetPaused(True)
         ProjectInfo.ToolBarHost.ContentTree.BeginUpdate()
@@ -404,7 +404,7 @@ Err0:
         WindowState2.Editor.ApplyChanges(False, 0, True, True)
 
         Rules.Apply(1, selectedIndex, 2)
-        If collapse Then ProjectInfo.ToolBarHost.ContentTree.Select()
+        If selectTree Then ProjectInfo.ToolBarHost.ContentTree.Select()
         If showSelected Then MeterView.ShowSelection(1)
 
         If OptionsPanel.Instance IsNot Nothing Then OptionsPanel.Instance.CollapseCheck.Checked = True

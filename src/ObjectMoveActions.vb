@@ -8,7 +8,7 @@ Module ObjectMoveActions
 
     ''' <summary>
     ''' Enters display mode 3 or 4, as AppWindowActions.ShowMainWindow and
-    ''' AudioUtilities.CollapseOrExpand enter the first and second: display flags, redraw, then the
+    ''' AudioUtilities.EnterLayoutMode enter the first and second: display flags, redraw, then the
     ''' mode's rule for the selected item. selectTree gives the item tree the focus (the Enter key
     ''' path); showSelected shows the selection.
     ''' </summary>

@@ -745,7 +745,7 @@ Partial Friend Class PagedToolbarForm
 		
 		If SecondSlot.Active = True Then
 			MainToolBarButton.Pushed = True
-			AudioUtilities.CollapseOrExpand(True, False)
+			AudioUtilities.EnterLayoutMode(True, False)
 		End If
 		
 		If BitmapCache.Active = True Then

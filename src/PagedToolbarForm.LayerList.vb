@@ -138,7 +138,7 @@ Partial Friend Class PagedToolbarForm
                 If MainToolBarButton.Pushed = False Then
                     MainToolBarButton.Pushed = True
                     SetModeItems(True, False, True, True)
-                    AudioUtilities.CollapseOrExpand(True, True)
+                    AudioUtilities.EnterLayoutMode(True, True)
                 End If
             End If
             If toolb Is thirdToolBar Then
@@ -455,7 +455,7 @@ Partial Friend Class PagedToolbarForm
         If e.Button Is MainToolBarButton Then
             If MainToolBarButton.Pushed Then
                 SetModeItems(True, False, True, True)
-                AudioUtilities.CollapseOrExpand(False, True)
+                AudioUtilities.EnterLayoutMode(False, True)
             End If
             If MainToolBarButton.Pushed = False Then
                 MainToolBarButton.Pushed = True
