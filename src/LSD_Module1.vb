@@ -345,10 +345,10 @@ Module LSD_Module1
 
                     If idx = 1 Then
                         StringIO.ReadString(BR, arr.Keys(p_enum))
-                        StringIO.ReadString(BR, arr.Separator)
-                        arr.Sorted = BR.ReadByte()
-                        arr.Reversed = BR.ReadByte()
-                        arr.HighlightIndex = BR.ReadInt16()
+                        StringIO.ReadString(BR, arr.FontName)
+                        arr.Bold = BR.ReadByte()
+                        arr.Italic = BR.ReadByte()
+                        arr.FontSize = BR.ReadInt16()
                         ColorIO.ReadColor(BR, arr.HighlightColor)
                     End If
 

@@ -39,7 +39,7 @@ Module MainFormHelpers
         ' Italic, or Regular.
         With RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex)
 
-            buttonFont = New Font(.Separator, ClipRegionHelpers.TextFontSize, CType(IIf(.Sorted, Drawing.FontStyle.Bold Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular) Or IIf(.Reversed, Drawing.FontStyle.Italic Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular), Drawing.FontStyle))
+            buttonFont = New Font(.FontName, ClipRegionHelpers.TextFontSize, CType(IIf(.Bold, Drawing.FontStyle.Bold Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular) Or IIf(.Italic, Drawing.FontStyle.Italic Or Drawing.FontStyle.Regular, Drawing.FontStyle.Regular), Drawing.FontStyle))
         End With
 
         With TimingState.MainWindow.RepeatButton

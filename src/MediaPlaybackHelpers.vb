@@ -41,11 +41,11 @@ Module MediaPlaybackHelpers
 						' The shared font fields are stored only once, after the first used text
 						' item.
 						If firstItem Then
-							StringIO.ReadString(reader, .Separator)
+							StringIO.ReadString(reader, .FontName)
 
-							.Sorted = reader.ReadByte <> 0
-							.Reversed = reader.ReadByte <> 0
-							.HighlightIndex = reader.ReadInt16
+							.Bold = reader.ReadByte <> 0
+							.Italic = reader.ReadByte <> 0
+							.FontSize = reader.ReadInt16
 
 							ColorIO.ReadColor(reader, .HighlightColor)
 

@@ -49,11 +49,11 @@ Friend Module PlayerUiHelper
 		FontSizing.GetFontSize(styleIndex, 2, fontSize)
 		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, previousButton, RichTextDefaults.Styles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
 		With RichTextDefaults.Styles(styleIndex)
-			TextPainter.DrawText(Gui.StripMnemonics(MessageTexts.PreviousCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, previousButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
+			TextPainter.DrawText(Gui.StripMnemonics(MessageTexts.PreviousCaption), .FontName, fontSize, .Bold, .Italic, .HighlightColor, previousButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
 		System.Windows.Forms.ControlPaint.DrawBorder(ClipRegionHelpers.Graphics2, nextButton, RichTextDefaults.Styles(styleIndex).BorderColor, System.Windows.Forms.ButtonBorderStyle.Outset)
 		With RichTextDefaults.Styles(styleIndex)
-			TextPainter.DrawText(Gui.StripMnemonics(ButtonTexts.NextCaption), .Separator, fontSize, .Sorted, .Reversed, .HighlightColor, nextButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
+			TextPainter.DrawText(Gui.StripMnemonics(ButtonTexts.NextCaption), .FontName, fontSize, .Bold, .Italic, .HighlightColor, nextButton, System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center, textHeight)
 		End With
 		' Hit areas and font size are recorded only while clipping is enabled, otherwise earlier
 		' values stay.

@@ -330,14 +330,14 @@ last:
             area.Top, area.Width - 2, area.Height - 4)
             StyleLoader.LoadStyle(style, RichTextDefaults.Styles(index))
             textStyle = FontStyle.Regular
-            If style.Sorted Then
+            If style.Bold Then
                 textStyle = textStyle Or FontStyle.Bold
             End If
-            If style.Reversed Then
+            If style.Italic Then
                 textStyle = textStyle Or FontStyle.Italic
             End If
             FontSizing.GetFontSize(index, 3, fontSize)
-            textFont = New Font(style.Separator, fontSize, textStyle)
+            textFont = New Font(style.FontName, fontSize, textStyle)
             format = New StringFormat()
             format.Alignment = StringAlignment.Near
             format.LineAlignment = StringAlignment.Near

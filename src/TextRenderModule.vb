@@ -201,16 +201,16 @@ Module TextRenderModule
         Friend DividerY As Integer
         Friend FillMode As Integer
         ''' <summary>
-        ''' SelectedIndex and HighlightIndex start at 0, which is a valid array index and not a
+        ''' SelectedIndex starts at 0, which is a valid array index and not a
         ''' no-selection marker.
         ''' </summary>
         Friend SelectedIndex As Integer
         Friend Selected() As Boolean
         Friend Keys() As String
-        Friend Separator As String
-        Friend Sorted As Boolean
-        Friend Reversed As Boolean
-        Friend HighlightIndex As Integer
+        Friend FontName As String
+        Friend Bold As Boolean
+        Friend Italic As Boolean
+        Friend FontSize As Integer
         Friend HighlightColor As Color
         Friend ItemX() As Integer
         Friend ItemY() As Integer

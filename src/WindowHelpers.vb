@@ -237,14 +237,14 @@ ErrorHandler:
         If ClipRegionHelpers.ActiveMode = 3 Then
             With RichTextDefaults.Styles(intStyle)
                 fstStyle = FontStyle.Regular
-                If .Sorted Then
+                If .Bold Then
                     fstStyle = fstStyle Or FontStyle.Bold
                 End If
-                If .Reversed Then
+                If .Italic Then
                     fstStyle = fstStyle Or FontStyle.Italic
                 End If
-                fntField = New Font(.Separator, ClipRegionHelpers.FieldFontSize, fstStyle)
-                fntButton = New Font(.Separator, ClipRegionHelpers.ButtonFontSize, fstStyle)
+                fntField = New Font(.FontName, ClipRegionHelpers.FieldFontSize, fstStyle)
+                fntButton = New Font(.FontName, ClipRegionHelpers.ButtonFontSize, fstStyle)
             End With
             fntOldField = TimingState.MainWindow.SectionTextBoxes(1).Font
             fntOldButton = TimingState.MainWindow.Buttons(1).Font
