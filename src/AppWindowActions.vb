@@ -48,7 +48,7 @@ Module AppWindowActions
             ProjectInfo.ToolBarHost.ContentTree.Select()
         End If
         If showFirstPage Then
-            ConfigurationHelper.ApplyOptions(1, True)
+            ConfigurationHelper.GoToPage(1, True)
         End If
         If OptionsForm IsNot Nothing Then
             OptionsForm.ShowAllCheckBox.Checked = True

@@ -381,7 +381,7 @@ Err0:
 
         If DrawTileImage.IsSuspended Then
             ScreenUtilities.FindAdjacentTarget(27, target)
-            ConfigurationHelper.ApplyOptions(target, True)
+            ConfigurationHelper.GoToPage(target, True)
         End If
 
         '---

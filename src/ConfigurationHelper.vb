@@ -2,22 +2,22 @@ Imports System.IO
 
 Module ConfigurationHelper
 
-    'apply the chosen option and bring library and playlist up to date
-    Friend Sub ApplyOptions(ByVal optionValue As Integer, ByVal optionFlag As Boolean)
+    'go to the chosen page and bring library and playlist up to date
+    Friend Sub GoToPage(ByVal pageNumber As Integer, ByVal redrawCanvas As Boolean)
 
         Dim playlistChanged As Boolean
         Dim libraryChanged As Boolean
         Dim libraryValue As Integer
         Dim listIndex As Integer
-        Dim optionChanged As Boolean = False
+        Dim pageChanged As Boolean = False
         libraryChanged = False
         playlistChanged = False
 
-        If optionValue <> CellValue.CellText Then
+        If pageNumber <> CellValue.CellText Then
 
             'command
-            LSD_Module1.RefreshViews(optionValue, optionFlag)
-            optionChanged = True
+            LSD_Module1.RefreshViews(pageNumber, redrawCanvas)
+            pageChanged = True
 
         End If
 
@@ -39,7 +39,7 @@ Module ConfigurationHelper
 
         End If
 
-        If optionChanged AndAlso InfoWindows.InfoWindow.TipsPanel.Visible AndAlso ResizeTracker.ActiveDialog Is Nothing Then
+        If pageChanged AndAlso InfoWindows.InfoWindow.TipsPanel.Visible AndAlso ResizeTracker.ActiveDialog Is Nothing Then
 
             'add tips into the info window
             InfoWindows.InfoWindow.ShowTips(True)
@@ -54,7 +54,7 @@ Module ConfigurationHelper
 
         End If
 
-        If optionChanged Then
+        If pageChanged Then
 
             LibraryWriter.SaveLibrary()
             UserSettings.Save()

@@ -87,7 +87,7 @@ Friend Module CursorAndPanelHelper
 		End If
 		ProjectInfo.ToolBarHost.UpdateToolBarStates()
 		If DrawTileImage.IsTiled Then
-			ConfigurationHelper.ApplyOptions(itemIndex, False)
+			ConfigurationHelper.GoToPage(itemIndex, False)
 		End If
 		If DrawTileImage.IsTiled = False Then
 			LSD_Module1.RefreshViews(itemIndex, False)

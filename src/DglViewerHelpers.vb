@@ -391,7 +391,7 @@ ErrorHandler:
                     End If
                     If (ShapeLibraryPaths.ExitRequested = True) Then
                         targetPage = pageNumber - 1
-                        Call ConfigurationHelper.ApplyOptions(targetPage, True)
+                        Call ConfigurationHelper.GoToPage(targetPage, True)
                         GoTo JumpedToPage
                     End If
 
@@ -410,7 +410,7 @@ ErrorHandler:
                         If (InputOverrides.ForceSoftHit = True) Then
                             Call ScreenUtilities.FindAdjacentTarget(28, targetPage)
                         End If
-                        Call ConfigurationHelper.ApplyOptions(targetPage, True)
+                        Call ConfigurationHelper.GoToPage(targetPage, True)
                         GoTo JumpedToPage
                     End If
                     If (ClipRegionHelpers.IsPaused = True) Then

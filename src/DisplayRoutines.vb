@@ -436,7 +436,7 @@ Module DisplayRoutines
 
     Friend Sub ResetPage()
         PageState.CurrentPage = 0
-        ConfigurationHelper.ApplyOptions(PageState.CurrentPage, True)
+        ConfigurationHelper.GoToPage(PageState.CurrentPage, True)
     End Sub
 
     Friend Sub ResetPositions()

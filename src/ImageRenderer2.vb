@@ -48,13 +48,13 @@ Module ImageRenderer2
 					If ShapeLibraryPaths.PreviousRequested Then targetIndex = itemIndex - 1
 					' If both flags are set, this assignment runs last, so the next item wins.
 					If CryptoState.IsCompressed Then targetIndex = itemIndex + 1
-					ConfigurationHelper.ApplyOptions(targetIndex, True)
+					ConfigurationHelper.GoToPage(targetIndex, True)
 					GoTo nextSong
 				End If
 				If ArrowLeftState.IsDown = True OrElse ArrowRightState.IsDown = True Then
 					If ArrowLeftState.IsDown Then ScreenUtilities.FindAdjacentTarget(27, targetIndex)
 					If ArrowRightState.IsDown Then ScreenUtilities.FindAdjacentTarget(28, targetIndex)
-					ConfigurationHelper.ApplyOptions(targetIndex, True)
+					ConfigurationHelper.GoToPage(targetIndex, True)
 					GoTo nextSong
 				End If
 				If SliderState.IsDragging Then
@@ -67,7 +67,7 @@ Module ImageRenderer2
 				End If
 				If CancelState.IsCancelled Then GoTo nextSong
 				If ColorBuffers.ReloadRequested Then
-					ConfigurationHelper.ApplyOptions(itemIndex, True)
+					ConfigurationHelper.GoToPage(itemIndex, True)
 					GoTo nextSong
 				End If
 				' Any change in width, height or zoom forces a layout pass and a playlist reload

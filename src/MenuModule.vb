@@ -84,7 +84,7 @@ Module MenuModule
 				If SessionState.IsFinished Then GoTo endgame
 				If ShapeLibraryPaths.UseDefault Then
 					targetPage = pageIndex - 1
-					Call ConfigurationHelper.ApplyOptions(targetPage, True)
+					Call ConfigurationHelper.GoToPage(targetPage, True)
 					GoTo endrounds
 				End If
 				If CryptoState.IsCompressed Then
@@ -102,7 +102,7 @@ Module MenuModule
 					If NextButton.IsPressed Then
 						Call ScreenUtilities.FindAdjacentTarget(28, targetPage)
 					End If
-					Call ConfigurationHelper.ApplyOptions(targetPage, True)
+					Call ConfigurationHelper.GoToPage(targetPage, True)
 					GoTo endrounds
 				End If
 				

@@ -197,7 +197,7 @@ Friend Module PlayerUiHelper
 		If DrawTileImage.IsTiled Then
 			Dim target As Integer
 			ScreenUtilities.FindAdjacentTarget(28, target)
-			ConfigurationHelper.ApplyOptions(target, True)
+			ConfigurationHelper.GoToPage(target, True)
 		End If
 
 		If DrawTileImage.IsTiled = False Then

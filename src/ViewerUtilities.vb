@@ -355,10 +355,10 @@ ErrorHandler:
                 ProjectInfo.ToolBarHost.ShowStatus(4)
             End If
             If DrawTileImage.UseSecondScreen = True Then
-                ConfigurationHelper.ApplyOptions(1, True)
+                ConfigurationHelper.GoToPage(1, True)
             End If
             If DrawTileImage.UseSecondScreen = False Then
-                ConfigurationHelper.ApplyOptions(1, True)
+                ConfigurationHelper.GoToPage(1, True)
             End If
         End If
     End Sub

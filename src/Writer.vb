@@ -12,10 +12,10 @@ Friend Module Writer
 
 	Friend Sub SetPlaying(ByVal value As Integer)
 		If DrawTileImage.UseConfiguration Then
-			ConfigurationHelper.ApplyOptions(value, False)
+			ConfigurationHelper.GoToPage(value, False)
 		End If
 		If Not DrawTileImage.UseConfiguration Then
-			ConfigurationHelper.ApplyOptions(value, False)
+			ConfigurationHelper.GoToPage(value, False)
 		End If
 	End Sub
 
