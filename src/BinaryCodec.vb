@@ -226,7 +226,7 @@ Module BinaryCodec
         End If
         Delay.Wait(200)
         If Not DrawTileImage.Suspended Then
-            LSD_Module1.RefreshViews(CellValue.CellText, True)
+            LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
         End If
         MainForms.Viewer.CanvasPanel.Visible = True
     End Sub

@@ -1,6 +1,6 @@
 Module CellValue
     Friend Bounds As Rectangle
-    Friend CellText As Integer
+    Friend CurrentPageNumber As Integer
     Friend Codes As Integer()
     Friend LoadErrorId As Integer
     Friend OwnerForm As Rectangle

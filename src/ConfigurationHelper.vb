@@ -13,7 +13,7 @@ Module ConfigurationHelper
         libraryChanged = False
         playlistChanged = False
 
-        If pageNumber <> CellValue.CellText Then
+        If pageNumber <> CellValue.CurrentPageNumber Then
 
             'command
             LSD_Module1.RefreshViews(pageNumber, redrawCanvas)
@@ -22,7 +22,7 @@ Module ConfigurationHelper
         End If
 
         'check the library of the current entry
-        libraryValue = ChartDefaults.Pages(CellValue.CellText).LibraryIndex
+        libraryValue = ChartDefaults.Pages(CellValue.CurrentPageNumber).LibraryIndex
         If libraryValue <> ShapeLibraryPaths.CurrentLibrary Then
 
             LibraryLoader.SelectLibrary(libraryValue)
@@ -202,7 +202,7 @@ Module ConfigurationHelper
         ClipRegionHelpers.EditorWindow = Nothing
 
         If EditorState.Changed Then
-            LSD_Module1.RefreshViews(CellValue.CellText, True)
+            LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
         End If
 
     End Sub

@@ -426,7 +426,7 @@ ErrorHandler:
 
                     If (BufferConfig.HorizontalValue <> TextStyles.PreviousHorizontalValue OrElse VerticalScroll.Value <> ScrollHistory.PreviousVerticalValue OrElse ScrollFlags.IsScrolling <> TimingState.WasScrolling) Then
                         ScrollSync.StoreScrollPositions()
-                        LSD_Module1.RefreshViews(CellValue.CellText, True)
+                        LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
                     End If
 
                     If (TableDefaults.StopRequested = True) Then

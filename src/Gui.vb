@@ -47,7 +47,7 @@ Module Gui
             .ToolPanel.AutoScrollPosition = New System.Drawing.Point(0, .Preview.Top - .ToolPanel.AutoScrollPosition.Y)
         End With
 
-        If DrawTileImage.IsActive Then ConfigurationHelper.GoToPage(CellValue.CellText - 1, True)
+        If DrawTileImage.IsActive Then ConfigurationHelper.GoToPage(CellValue.CurrentPageNumber - 1, True)
 
         If Not DrawTileImage.IsActive Then ShapeLibraryPaths.NeedsReload = True
     End Sub

@@ -74,7 +74,7 @@ Module ImageRenderer2
 				' before playback is checked.
 				If BufferConfig.RequestedWidth <> TextStyles.CurrentWidth OrElse SizeConfig.RequestedHeight <> SizeState.CurrentHeight OrElse ZoomConfig.RequestedZoom <> TimingState.CurrentZoom Then
 					LayoutManager.RecalculateLayout()
-					LSD_Module1.RefreshViews(CellValue.CellText, True)
+					LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
 				End If
 				If AppOptions.Volume <> VolumeState.AppliedVolume Then LayerPainter.ApplyVolume(position, 2)
 				TimingState.MainWindow.UpdateButtons()

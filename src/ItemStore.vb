@@ -21,7 +21,7 @@ Module ItemStore
         If Not IO.File.Exists(ClipRegionHelpers.ClipPaths(itemId)) Then Exit Sub
         If Items Is Nothing OrElse Items.Length <= itemId Then ReDim Preserve Items(itemId)
         Items(itemId).ImageName = ClipRegionHelpers.ClipImages(itemId)
-        If pageIndex <> -1 Then CellValue.CellText = pageIndex
+        If pageIndex <> -1 Then CellValue.CurrentPageNumber = pageIndex
         If position <> -1 Then ListCache.TopIndex = position
         ClipRegionHelpers.SelectedIndex = itemId
         ClipRegionHelpers.HasSelection = True

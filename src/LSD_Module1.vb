@@ -13,7 +13,7 @@ Module LSD_Module1
     ''' </summary>
     Sub RefreshViews(ByVal newText As Integer, ByVal redrawCanvas As Boolean)
 
-        CellValue.CellText = newText
+        CellValue.CurrentPageNumber = newText
 
         If ToolBarState.IsOpen() Then
             With ProjectInfo.ToolBarHost

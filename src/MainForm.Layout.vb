@@ -69,7 +69,7 @@ Partial Friend Class MainForm
 
         'Select the whole sentence the current word belongs to
         With NotesTextBox
-            wordNumber = CellValue.CellText
+            wordNumber = CellValue.CurrentPageNumber
             selectionStart = ChartDefaults.Words(wordNumber).Start
             ' The last word has no successor, so its selection runs to the end of the text.
             ' Example: starts 0, 12 and 30 with WordCount 3 select 12 to 30 for word 2, and 30 to

@@ -369,7 +369,7 @@ Partial Friend Class MainForm2
         RulerHeight = RulerPanel.Height
         MaxPreviewWidth = QuaternaryPanel.ClientSize.Width - RulerWidth - 8
         MaxPreviewHeight = QuaternaryPanel.ClientSize.Height - RulerHeight - 8
-        BorderWidth = CellValue.CellText
+        BorderWidth = CellValue.CurrentPageNumber
         PageTotal = PageNavigation.PageTotal
 
         LoadInstalledPrinters(cancel)

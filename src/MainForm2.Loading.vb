@@ -424,7 +424,7 @@ Failed:
 		Dim clip As Region
 		Dim i As Integer
 		Dim j As Integer
-		For i = 1 To ChartDefaults.Pages(CellValue.CellText).SeriesCount
+		For i = 1 To ChartDefaults.Pages(CellValue.CurrentPageNumber).SeriesCount
 			SeriesPainter.ClearSeries(i)
 		Next
 		RegionPainter.Prepare(5, EditorState.CurrentStyle)

@@ -94,7 +94,7 @@ Partial Friend Class MainForm2
 
         Dim caption As String
         caption = System.IO.Path.GetFileNameWithoutExtension(ScaleTracker.CurrentFile) & vbCrLf &
-            ExportState.PageTitle & vbCrLf & TooltipText & Space(1) & CellValue.CellText.ToString()
+            ExportState.PageTitle & vbCrLf & TooltipText & Space(1) & CellValue.CurrentPageNumber.ToString()
         Dim fontSize As Single
         If canvas Is Graphics Then
             fontSize = 7

@@ -123,7 +123,7 @@ Module MenuModule
 				' its saved value.
 				If BufferConfig.CurrentWidth <> TextStyles.SavedWidth Or WindowLayout.CurrentHeight <> LayoutCache.SavedHeight Or ViewState.CurrentZoom <> TimingState.SavedZoom Then
 					Call LayoutManager.RecalculateLayout()
-					Call LSD_Module1.RefreshViews(CellValue.CellText, True)
+					Call LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
 				End If
 				
 				If AppState.Mode <> 3 Then GoTo skiperror

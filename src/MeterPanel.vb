@@ -76,7 +76,7 @@ Partial Friend Class MeterPanel
 			CurrentValue = frameTick.Level
 		End If
 		If meterKind = 23 Then
-			CurrentValue = CellValue.CellText
+			CurrentValue = CellValue.CurrentPageNumber
 		End If
 		If meterKind = 24 Then
 			CurrentValue = frameTick.Level

@@ -38,7 +38,7 @@ Friend Class PreviewForm
 
     ''' <summary>
     ''' A press on the page meter shows the page under the knob; a drag goes on to the next
-    ''' page under it; the release makes the last one the current page (CellValue.CellText).
+    ''' page under it; the release makes the last one the current page (CellValue.CurrentPageNumber).
     ''' </summary>
     Friend Sub PreviewPage(ByVal page As Integer)
         PendingPage = page
@@ -51,7 +51,7 @@ Friend Class PreviewForm
     End Sub
 
     Friend Sub CommitPage()
-        If PendingPage > 0 Then CellValue.CellText = PendingPage
+        If PendingPage > 0 Then CellValue.CurrentPageNumber = PendingPage
         PendingPage = 0
         Me.Invalidate()
     End Sub

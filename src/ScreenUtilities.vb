@@ -67,12 +67,12 @@ Friend Module ScreenUtilities
     Friend Sub FindAdjacentTarget(ByVal direction As Integer, ByRef target As Integer)
         Dim endRow As Integer, stepValue As Integer, startRow As Integer
         If direction = 27 Then
-            startRow = ChartDefaults.Pages(CellValue.CellText - 1).LastRow
+            startRow = ChartDefaults.Pages(CellValue.CurrentPageNumber - 1).LastRow
             endRow = ChartDefaults.Pages(PageRange.FirstPage).FirstRow
             stepValue = -1
         End If
         If direction = 28 Then
-            startRow = ChartDefaults.Pages(CellValue.CellText + 1).FirstRow
+            startRow = ChartDefaults.Pages(CellValue.CurrentPageNumber + 1).FirstRow
             endRow = ChartDefaults.Pages(MeasurementSet.SampleIndex).LastRow
             stepValue = 1
         End If

@@ -124,7 +124,7 @@ Friend Class SessionInitializer
         CurrentItem.Title = ""
         CurrentPage.Index = -1
         CryptoKeys.PendingKey = ""
-        CellValue.CellText = -1
+        CellValue.CurrentPageNumber = -1
         ShapeLibraryPaths.SelectedIndex = -1
         frameTick.CurrentFrame = -1
     End Sub

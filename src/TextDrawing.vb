@@ -229,7 +229,7 @@ Friend Module TextDrawing
             MsgBox(message, style)
             Return
         End If
-        title = "  -  " & CallCounter.ReportTitle & " " & CellValue.CellText.ToString()
+        title = "  -  " & CallCounter.ReportTitle & " " & CellValue.CurrentPageNumber.ToString()
         ' The document title is cut so that title plus suffix fit in 40 characters. For example, a
         ' 12-character suffix leaves room for 28. A suffix over 40 characters leaves no room, so
         ' the document title is left out.

@@ -105,14 +105,14 @@ Partial Friend Class ToolBarHostForm
 
         ' -1 marks a cell with no number. The area is cleared to the preview's own back colour
         ' instead of drawn.
-        If CellValue.CellText = -1 Then
+        If CellValue.CurrentPageNumber = -1 Then
             Canvas.Clear(Preview.BackColor)
         End If
 
         Dim textColor As Color
-        If CellValue.CellText <> -1 Then
+        If CellValue.CurrentPageNumber <> -1 Then
             Dim textBrush As SolidBrush
-            Dim cellText As String = CellValue.CellText.ToString()
+            Dim cellText As String = CellValue.CurrentPageNumber.ToString()
             cellRect = Preview.ClientRectangle
             textFormat = New StringFormat()
             textFormat.Alignment = StringAlignment.Center

@@ -27,7 +27,7 @@ Friend Module ViewerUtilities
             Case 86, 87, 88 : PrintCommands.Print()
             Case 47, 48 : AudioPlayback.Play()
             Case 90, 91 : ViewCommands.Execute()
-            Case 49, 50, 54 : LSD_Module1.RefreshViews(CellValue.CellText, True)
+            Case 49, 50, 54 : LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
         End Select
     End Sub
 

@@ -89,7 +89,7 @@ Public Class MeterPanelTests
             Assert.Equal(1, ProjectInfo.Viewer.PendingPage)
             meter.HandleMouseMove(meter.Track, Press(rightEnd, 22))
             meter.HandleMouseUp(meter.Track, Press(rightEnd, 22))
-            Assert.Equal(10, CellValue.CellText)
+            Assert.Equal(10, CellValue.CurrentPageNumber)
         Finally
             TimingState.MainWindow.Dispose()
         End Try

@@ -24,7 +24,7 @@ Public Class SummaryFormTests
             ValidationState.Messages(50) = ""
             DocumentInfo.Title = "Song"
             CallCounter.ReportTitle = "Summary of the selected cells on this page"
-            CellValue.CellText = 7
+            CellValue.CurrentPageNumber = 7
             Dim header As String = Nothing
             Dim answer As New Timer With {.Interval = 100}
             AddHandler answer.Tick, Sub()
