@@ -8,12 +8,12 @@ Module LSD_Module1
 #Region "View refresh"
 
     ''' <summary>
-    ''' Stores the new text value, repaints whichever preview windows are open, then redraws the
+    ''' Stores the new page number, repaints whichever preview windows are open, then redraws the
     ''' main canvas. With redrawCanvas False the canvas is redrawn only while the preview is open.
     ''' </summary>
-    Sub RefreshViews(ByVal newText As Integer, ByVal redrawCanvas As Boolean)
+    Sub RefreshViews(ByVal page As Integer, ByVal redrawCanvas As Boolean)
 
-        CellValue.CurrentPageNumber = newText
+        CellValue.CurrentPageNumber = page
 
         If ToolBarState.IsOpen() Then
             With ProjectInfo.ToolBarHost
