@@ -329,7 +329,6 @@ MANAGE_ERROR:
     Friend Sub GetPlaybackPosition(ByRef position As Integer)
 
         Dim tickCount As Integer
-        Dim seconds As Double
         Dim ratio As Single
         Dim wholeSeconds As Integer
 
@@ -338,8 +337,7 @@ MANAGE_ERROR:
         Counters.Ticks = tickCount + 1
         ' currentPosition is in seconds, and CInt rounds to the nearest whole second with ties to
         ' even. For example, 12.5 becomes 12 and 13.5 becomes 14.
-        seconds = CInt(TimingState.PlayerForm.MediaPlayer.Ctlcontrols.currentPosition)
-        wholeSeconds = CInt(seconds)
+        wholeSeconds = CInt(TimingState.PlayerForm.MediaPlayer.Ctlcontrols.currentPosition)
         position = MediaPlaybackHelpers.ScaleByThousandth(wholeSeconds, PlaybackState.StartOffset)
 
     End Sub

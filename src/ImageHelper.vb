@@ -12,7 +12,7 @@ Module ImageHelper
     End Sub
 
     Friend Sub CreateDrawingCanvas()
-        Dim canvasWidth As Integer = 0&, canvasHeight As Integer = 0&
+        Dim canvasWidth As Integer = 0, canvasHeight As Integer = 0
 
         '-----------------------------------------------
         ' MAKE NEW IMAGE THE SIZE OF THE DRAWING AREA
@@ -72,9 +72,9 @@ Module ImageHelper
     End Sub
 
     Friend Sub DrawImageFitted(ByVal targetRect As Rectangle, ByVal sourceImage As Image)
-        Dim drawX As Integer = 0&, drawY As Integer = 0&
+        Dim drawX As Integer = 0, drawY As Integer = 0
         ' The "/" operator here is floating-point division, so the ratios keep their fractions.
-        Dim imageWidth As Integer = sourceImage.Width, imageHeight As Integer = sourceImage.Height, ratioX As Single = targetRect.Width / imageWidth, ratioY As Single = targetRect.Height / imageHeight, scale As Single = 0&
+        Dim imageWidth As Integer = sourceImage.Width, imageHeight As Integer = sourceImage.Height, ratioX As Single = targetRect.Width / imageWidth, ratioY As Single = targetRect.Height / imageHeight, scale As Single = 0
         ' we want to fit "the whole thing" into the rectangle
         ' so we want the whole image to fit in both directions
         '  so it will be squished into the smallest of the two ratios
