@@ -234,7 +234,7 @@ MatchFound:
         ScoreUpdater.SetFlagForCode(StatusCodes.Current)
         StatusLine.Update(2, TitleInfo.Caption, PositionInfo.Text, LengthInfo.Text, ClosingCounter.Summary, RateInfo.Text)
         If AutoPlay.IsEnabled Then
-            PlayerCommands.Send(3)
+            PlayerCommands.Send(WMPLib.WMPPlayState.wmppsPlaying)
             MenuState.SetChecked(MenuCommands.Play, True)
         End If
     End Sub
