@@ -7,8 +7,8 @@ Module ImageHelper
     ' subroutines for calling specific API calls
     ' -------------------------------------
 
-    Friend Sub CallEscape(ByVal value1 As Integer, ByVal value2 As Integer, ByVal mouseX As Integer, ByVal pageIndex As Integer)
-        GraphicsApi.Escape(90, value1, value2, mouseX, pageIndex)
+    Friend Sub CallEscape(ByVal escapeCode As Integer, ByVal inputSize As Integer, ByVal inputData As Integer, ByVal outputData As Integer)
+        GraphicsApi.Escape(90, escapeCode, inputSize, inputData, outputData)
     End Sub
 
     Friend Sub CreateDrawingCanvas()
