@@ -1,4 +1,4 @@
 Module DocumentExportOptions
-    Friend Count2 As Integer
+    Friend DeselectCount As Integer
     Friend ExportedPages As Integer
 End Module

@@ -306,7 +306,7 @@ Module RegionPainter
     ''' </summary>
     Friend Sub Deselect(ByVal kind As Integer, ByVal id As Integer)
         Dim inTable As Boolean
-        DocumentExportOptions.Count2 += 1
+        DocumentExportOptions.DeselectCount += 1
         Dim index, remaining As Integer
         Dim items As Array
         Select Case kind
