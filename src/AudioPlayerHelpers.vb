@@ -154,6 +154,6 @@ Module AudioPlayerHelpers
         TimingState.MainWindow.MediaPlayer.URL = PlaybackState.CurrentFile
         SplashState.IsVisible = True
 
-        ImageEffects.ApplyTransition(1, AudioChannels.Effects)
+        ImageEffects.ApplyPlayerSetting(1, AudioChannels.Effects)
     End Sub
 End Module

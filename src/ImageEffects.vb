@@ -50,7 +50,7 @@ Friend Module ImageEffects
         value = TableData.Values(index)
     End Sub
 
-    Friend Sub ApplyTransition(ByVal mode As Integer, ByVal amount As Single)
+    Friend Sub ApplyPlayerSetting(ByVal mode As Integer, ByVal amount As Single)
         ' The flag stays set while either setting is applied. Modes other than 1 and 2 only toggle
         ' it.
         LayoutDefaults.Updating = True

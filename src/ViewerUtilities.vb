@@ -109,7 +109,7 @@ Friend Module ViewerUtilities
     Friend Sub SetScale(ByVal scaleIndex As Integer)
         ClipRegionHelpers.SelectedScale = scaleIndex
         ZoomState.CurrentScale = ClipRegionHelpers.ZoomLevels(ClipRegionHelpers.SelectedScale - 1)
-        ImageEffects.ApplyTransition(2, ZoomState.CurrentScale)
+        ImageEffects.ApplyPlayerSetting(2, ZoomState.CurrentScale)
         ' The zoom level is clamped to 1..21. For example, a scale of 2 with ZoomBase 12 gives 24,
         ' which is stored as 21.
         ClipRegionHelpers.ZoomLevel = ZoomState.CurrentScale * ClipRegionHelpers.ZoomBase
