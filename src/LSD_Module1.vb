@@ -311,71 +311,71 @@ Module LSD_Module1
     ''' then, if it is nonzero, fields that depend on the version. Any other version reads only
     ''' value, min and max. Sub-version and the second field are always set to 2.
     ''' </summary>
-    Sub ReadLyrProps(ByVal BR As System.IO.BinaryReader, ByRef arr As TextRenderModule.ControlStyle)
+    Sub ReadLyrProps(ByVal reader As System.IO.BinaryReader, ByRef style As TextRenderModule.ControlStyle)
 
-        Dim retval As Boolean
-        Dim idx As Integer
-        Dim n As Integer
+        Dim isPresent As Boolean
+        Dim entry As Integer
+        Dim entryCount As Integer
         Dim version As Integer
-        Dim p_enum As Integer
+        Dim propertyIndex As Integer
 
-        n = 10
+        entryCount = 10
 
-        version = BR.ReadByte()
-        arr.DividerY = version
-        arr.FillMode = 2
-        arr.SelectedIndex = 2
+        version = reader.ReadByte()
+        style.DividerY = version
+        style.FillMode = 2
+        style.SelectedIndex = 2
 
-        For idx = 1 To n
+        For entry = 1 To entryCount
 
-            If idx = 1 Then
-                p_enum = idx
+            If entry = 1 Then
+                propertyIndex = entry
             End If
 
-            If idx >= 2 Then
-                p_enum = 11 + (idx - 2)
+            If entry >= 2 Then
+                propertyIndex = 11 + (entry - 2)
             End If
 
             ' Under Option Strict Off, any nonzero byte converts to True.
-            retval = BR.ReadByte()
-            arr.Selected(p_enum) = retval
+            isPresent = reader.ReadByte()
+            style.Selected(propertyIndex) = isPresent
 
-            If retval Then
+            If isPresent Then
                 If version = 1 Or version = 3 Then
 
-                    If idx = 1 Then
-                        StringIO.ReadString(BR, arr.Keys(p_enum))
-                        StringIO.ReadString(BR, arr.FontName)
-                        arr.Bold = BR.ReadByte()
-                        arr.Italic = BR.ReadByte()
-                        arr.FontSize = BR.ReadInt16()
-                        ColorIO.ReadColor(BR, arr.HighlightColor)
+                    If entry = 1 Then
+                        StringIO.ReadString(reader, style.Keys(propertyIndex))
+                        StringIO.ReadString(reader, style.FontName)
+                        style.Bold = reader.ReadByte()
+                        style.Italic = reader.ReadByte()
+                        style.FontSize = reader.ReadInt16()
+                        ColorIO.ReadColor(reader, style.HighlightColor)
                     End If
 
                 End If
 
-                If version = 1 And idx > 1 Then
-                    StringIO.ReadString(BR, arr.Keys(p_enum))
+                If version = 1 And entry > 1 Then
+                    StringIO.ReadString(reader, style.Keys(propertyIndex))
                 End If
 
-                If version = 3 And idx = 2 Then
-                    arr.Keys(p_enum) = ""
+                If version = 3 And entry = 2 Then
+                    style.Keys(propertyIndex) = ""
                 End If
 
                 If version = 2 Or version = 4 Then
-                    arr.ItemX(p_enum) = BR.ReadByte()
-                    arr.ItemY(p_enum) = BR.ReadInt16()
-                    arr.ItemWidths(p_enum) = BR.ReadSingle()
-                    arr.ItemHeights(p_enum) = BR.ReadSingle()
+                    style.ItemX(propertyIndex) = reader.ReadByte()
+                    style.ItemY(propertyIndex) = reader.ReadInt16()
+                    style.ItemWidths(propertyIndex) = reader.ReadSingle()
+                    style.ItemHeights(propertyIndex) = reader.ReadSingle()
                 End If
 
                 If version = 1 Or version = 2 Then
-                    StringIO.ReadString(BR, arr.Captions(p_enum))
+                    StringIO.ReadString(reader, style.Captions(propertyIndex))
                 End If
 
-                StringIO.ReadString(BR, arr.Tooltips(p_enum))
-                arr.ColorIndexes(p_enum) = BR.ReadInt16()
-                arr.ImageIndexes(p_enum) = BR.ReadInt16()
+                StringIO.ReadString(reader, style.Tooltips(propertyIndex))
+                style.ColorIndexes(propertyIndex) = reader.ReadInt16()
+                style.ImageIndexes(propertyIndex) = reader.ReadInt16()
             End If
 
         Next
