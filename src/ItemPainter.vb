@@ -40,8 +40,7 @@ Module ItemPainter
     End Sub
 
     Sub DrawColoredRect(ByVal index As Integer, ByVal outerRect As Rectangle, ByVal innerRect As Rectangle)
-        Dim color As Color = TableDefaults.Columns(index).AxisColor
-        RectPainter.FillBetween(color, outerRect, innerRect)
+        RectPainter.FillBetween(TableDefaults.Columns(index).AxisColor, outerRect, innerRect)
     End Sub
 
     ''' <summary>
