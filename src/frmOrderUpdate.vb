@@ -28,7 +28,7 @@ Friend Class frmOrderUpdate
     Friend CodeI As String = "a8f744cdcb39"
     Friend FocusedControl As System.Windows.Forms.Control
     Friend Const ThirdIconIndex As Integer = 4
-    Friend ShowTips As Int32 = 0
+    Friend ActivationState As Int32 = 0
     Friend StageText As String = "38201fc52f7d94"
     Friend FlagMessage As String
     Friend HashText As String = "db49039e1"
@@ -209,11 +209,11 @@ Friend Class frmOrderUpdate
     ''' as an idle ShadowPanel, are skipped, and a miss clears the highlight. Coordinates are in the
     ''' owner's client space, as Form_MouseMove passes them.
     ''' </summary>
-    Friend Sub HighlightAt(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub HighlightAt(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal mouseY As Integer)
 
         For Each ctl As Control In controls
             If ctl.Visible Then
-                If ctl.Bounds.Contains(mouseX, pageIndex) Then
+                If ctl.Bounds.Contains(mouseX, mouseY) Then
                     ShowToolBarIcon(ctl)
                     Exit Sub
                 End If
@@ -227,7 +227,7 @@ Friend Class frmOrderUpdate
         ClearHighlight()
     End Sub
 
-    Friend Sub Paused(ByVal Sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Friend Sub Form_Paint(ByVal Sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         DrawFocusFrames(e.Graphics, Sender)
     End Sub
 
@@ -414,7 +414,7 @@ Friend Class frmOrderUpdate
 
         ' A countdown starts only if ClipRegionHelpers.IsActive is already set when the form is
         ' set up.
-        If ClipRegionHelpers.IsActive Then RetryCount()
+        If ClipRegionHelpers.IsActive Then StartCountdown()
     End Sub
     Friend Sub ToolBar_ButtonClick(ByVal Sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles TopToolBar.ButtonClick, SecondToolBar.ButtonClick, ThirdToolBar.ButtonClick, FourthToolBar.ButtonClick
         ChooseButton(e.Button)
@@ -440,11 +440,11 @@ Friend Class frmOrderUpdate
 
         If IsBusy = True Then
 
-            ' ShowTips works as a run-once flag. Focus selection, re-enabling and moving to the
+            ' ActivationState works as a run-once flag. Focus selection, re-enabling and moving to the
             ' saved location happen only on the first activation, not each time the dialog regains
             ' focus.
-            If ShowTips = 0 Then
-                ShowTips = 1
+            If ActivationState = 0 Then
+                ActivationState = 1
 
                 Me.Enabled = True
 
@@ -490,7 +490,7 @@ Friend Class frmOrderUpdate
 
     End Sub
 
-    Friend Sub RetryCount()
+    Friend Sub StartCountdown()
         FontSettings.InitCount += +1
         ' CurrentTick is set equal to StartTick so a paint before the first tick shows zero
         ' elapsed time.
@@ -506,13 +506,13 @@ Friend Class frmOrderUpdate
 
         Dim imageIndex As Integer
         If ctrl Is TopToolBar Then
-            imageIndex = 0
+            imageIndex = FirstIcon
         ElseIf ctrl Is SecondToolBar Then
-            imageIndex = 2
+            imageIndex = SecondIcon
         ElseIf ctrl Is ThirdToolBar Then
-            imageIndex = 4
+            imageIndex = ThirdIcon
         ElseIf ctrl Is FourthToolBar Then
-            imageIndex = 6
+            imageIndex = FourthIcon
         End If
 
         ' This is the same +1 rule as UpdateButtons: odd indices are the disabled images.
