@@ -230,7 +230,7 @@ MANAGE_ERROR:
         ' A StyleId of 0 means the default style, which is reset instead of scaled by the font's
         ' size and weight.
         If isDefault Then
-            WindowUtilities.ResetState(styles)
+            WindowUtilities.SetCurrentStyles(styles)
         End If
         If Not isDefault Then
             StyleHelpers.ApplyStyle(styles, FontCatalog.Fonts(fontIndex).Size, FontCatalog.Fonts(fontIndex).Weight)

@@ -257,10 +257,10 @@ Module DisplayRoutines
                         End If
 
                         If glyphFound Then
-                            WindowUtilities.ResetState(GlyphHeights.Outlines(glyphIndex))
+                            WindowUtilities.SetCurrentStyles(GlyphHeights.Outlines(glyphIndex))
                         End If
                         If Not glyphFound Then
-                            WindowUtilities.ResetState(ClipRegionHelpers.DefaultOutline)
+                            WindowUtilities.SetCurrentStyles(ClipRegionHelpers.DefaultOutline)
                         End If
                         GlyphPlacer.PlaceGlyph(glyphX, glyphY, glyphWidth, glyphHeight)
                         OutlineTransform.Apply()
@@ -367,10 +367,10 @@ Module DisplayRoutines
                                 End If
 
                                 If glyphFound Then
-                                    WindowUtilities.ResetState(GlyphHeights.Outlines(glyphIndex))
+                                    WindowUtilities.SetCurrentStyles(GlyphHeights.Outlines(glyphIndex))
                                 End If
                                 If Not glyphFound Then
-                                    WindowUtilities.ResetState(ClipRegionHelpers.DefaultOutline)
+                                    WindowUtilities.SetCurrentStyles(ClipRegionHelpers.DefaultOutline)
                                 End If
                                 GlyphPlacer.PlaceGlyph(glyphX, glyphY, glyphWidth, glyphHeight)
                                 If useTransform Then
@@ -401,7 +401,7 @@ Module DisplayRoutines
         ' When no glyph was drawn, a 10 × 1 cursor outline is placed at the text origin, so an
         ' empty cell still gets an outline and a layout.
         If firstGlyph Then
-            WindowUtilities.ResetState(ClipRegionHelpers.CursorOutline)
+            WindowUtilities.SetCurrentStyles(ClipRegionHelpers.CursorOutline)
             glyphX = originX
             glyphY = originY
             glyphWidth = 10.0F

@@ -142,7 +142,7 @@ Module PageCacheTools
 		StyleHelpers.CopyStyles(style, GlyphAdvance.Styles(FontCatalog.Items(itemIndex).StyleId))
 		' StyleId 0 means the style is reset, not applied from the item's values.
 		If useDefaultStyle Then
-			WindowUtilities.ResetState(style)
+			WindowUtilities.SetCurrentStyles(style)
 		End If
 		If Not useDefaultStyle Then
 			StyleHelpers.ApplyStyle(style, FontCatalog.Items(itemIndex).PrimaryValue, FontCatalog.Items(itemIndex).SecondaryValue)

@@ -14,7 +14,7 @@ Partial Module StyleHelpers
 
     ''' <summary>
     ''' Loads styles as the current outline (ClipRegionHelpers.DefaultStyles), as
-    ''' WindowUtilities.ResetState does, with its marker sizes scaled by size and its line widths by
+    ''' WindowUtilities.SetCurrentStyles does, with its marker sizes scaled by size and its line widths by
     ''' weight; styles itself is left as it was.
     ''' </summary>
     Friend Sub ApplyStyle(ByVal styles As ChartStyles.SeriesStyleArrays, ByVal size As Single, ByVal weight As Single)

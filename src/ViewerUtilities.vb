@@ -25,7 +25,7 @@ Friend Module ViewerUtilities
             Case 22 : PageCacheTools.MoveScrollPosition(CommandState.CurrentValue)
             Case 85 : AudioUtilities.ExpandItems()
             Case 86, 87, 88 : PrintCommands.Print()
-            Case 47, 48 : AudioPlayback.Play()
+            Case MenuCommands.Play, 48 : AudioPlayback.Play()
             Case 90, 91 : ViewCommands.Execute()
             Case 49, 50, 54 : LSD_Module1.RefreshViews(CellValue.CurrentPageNumber, True)
         End Select
@@ -318,20 +318,20 @@ ErrorHandler:
         Next
     End Sub
 
-    Friend Sub ApplyClipRegion(ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub ApplyClipRegion(ByVal x As Integer, ByVal y As Integer)
         Dim region As System.Drawing.Region
         region = New System.Drawing.Region()
         ' The region starts empty, so only the base area and the page area are invalidated.
         region.MakeEmpty()
         ClipBuilder.AddBaseArea(region)
-        PageClipper.AddPageArea(mouseX, pageIndex, region)
+        PageClipper.AddPageArea(x, y, region)
         FrameLayout.RefreshRegion(region)
         region.Dispose()
         region = Nothing
     End Sub
 
-    Friend Sub ResetZoom()
-        WindowUtilities.GrowVisitedFlags(0)
+    Friend Sub ClearVisitedFlags()
+        WindowUtilities.AllocateVisitedFlags(0)
     End Sub
 
     Friend Sub SelectTreeNode(ByVal nodeKey As String, ByVal nodeLevel As Integer, ByVal nodeText As String)

@@ -1,16 +1,16 @@
 Friend Module WindowUtilities
     Friend Sub ConfigureScrollBar(ByVal scrollBar As System.Windows.Forms.ScrollBar)
-        Dim bytAvancerHorz As Integer
-        Dim bytHauteurScroll As Integer
+        Dim smallChange As Integer
+        Dim largeChange As Integer
 
-        bytAvancerHorz = 1
-        bytHauteurScroll = 10
+        smallChange = 1
+        largeChange = 10
 
         With scrollBar
             .Minimum = ScrollLimits.Minimum
-            .Maximum = SelectionBounds.RowCount + bytHauteurScroll - 1
-            .SmallChange = bytAvancerHorz
-            .LargeChange = bytHauteurScroll
+            .Maximum = SelectionBounds.RowCount + largeChange - 1
+            .SmallChange = smallChange
+            .LargeChange = largeChange
 
             ' Maximum is RowCount plus LargeChange minus 1, so the highest value reachable by
             ' scrolling is RowCount (e.g. 50 rows, LargeChange 10 gives Maximum 59 and top value
@@ -24,27 +24,27 @@ Friend Module WindowUtilities
     End Sub
 
     Friend Sub ScaleAndClamp(ByVal index As Integer, ByVal value As Integer, ByRef result As Integer, ByVal minimum As Integer)
-        Dim bytAvancerHorz, bytID As Integer
+        Dim scaleMode, metricIndex As Integer
 
         With FontCatalog.PenStyles(index)
-            bytAvancerHorz = .ScaleMode
-            bytID = .MetricIndex
+            scaleMode = .ScaleMode
+            metricIndex = .MetricIndex
         End With
 
         ' Mode 1 scales by the metric width, e.g. value 200, width 3, UnitSize 100 gives 6. Any
         ' other mode leaves the caller's result unchanged, and the minimum still applies.
-        If bytAvancerHorz = 1 Then result = CInt(CSng(value * FontCatalog.Metrics(bytID).Width / ClipRegionHelpers.UnitSize))
-        If bytAvancerHorz = 2 Then result = CInt(CSng(value / ClipRegionHelpers.UnitSize))
+        If scaleMode = 1 Then result = CInt(CSng(value * FontCatalog.Metrics(metricIndex).Width / ClipRegionHelpers.UnitSize))
+        If scaleMode = 2 Then result = CInt(CSng(value / ClipRegionHelpers.UnitSize))
         If result < minimum Then result = minimum
     End Sub
 
-    Friend Sub ResetState(ByRef styles As ChartStyles.SeriesStyleArrays)
+    Friend Sub SetCurrentStyles(ByRef styles As ChartStyles.SeriesStyleArrays)
 
         StyleHelpers.CopyStyles(ClipRegionHelpers.DefaultStyles, styles)
 
     End Sub
 
-    Friend Sub GrowVisitedFlags(ByVal upperBound As Integer)
+    Friend Sub AllocateVisitedFlags(ByVal upperBound As Integer)
 
         ReDim ClipRegionHelpers.VisitedFlags(upperBound)
 
