@@ -175,7 +175,7 @@ ErrorHandler:
         ErrorLog.Record()
         Resume Cleanup
     End Sub
-    Sub MeasureTextHeight(ByVal text As String, _
+    Sub DrawAndMeasureText(ByVal text As String, _
     ByVal textFont As Font, _
     ByVal textColor As Color, _
     ByVal bounds As RectangleF, _
@@ -426,7 +426,7 @@ columnsFound:
                 If ItemFilter.HasText(style, itemIndex) Then
                     itemText = prefixes(prefixIndex) & style.Tooltips(itemIndex)
                     Do
-                        MeasureTextHeight(itemText, textFont, style.HighlightColor, cell, format, textHeight, charsFitted)
+                        DrawAndMeasureText(itemText, textFont, style.HighlightColor, cell, format, textHeight, charsFitted)
                         If ClipRegionHelpers.clipEnabled Then
                             RectConverter.ToRectangle(cell, itemRect)
                             itemRect.Height = CInt(textHeight)

@@ -10,7 +10,7 @@ Friend Module Writer
 		ReDim Preserve caps(upperBound)
 	End Sub
 
-	Friend Sub SetPlaying(ByVal value As Integer)
+	Friend Sub ApplyOption(ByVal value As Integer)
 		If DrawTileImage.UseConfiguration Then
 			ConfigurationHelper.GoToPage(value, False)
 		End If
@@ -210,7 +210,7 @@ Friend Module Writer
 	''' </summary>
 	Friend Sub RemoveEntry(ByVal name As String, ByRef index As Integer)
 		Dim i As Integer
-		For i = 1 To 15
+		For i = 1 To ClipRegionHelpers.MaxImages
 			If ClipRegionHelpers.EntryNames(i) = name Then
 				ClipRegionHelpers.EntryNames(i) = ""
 				ClipRegionHelpers.EntryIds(i) = 0
