@@ -7,10 +7,10 @@ Module BackupConverter
     Friend Sub Convert(ByVal path As String, ByRef converted As Boolean)
         converted = False
         If CipherSettings.Algorithm Is Nothing Then Exit Sub
-        Dim oldHeader As String = VersionPaths2.VersionSuffixes(3)
+        Dim oldHeader As String = VersionPaths2.FormatHeaders(3)
         Dim data As Byte() = IO.File.ReadAllBytes(path)
         Using output As New IO.FileStream(path, IO.FileMode.Create, IO.FileAccess.Write)
-            Dim header As Byte() = (New System.Text.ASCIIEncoding()).GetBytes(VersionPaths2.VersionSuffixes(0))
+            Dim header As Byte() = (New System.Text.ASCIIEncoding()).GetBytes(VersionPaths2.FormatHeaders(0))
             output.Write(header, 0, header.Length)
             output.Write(data, oldHeader.Length, data.Length - oldHeader.Length)
         End Using

@@ -63,7 +63,7 @@ Friend Module CursorAndPanelHelper
 		End Select
 		CryptoStore.ModeId = mode
 		ModeInfo.Name = modeName
-		ToolState.ModeValue = modeWidth
+		ToolState.ModeWidth = modeWidth
 		' CurrentItem must be a valid index into each colour array of the current palette.
 		ActiveColors.ForeColor = RichTextDefaults.Palettes(ClipRegionHelpers.PaletteIndex).ForeColors(currentItem)
 		ClosingCounter.BackColor = RichTextDefaults.Palettes(ClipRegionHelpers.PaletteIndex).BackColors(currentItem)

@@ -269,7 +269,7 @@ Module DglViewerHelpers
         isEmbeddedPageRead = False
         Dim fileStream As New System.IO.FileStream(fileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)  'Open as binary shared
         Dim headerReader As New System.IO.BinaryReader(fileStream)
-        Call HeaderChecker.CheckHeader(headerReader, VersionPaths2.VersionSuffixes, formatKind, formatVersion)
+        Call HeaderChecker.CheckHeader(headerReader, VersionPaths2.FormatHeaders, formatKind, formatVersion)
         ' The reader is dropped, not closed, because closing a BinaryReader also closes
         ' fileStream, which the chunk and page reads still use.
         headerReader = Nothing

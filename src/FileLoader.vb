@@ -29,7 +29,7 @@ OpenFile:
         TextExporter.OutputStream.Position = 0
         ' A fileType of -1 means the header was rejected and 3 means an older backup to offer for
         ' conversion. Any other value goes on to the readability check.
-        HeaderChecker.CheckHeader(SplineKnotsX.Reader, VersionPaths2.VersionSuffixes, fileType, maxIndex)
+        HeaderChecker.CheckHeader(SplineKnotsX.Reader, VersionPaths2.FormatHeaders, fileType, maxIndex)
         If fileType = -1 Then GoTo BadHeader
         If fileType = 3 Then GoTo AskConvert
         EncryptionCheck.CanRead(canRead)

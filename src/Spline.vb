@@ -6,7 +6,7 @@ Module Spline
     Friend Sub Initialize()
         Dim size As Integer = ClipRegionHelpers.MaxPointIndex
         ReDim PathPoints.Xs(size)
-        ReDim VersionPaths2.ScaleTable(size)
+        ReDim VersionPaths2.PointYs(size)
         ReDim RichTextDefaults.Parameters(size)
         ReDim SplineKnotsX.Coefficients(size)
         ReDim SignalBuffers.TempX(size)

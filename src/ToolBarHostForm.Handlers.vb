@@ -18,7 +18,7 @@ Partial Friend Class ToolBarHostForm
         If focused Is ContentTree Then
             ' Int32.MinValue means no key has been recorded.
             If KeyTracker.LastKeyCode <> Int32.MinValue Then
-                User32Interop.GetKeyboardState(KeyTracker.LastKeyCode, keyState)
+                User32Interop.GetKeyState(KeyTracker.LastKeyCode, keyState)
                 ' For this key state, the method returns before the focus handover and the debug
                 ' log.
                 If keyState = 526 Then Exit Sub

@@ -1,6 +1,6 @@
 Module ToolState
     Friend CurrentTool As Integer
     Friend Index As Integer
-    Friend ModeValue As Integer
+    Friend ModeWidth As Integer
     Friend NeedsLayout As Boolean
 End Module

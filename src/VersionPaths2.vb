@@ -1,6 +1,6 @@
 Module VersionPaths2
     Friend IsVersionLocked As Boolean
-    Friend ScaleTable As Single()
+    Friend PointYs As Single()
     Friend ThresholdLevels(8) As Integer
-    Friend VersionSuffixes As String()
+    Friend FormatHeaders As String()
 End Module

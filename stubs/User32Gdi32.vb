@@ -3,7 +3,7 @@
 Partial Friend Module User32Interop
     ''' <summary>The state of one virtual key: high bit (&amp;H80) set while it is down. Only the modifier
     ''' keys and mouse buttons can be read here; any other key reads as up.</summary>
-    Friend Sub GetKeyboardState(ByVal keyCode As Integer, ByRef state As Integer)
+    Friend Sub GetKeyState(ByVal keyCode As Integer, ByRef state As Integer)
         Dim down As Boolean
         Select Case CType(keyCode, Keys)
             Case Keys.ShiftKey : down = (Control.ModifierKeys And Keys.Shift) <> 0

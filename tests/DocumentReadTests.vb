@@ -29,9 +29,9 @@ Public Class DocumentReadTests
         Dim firstKind, thirdKind As Short
         Dim revision As Byte = 7
         Dim images As ResourceModule.ImageSet
-        VersionPaths2.VersionSuffixes = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
+        VersionPaths2.FormatHeaders = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
         Dim file As String = IO.Path.GetTempFileName()
-        IO.File.WriteAllText(file, VersionPaths2.VersionSuffixes(kind) & New String("x"c, 1000))
+        IO.File.WriteAllText(file, VersionPaths2.FormatHeaders(kind) & New String("x"c, 1000))
         Dim version As Integer = DocumentState.Version
         DglViewerHelpers.ReadDglHeader(file, 1, legacy, v1, v2, reserved, headerRead, firstOffset, firstLength, firstPalette, firstKind, thirdOffset, thirdLength, thirdPalette, thirdKind, revision, hasPage, pageRead, images)
         IO.File.Delete(file)

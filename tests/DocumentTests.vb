@@ -5,7 +5,7 @@ Public Class DocumentTests
     <Fact>
     Public Sub LoadFileRefusesMissingUnknownAndEncipheredDocuments()
         Dim messages As New List(Of String)
-        VersionPaths2.VersionSuffixes = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
+        VersionPaths2.FormatHeaders = New String() {"DOC/1/", "DOC/2/", "DOC/3/", "OLD/4/"}
         EffectDefaults.Flags = New Boolean(16) {}
         CipherSettings.Algorithm = Nothing
         ScaleTracker.CurrentFile = ""

@@ -28,7 +28,7 @@ Public Class RegionDrawTests
         Spline.Initialize()
         SplineData.PointCount = 3
         PathPoints.Xs(1) = 0 : PathPoints.Xs(2) = 1 : PathPoints.Xs(3) = 0
-        VersionPaths2.ScaleTable(1) = 0 : VersionPaths2.ScaleTable(2) = 1 : VersionPaths2.ScaleTable(3) = 0
+        VersionPaths2.PointYs(1) = 0 : VersionPaths2.PointYs(2) = 1 : VersionPaths2.PointYs(3) = 0
         RichTextDefaults.Parameters(1) = 0 : RichTextDefaults.Parameters(2) = 1 : RichTextDefaults.Parameters(3) = 2
         RegionPainter.ComputeSplineCoefficients()
         For Each values As Single() In {SplineKnotsX.Coefficients, ReportLayout.RowHeights}
