@@ -20,6 +20,6 @@ Module ExportState
     Friend MarkerIndex As Integer
     Friend PageIndex As Integer
     Friend Position As Integer
-    ' The window of command 13; the first commit names no class or content for it.
+    ' The window of command 13 (a plain Form).
     Friend ExportForm As New Form
 End Module

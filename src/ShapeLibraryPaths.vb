@@ -30,6 +30,6 @@ Module ShapeLibraryPaths
     Friend NeedsReload As Boolean
     Friend PreviousRequested As Boolean
     Friend UseDefault As Boolean
-    ' The window of command 15; the first commit names no class or content for it.
+    ' The window of command 15 (a plain Form).
     Friend LibraryForm As New Form
 End Module

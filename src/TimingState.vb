@@ -39,7 +39,7 @@ Module TimingState
     Friend EditorForm As MainForm
     Friend ScreenGrabForm As MainForm
     Friend Panel1 As MeterPanel
-    ' The window of command 14; the first commit names no class or content for it.
+    ' The window of command 14 (a plain Form).
     Friend SettingsForm As New Form
     Friend TargetForm As Form
     Friend ViewerForm As MainForm
