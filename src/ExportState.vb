@@ -3,8 +3,8 @@ Module ExportState
     Friend Const MaxPages As Integer = 1000
     Friend Const PageMargin As Integer = 2
     ''' <summary>
-    ''' WriteSlots and ReadSlots loop to a literal 8, not to this constant, so changing it does not
-    ''' change the file layout.
+    ''' The number of slots SessionFile.WriteSlots and ReadSlots write and read, so changing it
+    ''' changes the session file layout.
     ''' </summary>
     Friend Const SlotCount As Integer = 8
     Friend Const ColumnGap As Integer = 3

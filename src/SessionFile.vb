@@ -9,10 +9,10 @@ Friend Class SessionFile
     Friend BadFormatText As String
     Friend SessionTitle As String
     Friend SessionCaption As String
-    Friend _vwvvwvvwwwvvwwv As String
+    Friend SaveErrorText As String
     Friend SessionLabel As String
     ''' <summary>
-    ''' Must equal the literal 56 used for stream positions in SaveSession and LoadSession.
+    ''' SaveSession and LoadSession set the stream position to it for the section offsets.
     ''' </summary>
     Friend Const HeaderLength As Integer = 56
     Friend SessionVersion As String
@@ -23,7 +23,7 @@ Friend Class SessionFile
     Friend Const FirstSectionOffset As Integer = 64
     Friend Const SectionCount As Integer = 2
     Friend SessionPath As String
-    Friend SessionTempPath As String
+    Friend ReadErrorText As String
 
     ''' <summary>
     ''' Fields are read in exactly the order WriteItems writes them, so any change must be made in
@@ -52,7 +52,7 @@ Friend Class SessionFile
     ''' order.
     ''' </summary>
     Friend Sub WriteSlots(ByVal writer As BinaryWriter)
-        For i As Integer = 1 To 8
+        For i As Integer = 1 To ExportState.SlotCount
             ChartDataModule.WriteText(writer, FileExtensions.SlotFiles(i))
             ChartDataModule.WriteText(writer, EffectDefaults.EffectNames(i))
             writer.Write(SlotModes.Modes(i))
@@ -69,7 +69,7 @@ Friend Class SessionFile
     End Sub
 
     Friend Sub ReadSlots(ByVal reader As BinaryReader)
-        For i As Integer = 1 To 8
+        For i As Integer = 1 To ExportState.SlotCount
             StringIO.ReadString(reader, FileExtensions.SlotFiles(i))
             StringIO.ReadString(reader, EffectDefaults.EffectNames(i))
             SlotModes.Modes(i) = reader.ReadInt32()
@@ -121,7 +121,7 @@ Friend Class SessionFile
     ''' </summary>
     Friend Sub SaveSession(ByRef success As Boolean)
         Dim markerPath As String
-        Dim offsets(2) As Integer
+        Dim offsets(SectionCount) As Integer
         Dim message As String
         Dim sessionFilePath As String
         Dim style As MsgBoxStyle
@@ -140,8 +140,8 @@ Retry:
         HeaderWriter.WriteHeader(writer, "BrireLor/Teacher Player/Last session data 2b/2020.0/")
         ' Zero placeholders reserve the offset table, because the real offsets are known only
         ' after each section is written.
-        stream.Position = 56
-        For i = 1 To 2
+        stream.Position = HeaderLength
+        For i = 1 To SectionCount
             writer.Write(offsets(i))
         Next
         offsets(1) = CInt(stream.Position)
@@ -149,8 +149,8 @@ Retry:
         offsets(2) = CInt(stream.Position)
         WriteItems(writer)
         ' Seek back and overwrite the placeholders with the real offsets.
-        stream.Position = 56
-        For i = 1 To 2
+        stream.Position = HeaderLength
+        For i = 1 To SectionCount
             writer.Write(offsets(i))
         Next
         writer.Close()
@@ -182,7 +182,7 @@ Cancelled:
 ShowError:
         On Error Resume Next
         MenuModule.CloseStreams(stream, writer)
-        message = TextMeasurer.FormatMessage(_vwvvwvvwwwvvwwv, SessionCaption, True)
+        message = TextMeasurer.FormatMessage(SaveErrorText, SessionCaption, True)
         style = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
         ' Retry restarts the whole save with a new temp file.
         answer = MsgBox(message, style)
@@ -204,7 +204,7 @@ ErrorHandler:
     Friend Sub LoadSession(ByRef success As Boolean)
         Dim header As String
         Dim markerPath As String
-        Dim offsets(2) As Integer
+        Dim offsets(SectionCount) As Integer
         Dim message As String
         Dim sessionFilePath As String
         Dim style As MsgBoxStyle
@@ -229,8 +229,8 @@ ErrorHandler:
         If header <> "BrireLor/Teacher Player/Last session data 2b/2020.0/" Then
             GoTo BadFormat
         End If
-        stream.Position = 56
-        For i = 1 To 2
+        stream.Position = HeaderLength
+        For i = 1 To SectionCount
             offsets(i) = reader.ReadInt32()
         Next
         If offsets(1) <> FirstSectionOffset Then
@@ -272,7 +272,7 @@ BadFormat:
 ShowError:
         On Error Resume Next
         ConfigurationHelper.CloseStreams(stream, reader)
-        message = LoadMessages.FormatLoadError(SessionTempPath, sessionFilePath, SessionLabel, SessionCaption, True)
+        message = LoadMessages.FormatLoadError(ReadErrorText, sessionFilePath, SessionLabel, SessionCaption, True)
         style = MsgBoxStyle.Exclamation
         MsgBox(message, style)
         GoTo Failed
