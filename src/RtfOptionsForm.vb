@@ -76,8 +76,8 @@ Friend Class RtfOptionsForm
         StatusHelper.UpdateStatus()
     End Sub
 
-    Friend Sub RefreshLayout(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, ApplyLayout.MouseLeave
-        RefreshDisplay()
+    Friend Sub OnOptionMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, ApplyLayout.MouseLeave
+        HideControlImage()
     End Sub
 
     Friend Sub OnOptionChecked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OptionOne.CheckedChanged, OptionTwo.CheckedChanged, OptionThree.CheckedChanged, ApplyLayout.CheckedChanged
@@ -114,18 +114,18 @@ Friend Class RtfOptionsForm
         FocusHelper.ClearFocus()
     End Sub
 
-    Friend Sub HitTestControls(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub HitTestControls(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal mouseY As Integer)
         For Each ctl As System.Windows.Forms.Control In controls
             If ctl.Visible Then
-                ' The third argument carries the mouse Y. Only the first visible control
-                ' containing the point gets a tip, and with no hit the tip is hidden.
-                If ctl.Bounds.Contains(mouseX, pageIndex) Then
+                ' Only the first visible control containing the point gets a tip, and with no hit
+                ' the tip is hidden.
+                If ctl.Bounds.Contains(mouseX, mouseY) Then
                     ShowControlImage(ctl)
                     Return
                 End If
             End If
         Next
-        RefreshDisplay()
+        HideControlImage()
     End Sub
 
     Friend Sub OnFormMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
@@ -145,11 +145,11 @@ Friend Class RtfOptionsForm
     End Sub
 
     Friend Sub OnFormMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
-        RefreshDisplay()
+        HideControlImage()
     End Sub
 
     Friend Sub OnFormClosing(ByVal Sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        RefreshDisplay()
+        HideControlImage()
         DeactivateHelper.SetActive(False)
         HelpState.ActiveForm = Nothing
     End Sub
@@ -241,7 +241,7 @@ Friend Class RtfOptionsForm
         End If
     End Sub
 
-    Friend Sub RefreshDisplay()
+    Friend Sub HideControlImage()
         IconOverlay.Instance.HideIcon()
     End Sub
 

@@ -3,7 +3,7 @@ Friend Class SliderDialog
     Friend _sliderEnabled As Boolean = False
     Friend _initialized As Boolean = False
     Friend _maxValue As Integer
-    Friend OnCancelClicked As Boolean
+    Friend _handleScrollChanges As Boolean
     Friend _activationState As Integer = 0
     Friend _minValue As Integer
     Friend SettingKind As Integer
@@ -36,10 +36,10 @@ Friend Class SliderDialog
         IconOverlay.Instance.HideIcon()
     End Sub
 
-    Friend Sub HighlightControlAt(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub HighlightControlAt(ByVal controls As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal mouseY As Integer)
         For Each control As System.Windows.Forms.Control In controls
             If control.Visible Then
-                If control.Bounds.Contains(mouseX, pageIndex) Then
+                If control.Bounds.Contains(mouseX, mouseY) Then
                     ShowControlImage(control)
                     Exit Sub
                 End If
@@ -85,7 +85,7 @@ Friend Class SliderDialog
     End Sub
 
     Friend Sub OnScrollValueChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ValueScrollBar.ValueChanged
-        If _initialized AndAlso OnCancelClicked Then
+        If _initialized AndAlso _handleScrollChanges Then
             _currentValue = ValueScrollBar.Value
             RefreshSlider()
         End If
@@ -96,10 +96,10 @@ Friend Class SliderDialog
         If largeChange < 2 Then
             largeChange = 2
         End If
-        OnCancelClicked = False
+        _handleScrollChanges = False
         ValueScrollBar.Minimum = _minValue
         ValueScrollBar.Maximum = _maxValue + largeChange - 1
-        OnCancelClicked = True
+        _handleScrollChanges = True
         ValueScrollBar.SmallChange = 1
         ValueScrollBar.LargeChange = largeChange
     End Sub
@@ -143,9 +143,9 @@ Friend Class SliderDialog
     End Sub
 
     Friend Sub SyncScrollBar()
-        OnCancelClicked = False
+        _handleScrollChanges = False
         ValueScrollBar.Value = _currentValue
-        OnCancelClicked = True
+        _handleScrollChanges = True
     End Sub
 
     Friend Sub OnFormDeactivate(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
