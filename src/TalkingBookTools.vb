@@ -4,11 +4,11 @@ Module TalkingBookTools
     Friend GrabGraphic As Graphics
     Friend UseFMODSounds As Boolean
     ''' <summary>
-    ''' Preserve keeps the words already stored; the new upper bound is WordCount, so the array
-    ''' holds WordCount + 1 slots.
+    ''' Preserve keeps the values already stored; the new upper bound is upperBound, so the array
+    ''' holds upperBound + 1 slots.
     ''' </summary>
-    Friend Sub MakeListOfPhoneticWords(ByRef WordArray() As String, ByVal WordCount As Integer)
-        ReDim Preserve WordArray(WordCount)
+    Friend Sub ResizeStringArray(ByRef values() As String, ByVal upperBound As Integer)
+        ReDim Preserve values(upperBound)
     End Sub
     Friend Sub CountValidSlots(ByVal FileNumber As Integer, ByRef FileNameCount As Integer)
         Dim ValidCount As Integer
@@ -24,7 +24,7 @@ Module TalkingBookTools
         Next
         FileNameCount = ValidCount
     End Sub
-    Friend Sub PlayWaveSoundDevice(ByVal device As Integer, ByVal iCommand As Integer, ByRef Result As Integer)
+    Friend Sub SetTimeFormat(ByVal device As Integer, ByVal formatChoice As Integer, ByRef Result As Integer)
         ' When FMOD sounds are off, nothing is sent and the result is reported as success (0).
         If UseFMODSounds = True Then
         Else
@@ -33,10 +33,10 @@ Module TalkingBookTools
         End If
         ' For a command other than 1 or 2, dwFrom keeps whatever value an earlier call left in the
         ' shared parameters.
-        If iCommand = 1 Then
+        If formatChoice = 1 Then
             mciPlayParams.dwFrom = 0
         End If
-        If iCommand = 2 Then
+        If formatChoice = 2 Then
             mciPlayParams.dwFrom = 9
         End If
         Result = ColorBuffers.mciSendCommandSet(device, 2061, 1026, mciPlayParams)
@@ -116,28 +116,28 @@ Module TalkingBookTools
         Return memtext
     End Function
     ''' <summary>
-    ''' Maps calculation_value from the range range_start to space_available onto startpos to
-    ''' endpos. For example, 50 in 0–100 onto 10–210 gives 10 + 50*200/100 = 110.
+    ''' Maps value from the range fromStart to fromEnd onto toStart to
+    ''' toEnd. For example, 50 in 0–100 onto 10–210 gives 10 + 50*200/100 = 110.
     ''' </summary>
-    Friend Function Bar_Fraction(ByVal calculation_value As Integer, ByVal range_start As Integer, ByVal space_available As Integer, ByVal startpos As Integer, ByVal endpos As Integer) As Integer
+    Friend Function Bar_Fraction(ByVal value As Integer, ByVal fromStart As Integer, ByVal fromEnd As Integer, ByVal toStart As Integer, ByVal toEnd As Integer) As Integer
         Dim intermediate As Integer
-        ' space_available must differ from range_start, otherwise the division gives NaN or
+        ' fromEnd must differ from fromStart, otherwise the division gives NaN or
         ' Infinity and CInt throws. CInt rounds halves to even.
-        intermediate = startpos + CInt(((calculation_value - range_start) * (endpos - startpos)) / (space_available - range_start))
-        ' Clamps out-of-range input to the ends. This assumes startpos <= endpos.
-        If intermediate < startpos Then intermediate = startpos
-        If intermediate > endpos Then intermediate = endpos
+        intermediate = toStart + CInt(((value - fromStart) * (toEnd - toStart)) / (fromEnd - fromStart))
+        ' Clamps out-of-range input to the ends. This assumes toStart <= toEnd.
+        If intermediate < toStart Then intermediate = toStart
+        If intermediate > toEnd Then intermediate = toEnd
         Bar_Fraction = intermediate
     End Function
     ''' <summary>
     ''' Converts a percentage to a rate: 150 becomes 1.5. A zero percentage is replaced by
-    ''' control_type.
+    ''' defaultRate.
     ''' </summary>
-    Friend Sub ConvertPercentToRate(ByVal audio_control_number As Integer, ByVal control_type As Integer, ByRef paracontrol_value As Double)
+    Friend Sub ConvertPercentToRate(ByVal percent As Integer, ByVal defaultRate As Integer, ByRef rate As Double)
         Dim intermediate As Double
-        intermediate = audio_control_number
+        intermediate = percent
         intermediate = intermediate / 100
-        paracontrol_value = intermediate
-        If paracontrol_value = 0 Then paracontrol_value = control_type
+        rate = intermediate
+        If rate = 0 Then rate = defaultRate
     End Sub
 End Module

@@ -88,7 +88,7 @@ Module TileDrawing
     End Sub
 
     ' Finds the first node (depth first) whose tag holds a value
-    Friend Sub CollectTaggedNodes(ByVal nodes As TreeNodeCollection, ByRef foundNode As TreeNode)
+    Friend Sub FindFirstTaggedNode(ByVal nodes As TreeNodeCollection, ByRef foundNode As TreeNode)
         Dim node As TreeNode
         For Each node In nodes
             With node
@@ -97,7 +97,7 @@ Module TileDrawing
                     Exit Sub
                 End If
                 If .Nodes.Count > 0 Then
-                    CollectTaggedNodes(.Nodes, foundNode)
+                    FindFirstTaggedNode(.Nodes, foundNode)
                 End If
                 ' Stop as soon as a nested call has found a match, so the first hit in depth-first
                 ' order wins.
@@ -108,7 +108,7 @@ Module TileDrawing
         Next
     End Sub
 
-    Friend Sub CreateTileBrush(ByVal tileIndex As Integer, ByVal fromFrame As Boolean, ByVal fromList As Boolean, ByVal dashMode As Integer, ByRef tilePen As Pen)
+    Friend Sub CreateTilePen(ByVal tileIndex As Integer, ByVal fromFrame As Boolean, ByVal fromList As Boolean, ByVal dashMode As Integer, ByRef tilePen As Pen)
         Dim lineWidth As Integer
         Dim dashStyle As Integer
         If fromFrame Then

@@ -464,7 +464,7 @@ Partial Friend Class TutorialForm
         End If
     End Sub
 
-    Friend Function MapControlToFormCopy(ByVal control As Control) As Rectangle
+    Friend Function MapControlToEditor(ByVal control As Control) As Rectangle
         Return RectangleToClient(EditorHost.Editor.ContentPanel.RectangleToScreen(control.Bounds))
     End Function
 
