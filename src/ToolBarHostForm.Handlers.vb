@@ -14,7 +14,7 @@ Partial Friend Class ToolBarHostForm
         ' Focus on the frame is recorded as the panel inside it, so later reselection targets the
         ' panel.
         If focused Is MainPanelFrame Then m_LastFocused = MainPanel
-        HighlightHelper.UpdateHighlight(1, focused, m_FocusContext, m_LastFocused)
+        HighlightHelper.UpdateHighlight(1, focused, m_HoveredControl, m_LastFocused)
         If focused Is ContentTree Then
             ' Int32.MinValue means no key has been recorded.
             If KeyTracker.LastKeyCode <> Int32.MinValue Then
@@ -52,7 +52,7 @@ Partial Friend Class ToolBarHostForm
     End Sub
 
     Friend Sub DrawBackBuffer(ByVal g As System.Drawing.Graphics)
-        g.DrawImage(DirectCast(m_BackBufferImage, System.Drawing.Image), 0, 0)
+        g.DrawImage(m_BackBufferImage, 0, 0)
     End Sub
 
     Friend Sub RefreshDisplay()
@@ -65,11 +65,11 @@ Partial Friend Class ToolBarHostForm
 
     ''' <summary>
     ''' Frames, on the container being painted, the focused control and the one held in
-    ''' m_FocusContext, as HighlightHelper asks when focus moves.
+    ''' m_HoveredControl, as HighlightHelper asks when focus moves.
     ''' </summary>
     Friend Sub PaintControl(ByVal g As System.Drawing.Graphics, ByVal container As Control)
         If m_LastFocused IsNot Nothing AndAlso m_LastFocused.Parent Is container Then FocusPainter.Draw(1, g, m_LastFocused, m_LastFocused)
-        If m_FocusContext IsNot Nothing AndAlso m_FocusContext.Parent Is container Then FocusPainter.Draw(2, g, m_FocusContext, m_LastFocused)
+        If m_HoveredControl IsNot Nothing AndAlso m_HoveredControl.Parent Is container Then FocusPainter.Draw(2, g, m_HoveredControl, m_LastFocused)
     End Sub
 
     Friend Sub Panel_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)

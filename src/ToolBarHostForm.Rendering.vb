@@ -26,7 +26,7 @@ Partial Friend Class ToolBarHostForm
     Friend PanelCommandIndex As Integer = 24
     Friend PrintCommandIndex As Integer = 26
     Friend m_BackBufferImage As Bitmap
-    Friend m_FocusContext As Control
+    Friend m_HoveredControl As Control
 
     '
     ' Functions used to update the graphical display

@@ -230,7 +230,7 @@ Partial Friend Class ToolBarHostForm
         Me.TableToolBar.Name = "TableToolBar"
         Me.TableToolBar.ShowToolTips = True
         Me.TableToolBar.Size = New System.Drawing.Size(126, 42)
-        Me.TableToolBar.TabIndex = LineHeight
+        Me.TableToolBar.TabIndex = 14
         '
         'ExportButton
         '
@@ -252,7 +252,7 @@ Partial Friend Class ToolBarHostForm
         Me.ReportToolBar.Name = "ReportToolBar"
         Me.ReportToolBar.ShowToolTips = True
         Me.ReportToolBar.Size = New System.Drawing.Size(126, 42)
-        Me.ReportToolBar.TabIndex = EdgeOffset
+        Me.ReportToolBar.TabIndex = 12
         '
         'SaveButton
         '
