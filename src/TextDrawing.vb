@@ -32,16 +32,16 @@ Friend Module TextDrawing
             fontName = "Microsoft Sans Serif"
         End If
         Dim style As FontStyle = FontStyle.Regular
-        If (styleFlags And 1) <> 0 Then
+        If (styleFlags And FontStyle.Bold) <> 0 Then
             style = style Or FontStyle.Bold
         End If
-        If (styleFlags And 2) <> 0 Then
+        If (styleFlags And FontStyle.Italic) <> 0 Then
             style = style Or FontStyle.Italic
         End If
-        If (styleFlags And 4) <> 0 Then
+        If (styleFlags And FontStyle.Underline) <> 0 Then
             style = style Or FontStyle.Underline
         End If
-        If (styleFlags And 8) <> 0 Then
+        If (styleFlags And FontStyle.Strikeout) <> 0 Then
             style = style Or FontStyle.Strikeout
         End If
         textFont = New Font(fontName, fontSize, style)
@@ -52,32 +52,31 @@ Friend Module TextDrawing
         format.LineAlignment = lineAlignment
         ' Each recognised bit has the same value as the StringFormatFlags member it turns on, so
         ' 4096 Or 8192 gives NoWrap plus LineLimit. Bits not listed here are ignored.
-        Dim flags As Integer = formatFlags
-        If (flags And 1) <> 0 Then
+        If (formatFlags And StringFormatFlags.DirectionRightToLeft) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.DirectionRightToLeft
         End If
-        If (flags And 2) <> 0 Then
+        If (formatFlags And StringFormatFlags.DirectionVertical) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.DirectionVertical
         End If
-        If (flags And 4) <> 0 Then
+        If (formatFlags And StringFormatFlags.FitBlackBox) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.FitBlackBox
         End If
-        If (flags And 32) <> 0 Then
+        If (formatFlags And StringFormatFlags.DisplayFormatControl) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.DisplayFormatControl
         End If
-        If (flags And 1024) <> 0 Then
+        If (formatFlags And StringFormatFlags.NoFontFallback) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoFontFallback
         End If
-        If (flags And 2048) <> 0 Then
+        If (formatFlags And StringFormatFlags.MeasureTrailingSpaces) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
         End If
-        If (flags And 4096) <> 0 Then
+        If (formatFlags And StringFormatFlags.NoWrap) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoWrap
         End If
-        If (flags And 8192) <> 0 Then
+        If (formatFlags And StringFormatFlags.LineLimit) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.LineLimit
         End If
-        If (flags And 16384) <> 0 Then
+        If (formatFlags And StringFormatFlags.NoClip) <> 0 Then
             format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoClip
         End If
         ' A trimming value outside 0 to 5 leaves the StringFormat default in place.
