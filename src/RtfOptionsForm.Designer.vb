@@ -23,12 +23,12 @@ Partial Class RtfOptionsForm
     Friend WithEvents OptionOne As System.Windows.Forms.RadioButton
     Friend WithEvents OptionTwo As System.Windows.Forms.RadioButton
     Friend WithEvents OptionThree As System.Windows.Forms.RadioButton
-    Friend WithEvents ApplyLayout As System.Windows.Forms.RadioButton
+    Friend WithEvents OptionFour As System.Windows.Forms.RadioButton
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.CancelButton = New System.Windows.Forms.Button
         Me.ResultBox = New System.Windows.Forms.RichTextBox
         Me.OptionsGroup = New System.Windows.Forms.GroupBox
-        Me.ApplyLayout = New System.Windows.Forms.RadioButton
+        Me.OptionFour = New System.Windows.Forms.RadioButton
         Me.OptionThree = New System.Windows.Forms.RadioButton
         Me.OptionTwo = New System.Windows.Forms.RadioButton
         Me.OptionOne = New System.Windows.Forms.RadioButton
@@ -55,7 +55,7 @@ Partial Class RtfOptionsForm
         '
         'OptionsGroup
         '
-        Me.OptionsGroup.Controls.Add(Me.ApplyLayout)
+        Me.OptionsGroup.Controls.Add(Me.OptionFour)
         Me.OptionsGroup.Controls.Add(Me.OptionThree)
         Me.OptionsGroup.Controls.Add(Me.OptionTwo)
         Me.OptionsGroup.Controls.Add(Me.OptionOne)
@@ -67,13 +67,13 @@ Partial Class RtfOptionsForm
         Me.OptionsGroup.TabStop = False
         Me.OptionsGroup.Text = ""
         '
-        'ApplyLayout
+        'OptionFour
         '
-        Me.ApplyLayout.Location = New System.Drawing.Point(372, 24)
-        Me.ApplyLayout.Name = "vwwvwwvvwwvvww"
-        Me.ApplyLayout.Size = New System.Drawing.Size(90, 24)
-        Me.ApplyLayout.TabIndex = 3
-        Me.ApplyLayout.Text = ""
+        Me.OptionFour.Location = New System.Drawing.Point(372, 24)
+        Me.OptionFour.Name = "vwwvwwvvwwvvww"
+        Me.OptionFour.Size = New System.Drawing.Size(90, 24)
+        Me.OptionFour.TabIndex = 3
+        Me.OptionFour.Text = ""
         '
         'OptionThree
         '

@@ -42,7 +42,7 @@ Friend Class RtfOptionsForm
         Me.MaximumSize = New System.Drawing.Size(maxWidth, maxHeight)
     End Sub
 
-    Friend Sub OnControlFocused(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.GotFocus, OptionOne.GotFocus, OptionTwo.GotFocus, OptionThree.GotFocus, ApplyLayout.GotFocus
+    Friend Sub OnControlFocused(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.GotFocus, OptionOne.GotFocus, OptionTwo.GotFocus, OptionThree.GotFocus, OptionFour.GotFocus
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         FocusedControl = ctl
         HighlightHelper.UpdateHighlight(1, ctl, HoveredControl, FocusedControl)
@@ -56,11 +56,11 @@ Friend Class RtfOptionsForm
         Close()
     End Sub
 
-    Friend Sub OnOptionMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, ApplyLayout.MouseEnter
+    Friend Sub OnOptionMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, OptionFour.MouseEnter
         ShowControlImage(CType(Sender, System.Windows.Forms.Control))
     End Sub
 
-    Friend Sub OnControlMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, ApplyLayout.MouseLeave
+    Friend Sub OnControlMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, OptionFour.MouseLeave
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         ' Hover is cleared before the style update so it sees no hovered control.
         HoveredControl = Nothing
@@ -68,7 +68,7 @@ Friend Class RtfOptionsForm
         HoverHelper.Clear()
     End Sub
 
-    Friend Sub OnControlMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, ApplyLayout.MouseEnter
+    Friend Sub OnControlMouseEnter(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseEnter, OptionOne.MouseEnter, OptionTwo.MouseEnter, OptionThree.MouseEnter, OptionFour.MouseEnter
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         HoveredControl = ctl
         HighlightHelper.UpdateHighlight(3, ctl, HoveredControl, FocusedControl)
@@ -76,11 +76,11 @@ Friend Class RtfOptionsForm
         StatusHelper.UpdateStatus()
     End Sub
 
-    Friend Sub OnOptionMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, ApplyLayout.MouseLeave
+    Friend Sub OnOptionMouseLeave(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.MouseLeave, OptionOne.MouseLeave, OptionTwo.MouseLeave, OptionThree.MouseLeave, OptionFour.MouseLeave
         HideControlImage()
     End Sub
 
-    Friend Sub OnOptionChecked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OptionOne.CheckedChanged, OptionTwo.CheckedChanged, OptionThree.CheckedChanged, ApplyLayout.CheckedChanged
+    Friend Sub OnOptionChecked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles OptionOne.CheckedChanged, OptionTwo.CheckedChanged, OptionThree.CheckedChanged, OptionFour.CheckedChanged
         Dim rtf As String = Nothing
         ' This stays False until OnFormLoad sets it. Only then do Checked changes, including those
         ' made in SetupForm, load text.
@@ -99,7 +99,7 @@ Friend Class RtfOptionsForm
                 If rb Is OptionThree Then
                     rtf = OptionThreeRtf
                 End If
-                If rb Is ApplyLayout Then
+                If rb Is OptionFour Then
                     rtf = OptionFourRtf
                 End If
                 ResultBox.Rtf = rtf
@@ -107,7 +107,7 @@ Friend Class RtfOptionsForm
         End If
     End Sub
 
-    Friend Sub OnControlLostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.LostFocus, OptionOne.LostFocus, OptionTwo.LostFocus, OptionThree.LostFocus, ApplyLayout.LostFocus
+    Friend Sub OnControlLostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CancelButton.LostFocus, OptionOne.LostFocus, OptionTwo.LostFocus, OptionThree.LostFocus, OptionFour.LostFocus
         Dim ctl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         FocusedControl = Nothing
         HighlightHelper.UpdateHighlight(2, ctl, HoveredControl, FocusedControl)
@@ -193,7 +193,7 @@ Friend Class RtfOptionsForm
             imageIndex = 2
         ElseIf ctl Is OptionThree Then
             imageIndex = 4
-        ElseIf ctl Is ApplyLayout Then
+        ElseIf ctl Is OptionFour Then
             imageIndex = 6
         ElseIf ctl Is CancelButton Then
             imageIndex = 8
@@ -218,7 +218,7 @@ Friend Class RtfOptionsForm
         OptionOne.Anchor = System.Windows.Forms.AnchorStyles.None
         OptionTwo.Anchor = System.Windows.Forms.AnchorStyles.None
         OptionThree.Anchor = System.Windows.Forms.AnchorStyles.None
-        ApplyLayout.Anchor = System.Windows.Forms.AnchorStyles.None
+        OptionFour.Anchor = System.Windows.Forms.AnchorStyles.None
         ResultBox.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         CancelButton.Anchor = System.Windows.Forms.AnchorStyles.Bottom
         ' This starts the window left of the main window at the same top. A main left of 800 with
@@ -237,7 +237,7 @@ Friend Class RtfOptionsForm
             OptionThree.Checked = True
         End If
         If TopicFourState.Selected Then
-            ApplyLayout.Checked = True
+            OptionFour.Checked = True
         End If
     End Sub
 

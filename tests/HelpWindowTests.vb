@@ -34,7 +34,7 @@ Public Class HelpWindowOpenTests
             form.OptionFourRtf = "{\rtf1 Four}"
             form.Show()
             Assert.Equal("", form.ResultBox.Text)
-            form.ApplyLayout.Checked = True
+            form.OptionFour.Checked = True
             Assert.Equal("Four", form.ResultBox.Text.Trim())
             form.OptionOne.Checked = True
             Assert.Equal("One", form.ResultBox.Text.Trim())
