@@ -4,11 +4,11 @@
 ''' </summary>
 Friend Class RtfOptionsForm
 
-    Friend Const ReservedIndexZero As Integer = 0
-    Friend Const ReservedIndexTwo As Integer = 2
-    Friend Const ReservedIndexFour As Integer = 4
-    Friend Const ReservedIndexSix As Integer = 6
-    Friend Const ReservedIndexEight As Integer = 8
+    Friend Const OptionOneImage As Integer = 0
+    Friend Const OptionTwoImage As Integer = 2
+    Friend Const OptionThreeImage As Integer = 4
+    Friend Const OptionFourImage As Integer = 6
+    Friend Const CancelImage As Integer = 8
 
     Friend FocusedControl As System.Windows.Forms.Control
     Friend HoveredControl As System.Windows.Forms.Control
