@@ -81,17 +81,17 @@ Friend Module TextDrawing
         End If
         ' A trimming value outside 0 to 5 leaves the StringFormat default in place.
         Select Case trimming
-            Case 0
+            Case StringTrimming.None
                 format.Trimming = StringTrimming.None
-            Case 1
+            Case StringTrimming.Character
                 format.Trimming = StringTrimming.Character
-            Case 2
+            Case StringTrimming.Word
                 format.Trimming = StringTrimming.Word
-            Case 3
+            Case StringTrimming.EllipsisCharacter
                 format.Trimming = StringTrimming.EllipsisCharacter
-            Case 4
+            Case StringTrimming.EllipsisWord
                 format.Trimming = StringTrimming.EllipsisWord
-            Case 5
+            Case StringTrimming.EllipsisPath
                 format.Trimming = StringTrimming.EllipsisPath
         End Select
         CellRenderer.DrawCellText(g, text, textFont, brush, layout, format)
@@ -216,7 +216,6 @@ Friend Module TextDrawing
         ' Edits are committed before the check and the dialog, so the summary reflects the current
         ' state.
         Gui.ApplyPendingUpdates(True, True, True)
-        Dim style As MsgBoxStyle
         Dim length As Integer, errorIndex As Integer
         ' A non-empty message 50 blocks the summary. Its number is shown in the warning and
         ' nothing is saved.
@@ -224,8 +223,7 @@ Friend Module TextDrawing
             Dim template As String = GraphicDefaults.ErrorTemplate
             errorIndex = 50
             message = TextMeasurer.FormatMessage(template, errorIndex.ToString(), False)
-            style = MsgBoxStyle.Exclamation
-            MsgBox(message, style)
+            MsgBox(message, MsgBoxStyle.Exclamation)
             Return
         End If
         title = "  -  " & CallCounter.ReportTitle & " " & CellValue.CurrentPageNumber.ToString()
