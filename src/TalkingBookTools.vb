@@ -134,10 +134,7 @@ Module TalkingBookTools
     ''' defaultRate.
     ''' </summary>
     Friend Sub ConvertPercentToRate(ByVal percent As Integer, ByVal defaultRate As Integer, ByRef rate As Double)
-        Dim intermediate As Double
-        intermediate = percent
-        intermediate = intermediate / 100
-        rate = intermediate
+        rate = percent / 100
         If rate = 0 Then rate = defaultRate
     End Sub
 End Module

@@ -190,11 +190,9 @@ ErrorHandler:
         brush, bounds, format)
         brush.Dispose()
         brush = Nothing
-        Dim measured As SizeF
-        measured = ClipRegionHelpers.Graphics2.MeasureString(text, _
+        height = ClipRegionHelpers.Graphics2.MeasureString(text, _
         textFont, bounds.Size, format, _
-        charsFitted, linesFilled)
-        height = measured.Height
+        charsFitted, linesFilled).Height
     End Sub
     Sub IsPairInTable(ByVal tableKind As Integer, _
     ByVal index As Integer, ByRef found As Boolean)

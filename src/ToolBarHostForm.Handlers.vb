@@ -88,13 +88,12 @@ Partial Friend Class ToolBarHostForm
     Friend Sub FindNextTaggedNode(ByVal nodes As TreeNodeCollection, ByRef searching As Boolean, ByRef found As TreeNode)
         Dim node As TreeNode
         For Each node In nodes
-            Dim current As TreeNode = node
             If searching = True Then
                 If node Is ContentTree.SelectedNode Then searching = False
-            ElseIf searching = False AndAlso current.Tag.ToString.Length > 0 Then
+            ElseIf searching = False AndAlso node.Tag.ToString.Length > 0 Then
                 found = node : Exit Sub
             End If
-            If current.Nodes.Count > 0 Then FindNextTaggedNode(current.Nodes, searching, found)
+            If node.Nodes.Count > 0 Then FindNextTaggedNode(node.Nodes, searching, found)
             If found IsNot Nothing Then Exit Sub
         Next
     End Sub

@@ -36,7 +36,6 @@ Partial Friend Class ToolBarHostForm
         Dim nodeBackColor As Color
         Dim node As System.Windows.Forms.TreeNode
         Dim nodeForeColor As Color
-        Dim itemHeight As Single = ItemSizing.ItemHeight
         FontSettings.UpdateCount = FontSettings.UpdateCount + 1
         ' depth is passed ByRef and shared by every recursive call. It is raised here and lowered
         ' at the end, so a caller that passes -1 sees the top level as depth 0.

@@ -121,10 +121,7 @@ GroupFound:
     End Sub
 
     Friend Sub PaintRectangles(ByVal firstRectangle As System.Drawing.Rectangle, ByVal secondRectangle As System.Drawing.Rectangle)
-        Dim fillColor As System.Drawing.Color
-
-        fillColor = PreviewSettings.HighlightColor
-        RectanglePainter.FillRectangles(fillColor, firstRectangle, secondRectangle)
+        RectanglePainter.FillRectangles(PreviewSettings.HighlightColor, firstRectangle, secondRectangle)
     End Sub
 
     Friend Sub ReleaseResources()
