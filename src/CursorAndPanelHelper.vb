@@ -94,7 +94,7 @@ Friend Module CursorAndPanelHelper
 		End If
 		If DrawTileImage.IsTiled = False Then
 			CanvasFlags.NeedsRepaint = True
-			PaletteBuffers.IsPaletteLoaded = True
+			PaletteBuffers.IsPlaybackHeld = True
 		End If
 	End Sub
 End Module

@@ -415,10 +415,10 @@ ErrorHandler:
                     End If
                     If (ClipRegionHelpers.IsPaused = True) Then
                         ' This inner loop has no other exit. Paused playback waits until the
-                        ' palette is no longer loaded and then counts as a page jump.
+                        ' playback hold is released and then counts as a page jump.
                         Do
                             Application.DoEvents()
-                            If (PaletteBuffers.IsPaletteLoaded = False) Then GoTo JumpedToPage
+                            If (PaletteBuffers.IsPlaybackHeld = False) Then GoTo JumpedToPage
                         Loop
                     End If
 

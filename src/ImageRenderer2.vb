@@ -62,7 +62,7 @@ Module ImageRenderer2
 					' both flags.
 					Do
 						System.Windows.Forms.Application.DoEvents()
-					Loop Until PaletteBuffers.IsPaletteLoaded = False
+					Loop Until PaletteBuffers.IsPlaybackHeld = False
 					GoTo nextSong
 				End If
 				If CancelState.IsCancelled Then GoTo nextSong

@@ -107,11 +107,11 @@ Module MenuModule
 				End If
 				
 				If LoadState.IsWaiting Then
-					' The body runs at least once, then repeats until IsPaletteLoaded becomes
+					' The body runs at least once, then repeats until IsPlaybackHeld becomes
 					' False.
 					Do 
 						System.Windows.Forms.Application.DoEvents()
-					Loop Until Not PaletteBuffers.IsPaletteLoaded
+					Loop Until Not PaletteBuffers.IsPlaybackHeld
 					GoTo endrounds
 				ElseIf ReloadState.IsSkipped Then 
 					GoTo endrounds

@@ -46,7 +46,7 @@ Partial Friend Class MeterPanel
 			SetStage(1)
 			If Track.MeterKind = 23 AndAlso Not DrawTileImage.IsBusy Then
 				SliderState.IsDragging = True
-				PaletteBuffers.IsPaletteLoaded = True
+				PaletteBuffers.IsPlaybackHeld = True
 			End If
 			' This hit test runs after UpdateKnobBounds, so it checks the knob at its new
 			' position. Only a press that lands on the moved knob starts a drag.
@@ -359,7 +359,7 @@ Partial Friend Class MeterPanel
 	Friend Sub ResetPendingState()
 		If Track.MeterKind = 23 AndAlso Not DrawTileImage.IsBusy Then
 			SliderState.IsDragging = False
-			PaletteBuffers.IsPaletteLoaded = False
+			PaletteBuffers.IsPlaybackHeld = False
 		End If
 		' IsDirty is cleared before the commit calls, so a re-entrant mouse-up cannot commit
 		' twice. Only the page and position meters commit here, because the other kinds apply

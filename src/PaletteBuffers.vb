@@ -2,7 +2,7 @@ Module PaletteBuffers
     Friend PaletteIndex As Short()
     Friend Const PaletteSize As Integer = 42
     Friend Const ChannelCount As Integer = 3
-    Friend IsPaletteLoaded As Boolean
+    Friend IsPlaybackHeld As Boolean
     ''' <summary>
     ''' Holds 51 elements, indices 0 to 50.
     ''' </summary>
