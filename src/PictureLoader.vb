@@ -28,17 +28,17 @@ Module PictureLoader
         Dim mode As Integer
 
         If itemIndex = -1 Then
-            PreviewSettings2.PreviewRevision = reader.ReadInt16()
+            PreviewSettings2.PenCount = reader.ReadInt16()
             ' The count must be between 0 and 7100, or error 4008 is raised. A count of 0 makes
             ' the loop below run no times.
-            If PreviewSettings2.PreviewRevision < 0 OrElse PreviewSettings2.PreviewRevision > 7100 Then
+            If PreviewSettings2.PenCount < 0 OrElse PreviewSettings2.PenCount > 7100 Then
                 Err.Raise(4008)
             End If
-            PenArrays.ResizePens(PreviewSettings2.PreviewRevision)
+            PenArrays.ResizePens(PreviewSettings2.PenCount)
         End If
         If itemIndex = -1 Then
             firstIndex = 1
-            lastIndex = PreviewSettings2.PreviewRevision
+            lastIndex = PreviewSettings2.PenCount
         End If
         If itemIndex <> -1 Then
             firstIndex = itemIndex

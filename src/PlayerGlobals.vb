@@ -3,5 +3,5 @@ Module PlayerGlobals
     Friend IsBusy As Boolean
     Friend IsLargeScreen As Boolean
     Friend PlayerVolume As Integer
-    Friend SignalFile2 As String
+    Friend SessionMarkerFile As String
 End Module

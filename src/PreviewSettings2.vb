@@ -4,6 +4,6 @@ Module PreviewSettings2
     Friend PageIndexes As Integer()
     Friend PreviewBitmap As Bitmap
     Friend PreviewGraphics As Graphics
-    Friend PreviewRevision As Short
+    Friend PenCount As Short
     Friend SourceDirectory As String
 End Module

@@ -109,7 +109,7 @@ Module RegionPainter
     ''' <summary>
     ''' Fits a parametric cubic spline: x and y are each splined against the parameter values. The
     ''' second-derivative coefficients go to SplineKnotsX.Coefficients for x and
-    ''' ReportLayout.RowHeights for y. Arrays are 1-based up to pointCount. Parameters must strictly
+    ''' ReportLayout.SplineCoefficientsY for y. Arrays are 1-based up to pointCount. Parameters must strictly
     ''' increase, because equal neighbours divide by zero and give Infinity or NaN rather than an
     ''' exception.
     ''' </summary>
@@ -124,7 +124,7 @@ Module RegionPainter
         ' first point.
         SplineKnotsX.Coefficients(1) = -0.5F
         SignalBuffers.TempX(1) = 0.0F
-        ReportLayout.RowHeights(1) = -0.5F
+        ReportLayout.SplineCoefficientsY(1) = -0.5F
         SplineSlopesY.TempY(1) = 0.0F
         Dim y1, y0 As Single
         Dim j As Integer
@@ -149,9 +149,9 @@ Module RegionPainter
             ' sig is where t1 lies between its neighbours: t0 = 0, t1 = 1, t2 = 3 gives sig = 1/3.
             sig = (t1 - t0) / (t2 - t0)
             px = sig * SplineKnotsX.Coefficients(prevIndex) + 2.0F
-            py = sig * ReportLayout.RowHeights(prevIndex) + 2.0F
+            py = sig * ReportLayout.SplineCoefficientsY(prevIndex) + 2.0F
             SplineKnotsX.Coefficients(i) = (sig - 1.0F) / px
-            ReportLayout.RowHeights(i) = (sig - 1.0F) / py
+            ReportLayout.SplineCoefficientsY(i) = (sig - 1.0F) / py
             SignalBuffers.TempX(i) = (6.0F * ((x2 - x1) / (t2 - t1) - (x1 - x0) / (t1 - t0)) / (t2 - t0) - sig * SignalBuffers.TempX(prevIndex)) / px
             SplineSlopesY.TempY(i) = (6.0F * ((y2 - y1) / (t2 - t1) - (y1 - y0) / (t1 - t0)) / (t2 - t0) - sig * SplineSlopesY.TempY(prevIndex)) / py
             prevIndex += 1
@@ -161,12 +161,12 @@ Module RegionPainter
         ' mirrors row 1 (twice the last value plus the one before it is 0). With fewer than two
         ' points this reads index 0.
         SplineKnotsX.Coefficients(pointCount) = -SignalBuffers.TempX(pointCount - 1) / (SplineKnotsX.Coefficients(pointCount - 1) + 2.0F)
-        ReportLayout.RowHeights(pointCount) = -SplineSlopesY.TempY(pointCount - 1) / (ReportLayout.RowHeights(pointCount - 1) + 2.0F)
+        ReportLayout.SplineCoefficientsY(pointCount) = -SplineSlopesY.TempY(pointCount - 1) / (ReportLayout.SplineCoefficientsY(pointCount - 1) + 2.0F)
         ' Back substitution runs from the end down and overwrites the elimination factors in
         ' place, so these arrays hold scratch values until the loop ends.
         For j = pointCount - 1 To 1 Step -1
             SplineKnotsX.Coefficients(j) = SplineKnotsX.Coefficients(j) * SplineKnotsX.Coefficients(j + 1) + SignalBuffers.TempX(j)
-            ReportLayout.RowHeights(j) = ReportLayout.RowHeights(j) * ReportLayout.RowHeights(j + 1) + SplineSlopesY.TempY(j)
+            ReportLayout.SplineCoefficientsY(j) = ReportLayout.SplineCoefficientsY(j) * ReportLayout.SplineCoefficientsY(j + 1) + SplineSlopesY.TempY(j)
         Next j
     End Sub
     ''' <summary>

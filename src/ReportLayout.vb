@@ -1,5 +1,5 @@
 Module ReportLayout
     Friend CurrentRow As Integer
-    Friend RowHeights As Single()
+    Friend SplineCoefficientsY As Single()
     Friend SelectedItem As Integer
 End Module

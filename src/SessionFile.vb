@@ -165,7 +165,7 @@ Retry:
         File.SetAttributes(sessionFilePath, FileAttributes.ReadOnly)
         ' A failure while writing the marker is ignored and does not fail the save.
         On Error Resume Next
-        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2)
+        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SessionMarkerFile)
         ' The marker lets LoadSession tell a first run apart from a session file that has gone
         ' missing.
         If Not File.Exists(markerPath) Then
@@ -213,7 +213,7 @@ ErrorHandler:
         Dim i As Integer
         On Error GoTo ErrorHandler
         sessionFilePath = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionDataFile2)
-        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2)
+        markerPath = PaintHelpers.GetAppDataPath(PlayerGlobals.SessionMarkerFile)
         If Not File.Exists(sessionFilePath) Then
             ' If neither file exists, this is a first run and there is nothing to restore. If the
             ' session is gone but the marker exists, the load fails without a message.

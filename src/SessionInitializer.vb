@@ -31,7 +31,7 @@ Friend Class SessionInitializer
 
         ThemeSettings.SessionFolder = LastSessionPaths.DataFolder
         ShapeFileFormat.SessionDataFile2 = "LastSessionData2c.dat"
-        PlayerGlobals.SignalFile2 = "SegnaleLSD2c.dat"
+        PlayerGlobals.SessionMarkerFile = "SegnaleLSD2c.dat"
     End Sub
 
     'Operazioni d'inizializzazione

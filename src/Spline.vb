@@ -10,7 +10,7 @@ Module Spline
         ReDim RichTextDefaults.Parameters(size)
         ReDim SplineKnotsX.Coefficients(size)
         ReDim SignalBuffers.TempX(size)
-        ReDim ReportLayout.RowHeights(size)
+        ReDim ReportLayout.SplineCoefficientsY(size)
         ReDim SplineSlopesY.TempY(size)
         SplineData.PointCount = 0
     End Sub

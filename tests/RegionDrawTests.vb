@@ -31,7 +31,7 @@ Public Class RegionDrawTests
         VersionPaths2.PointYs(1) = 0 : VersionPaths2.PointYs(2) = 1 : VersionPaths2.PointYs(3) = 0
         RichTextDefaults.Parameters(1) = 0 : RichTextDefaults.Parameters(2) = 1 : RichTextDefaults.Parameters(3) = 2
         RegionPainter.ComputeSplineCoefficients()
-        For Each values As Single() In {SplineKnotsX.Coefficients, ReportLayout.RowHeights}
+        For Each values As Single() In {SplineKnotsX.Coefficients, ReportLayout.SplineCoefficientsY}
             Assert.Equal(2.0F, values(1), 4)
             Assert.Equal(-4.0F, values(2), 4)
             Assert.Equal(2.0F, values(3), 4)

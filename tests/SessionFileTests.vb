@@ -2,7 +2,7 @@ Public Class SessionFileTests
     Private Shared Sub UseTempFolder()
         LastSessionPaths.DataFolder = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "g4session" & Guid.NewGuid().ToString("N"))
         ShapeFileFormat.SessionDataFile2 = "LastSessionData2c.dat"
-        PlayerGlobals.SignalFile2 = "SegnaleLSD2c.dat"
+        PlayerGlobals.SessionMarkerFile = "SegnaleLSD2c.dat"
     End Sub
 
     <Fact>
@@ -20,7 +20,7 @@ Public Class SessionFileTests
         Assert.True(ok)
         Dim savedPath As String = PaintHelpers.GetAppDataPath(ShapeFileFormat.SessionDataFile2)
         Assert.True((System.IO.File.GetAttributes(savedPath) And System.IO.FileAttributes.ReadOnly) <> 0)
-        Assert.Equal(1L, New System.IO.FileInfo(PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2)).Length)
+        Assert.Equal(1L, New System.IO.FileInfo(PaintHelpers.GetAppDataPath(PlayerGlobals.SessionMarkerFile)).Length)
 
         PlayerStrings.SlotTitles(3) = "" : SlotModes.Modes(8) = 0 : ItemTexts.Titles(2) = "" : ItemDurations.Durations(2) = 0
         ImageTileSet.TileBitmaps(1) = Nothing
@@ -40,7 +40,7 @@ Public Class SessionFileTests
         Dim session As New SessionFile()
         session.LoadSession(ok)
         Assert.False(ok)
-        System.IO.File.WriteAllBytes(PaintHelpers.GetAppDataPath(PlayerGlobals.SignalFile2), New Byte() {0})
+        System.IO.File.WriteAllBytes(PaintHelpers.GetAppDataPath(PlayerGlobals.SessionMarkerFile), New Byte() {0})
         ok = True
         session.LoadSession(ok)
         Assert.False(ok)
