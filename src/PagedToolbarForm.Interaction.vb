@@ -4,7 +4,7 @@ Option Explicit On
 Partial Friend Class PagedToolbarForm
 	Inherits System.Windows.Forms.Form
 	
-	Friend Sub HoverControlAt(ByVal controlList As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+	Friend Sub HoverControlAt(ByVal controlList As System.Windows.Forms.Control.ControlCollection, ByVal mouseX As Integer, ByVal mouseY As Integer)
 		
 		Dim previewMode As Integer = PreviewSettings.Mode
 		Dim ctl As System.Windows.Forms.Control
@@ -14,7 +14,7 @@ Partial Friend Class PagedToolbarForm
 			' The first visible control containing the point wins, so controlList order decides
 			' overlaps. With no hit the hover is cleared.
 			If ctl.Visible Then
-				If ctl.Bounds.Contains(mouseX, pageIndex) Then
+				If ctl.Bounds.Contains(mouseX, mouseY) Then
 					
 					ShowControlTip(ctl)
 					Exit Sub
@@ -157,7 +157,7 @@ Partial Friend Class PagedToolbarForm
 		
 	End Sub
 	
-	Friend Sub ScrollToPage(ByVal itemId As Integer)
+	Friend Sub ScrollToItem(ByVal itemId As Integer)
 		
 		Dim targetIndex As Integer
 		Dim lastPixel As Integer
@@ -298,7 +298,7 @@ Partial Friend Class PagedToolbarForm
 		End With
 	End Sub
 	
-	Friend Sub HandleMouseHover(ByVal buttons As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+	Friend Sub HandleMouseHover(ByVal buttons As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal mouseY As Integer)
 		
 		Dim exported As Integer = DocumentExportOptions.ExportedPages
 		Dim scaleFactor As Single = NumericDefaults.ScaleFactor
@@ -307,7 +307,7 @@ Partial Friend Class PagedToolbarForm
 		
 		NumericDefaults.ScaleFactor = scaleFactor + 1
 		
-		If mouseX > keyStepFloor - 1 Then
+		If mouseX > listWidth - 1 Then
 			Exit Sub
 		End If
 		
@@ -397,11 +397,11 @@ Partial Friend Class PagedToolbarForm
 		End With
 	End Sub
 	
-	Friend Sub HandleMouseSelection(ByVal buttons As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+	Friend Sub HandleMouseSelection(ByVal buttons As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal mouseY As Integer)
 		
 		Dim hitIndex As Integer
 		Dim depth As Integer = DepthCounter.Level
-		If mouseX > keyStepFloor - 1 Then
+		If mouseX > listWidth - 1 Then
 			If PlaybackOptions.AutoPlay = True Then
 				ClearControlHover()
 				Exit Sub
@@ -414,7 +414,7 @@ Partial Friend Class PagedToolbarForm
 				End If
 			End If
 			
-			HitTestItem(mouseX, pageIndex, hitIndex)
+			HitTestItem(mouseX, mouseY, hitIndex)
 			
 			' The new hit is stored before any branch returns, so the next call compares against
 			' this one.
@@ -512,7 +512,7 @@ Partial Friend Class PagedToolbarForm
 					title = secondSlotTitle
 					firstCheck = 43
 				ElseIf BitmapCache.Active = True Then
-					title = blinkOn
+					title = thirdSlotTitle
 					firstCheck = 44
 				ElseIf FourthSlot.Active = True Then
 					title = fourthSlotTitle

@@ -159,7 +159,7 @@ Partial Friend Class PagedToolbarForm
         End If
     End Sub
 
-    Friend Sub ShowRowInfo(ByVal rowIndex As Integer, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub ShowRowInfo(ByVal rowIndex As Integer, ByVal mouseX As Integer, ByVal mouseY As Integer)
         If HoverState.Suppressed Then
             ' Ticks count 100 ns units, so dividing by 10000 gives milliseconds. Within 100 ms of
             ' the last click the hover stays suppressed; 500000 ticks is 50 ms and exits here.
@@ -212,7 +212,7 @@ Partial Friend Class PagedToolbarForm
             TimingState.Current.AdjustIndex(ixStartSelObjMove)
         End If
         ixTmp = (ixTop - 1) * rowHeight - PrimaryScrollBar.Value
-        RctLyr = New Rectangle(0, 0, keyStepFloor, rowHeight)
+        RctLyr = New Rectangle(0, 0, listWidth, rowHeight)
         RctLyr.Offset(0, ixTmp)
         Dim j As Integer
         For j = ixTop To ixBtm
@@ -357,10 +357,10 @@ Partial Friend Class PagedToolbarForm
     Friend Sub DrawMarker()
         Dim newx As Integer
         newx = CInt(ClipRegionHelpers.MarkerScale * SizeTable.FontSizes(zoomIndex) - 32.0F)
-        ' The left edge is clamped first and the right edge second. If keyStepFloor is smaller
+        ' The left edge is clamped first and the right edge second. If listWidth is smaller
         ' than markerSize, the right clamp wins and newx goes negative.
         If newx < 0 Then newx = 0
-        If newx + markerSize > keyStepFloor Then newx = keyStepFloor - markerSize
+        If newx + markerSize > listWidth Then newx = listWidth - markerSize
         ' MarkerRow is 1-based and is shifted by the scroll position, like the rows in DrawPage.
         Dim newy As Integer = (ClipRegionHelpers.MarkerRow - 1) * rowHeight - PrimaryScrollBar.Value
         newy = CInt(newy + ClipRegionHelpers.MarkerOffset * rowHeight - 16.0F)
@@ -593,7 +593,7 @@ Partial Friend Class PagedToolbarForm
         StatusLabel.SetBounds(columnLeft, area.Bottom - StatusLabelSize, SmallExtent, StatusLabelSize)
         SecondaryScrollBar.SetBounds(columnLeft, StatusLabel.Top - SecondaryScrollBar.Height, SmallExtent, SecondaryScrollBar.Height)
         PrimaryScrollBar.SetBounds(columnLeft, area.Top, SmallExtent, SecondaryScrollBar.Top - area.Top)
-        keyStepFloor = columnLeft
+        listWidth = columnLeft
         UpdatePageScrollBar()
     End Sub
 
@@ -640,7 +640,7 @@ Partial Friend Class PagedToolbarForm
                     Exit For
                 End If
             Next row
-            If Not keepScroll AndAlso SelectedRow <> -1 Then ScrollToPage(itemId)
+            If Not keepScroll AndAlso SelectedRow <> -1 Then ScrollToItem(itemId)
         End If
         If Not deferDraw Then DrawPage()
     End Sub

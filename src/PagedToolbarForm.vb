@@ -47,7 +47,7 @@ Partial Friend Class PagedToolbarForm
     Friend PageCount As Integer
     Friend RowHeight As Integer
     Friend ItemHeight As Integer
-    Friend KeyStepFloor As Integer
+    Friend ListWidth As Integer
     Friend RowStep As Integer = 24
     Friend SmallExtent As Integer = 18
     Friend StatusLabelSize As Integer = 18
@@ -61,7 +61,7 @@ Partial Friend Class PagedToolbarForm
     Friend NotReadyText As String
     Friend ReadyDetail As String
     Friend AllReadyText As String
-    Friend BlinkOn As String
+    Friend ThirdSlotTitle As String
     Friend BottomButtonHeight As Integer = 30
     Friend ActiveToolBar As System.Windows.Forms.ToolBar
     Friend BlinkButton As System.Windows.Forms.ToolBarButton

@@ -74,7 +74,7 @@ Public Class PagedToolbarFormTests
         PlaybackOptions.AutoPlay = True
         Try
             Using palette As New PagedToolbarForm()
-                palette.KeyStepFloor = 200
+                palette.ListWidth = 200
                 palette.ShowControlTip(palette.MainToolBar)
                 Assert.NotNull(palette.PreviewImage)
                 palette.HandleMouseSelection(MouseButtons.None, 250, 10)
