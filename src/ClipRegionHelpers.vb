@@ -582,7 +582,7 @@ Module ClipRegionHelpers
 	Friend LabelSlots() As Integer
 	''' <summary>
 	''' TextLayout.EnsureCacheCapacity mode 1 gives these eight arrays size + 1 slots; CellLeft and
-	''' CellTop are separate arrays, resized by MenuModule.CopyColumnWidths.
+	''' CellTop are separate arrays, resized by MenuModule.ResizeItemArrays.
 	''' </summary>
 	Friend CellLefts() As Integer
 	Friend CellTops() As Integer

@@ -46,7 +46,7 @@ Module FrameLayout
 		ClipRegionHelpers.LabelTotal = ClipRegionHelpers.LabelTotal + ClipRegionHelpers.LabelsPerCell
 		' This call receives the counts after they have been raised, so it must stay after the
 		' increments.
-		MenuModule.CopyColumnWidths(ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.ColumnTotal, ClipRegionHelpers.ItemTotal, ClipRegionHelpers.LabelTotal)
+		MenuModule.ResizeItemArrays(ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.ColumnTotal, ClipRegionHelpers.ItemTotal, ClipRegionHelpers.LabelTotal)
 		Dim target As Integer
 		If addRow Then
 			' A new row starts and ends at the new cell; otherwise only the last row's end moves.

@@ -227,7 +227,7 @@ scoreboarderr2:
 	''' Each group of parallel arrays is resized to its own count. A new per-shape array must be
 	''' added here so it keeps shapeCount entries.
 	''' </summary>
-	Friend Sub CopyColumnWidths(ByVal cellCount As Integer, ByVal itemCount As Integer, ByVal pageCount As Integer, ByVal shapeCount As Integer, ByVal layerCount As Integer)
+	Friend Sub ResizeItemArrays(ByVal cellCount As Integer, ByVal itemCount As Integer, ByVal pageCount As Integer, ByVal shapeCount As Integer, ByVal layerCount As Integer)
 		Dim resizeCount As Integer = ResizeCounter.Count
 		ResizeCounter.Count = resizeCount + 1
 		Dim newSize As Integer = cellCount

@@ -72,11 +72,11 @@ Friend Module PlayfieldLogic
             CellGeometry.Recalculate()
             ' Window 1 repaints only when something is selected. Window 2 repaints even when the
             ' index is -1.
-            If ClipRegionHelpers.ActiveWindow = 1 AndAlso selectedIndex <> -1 Then
-                ScoreUpdater.PaintGlyph(selectedIndex, True)
+            If ClipRegionHelpers.ActiveWindow = 1 AndAlso selectedIndex <> ClipRegionHelpers.NoSelection Then
+                ScoreUpdater.RepaintItem(selectedIndex, True)
             End If
             If ClipRegionHelpers.ActiveWindow = 2 Then
-                ScoreUpdater.PaintGlyph(selectedIndex, True)
+                ScoreUpdater.RepaintItem(selectedIndex, True)
             End If
             WindowState2.ViewerForm.ApplyChanges(False, 0, False, True)
             StatusPanel.Refresh(2)
@@ -84,7 +84,7 @@ Friend Module PlayfieldLogic
 
         If ClipRegionHelpers.DataChanged Then
             CellGeometry.Recalculate()
-            ScoreUpdater.PaintGlyph(selectedIndex, True)
+            ScoreUpdater.RepaintItem(selectedIndex, True)
             WindowState2.ViewerForm.ApplyChanges(False, 0, False, True)
             CellRenderer.GetFirstVisibleIndex(firstIndex)
             ' When data changed, the status panel refreshes only while the first visible index is
@@ -232,7 +232,7 @@ Friend Module PlayfieldLogic
         ClipRegionHelpers.RowCount -= rowsRemoved
         ClipRegionHelpers.CellCount -= cellsRemoved
         ClipRegionHelpers.LineCount -= linesRemoved
-        MenuModule.CopyColumnWidths(ClipRegionHelpers.EntryCount, ClipRegionHelpers.GroupCount, ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.LineCount)
+        MenuModule.ResizeItemArrays(ClipRegionHelpers.EntryCount, ClipRegionHelpers.GroupCount, ClipRegionHelpers.RowCount, ClipRegionHelpers.CellCount, ClipRegionHelpers.LineCount)
 
         ' These loops run after the counts shrink, so they touch only the moved items, starting at
         ' the first slot each block moved into.

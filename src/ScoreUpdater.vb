@@ -1,7 +1,7 @@
 Imports System.Drawing.Drawing2D
 
 Friend Module ScoreUpdater
-    Friend Sub FillColorRamp(ByVal selectedIndex As Integer)
+    Friend Sub FillItemColors(ByVal selectedIndex As Integer)
         Dim backColor As Color
         Dim foreColor As Color
         Dim groupIndex As Integer
@@ -171,7 +171,7 @@ Friend Module ScoreUpdater
         End If
     End Sub
 
-    Friend Sub PaintGlyph(ByVal selectedIndex As Integer, ByVal keepSelection As Boolean)
+    Friend Sub RepaintItem(ByVal selectedIndex As Integer, ByVal keepSelection As Boolean)
         Dim area As Rectangle
         Dim clip As Region
         Dim sameCell As Boolean
@@ -216,10 +216,10 @@ Friend Module ScoreUpdater
         End If
         ' Passing -1 highlights nothing, because item numbers start at 1.
         If (Not keepSelection) Then
-            FillColorRamp(-1)
+            FillItemColors(ClipRegionHelpers.NoSelection)
         End If
         If (keepSelection) Then
-            FillColorRamp(selectedIndex)
+            FillItemColors(selectedIndex)
         End If
         slot = ClipRegionHelpers.SlotOf(selectedIndex)
         sameCell = (ClipRegionHelpers.ItemCol(selectedIndex) = ClipRegionHelpers.SlotCol(slot) And ClipRegionHelpers.ItemRow(selectedIndex) = ClipRegionHelpers.SlotRow(slot))

@@ -98,7 +98,7 @@ Friend Module ScreenUtilities
         ClipRegionHelpers.OffsetRight = 0
         ClipRegionHelpers.OffsetBottom = 0
         ClipRegionHelpers.OffsetExtra = 0
-        MenuModule.CopyColumnWidths(0, 0, 0, 0, 0)
+        MenuModule.ResizeItemArrays(0, 0, 0, 0, 0)
     End Sub
 
     Friend Sub ShowTextEntryDialog(ByVal itemIndex As Integer, ByVal pageIndex As Integer, ByVal fieldIndex As Integer)

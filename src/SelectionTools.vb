@@ -19,7 +19,7 @@ Module SelectionTools
     ''' </summary>
     Friend Sub Update()
         If ClipRegionHelpers.SelectedIndex <> ClipRegionHelpers.NoSelection Then
-            ScoreUpdater.PaintGlyph(ClipRegionHelpers.SelectedIndex, True)
+            ScoreUpdater.RepaintItem(ClipRegionHelpers.SelectedIndex, True)
         End If
     End Sub
 End Module
