@@ -12,7 +12,7 @@ Partial Friend Class MeterPanel
 	Friend Const EFFECTMETER As Integer = 27
 	Friend WithEvents Track As MediaItem
 	Friend Const SCALEMETER As Integer = 25
-	Friend IsDirty As Boolean = False
+	Friend IsDraggingKnob As Boolean = False
 	Friend EraseBackgroundEnabled As Boolean
 	Friend MouseY As Integer
 	Friend BufferGraphics As Graphics
@@ -50,8 +50,8 @@ Partial Friend Class MeterPanel
 			End If
 			' This hit test runs after UpdateKnobBounds, so it checks the knob at its new
 			' position. Only a press that lands on the moved knob starts a drag.
-			If IsPointInTrack(MouseX, MouseY) Then
-				IsDirty = True
+			If IsPointOnKnob(MouseX, MouseY) Then
+				IsDraggingKnob = True
 			End If
 		End If
 	End Sub
@@ -71,7 +71,7 @@ Partial Friend Class MeterPanel
 			.TabIndex = 0
 			.Visible = True
 		End With
-		IsDirty = False
+		IsDraggingKnob = False
 		If meterKind = 22 Then
 			CurrentValue = frameTick.Level
 		End If
@@ -133,7 +133,7 @@ Partial Friend Class MeterPanel
 	''' This tests the knob rectangle, not the track, grown 2 px up and down. For example, a knob at
 	''' Top 5 with Height 10 accepts y from 3 to 16.
 	''' </summary>
-	Friend Function IsPointInTrack(ByVal x As Integer, ByVal y As Integer) As Boolean
+	Friend Function IsPointOnKnob(ByVal x As Integer, ByVal y As Integer) As Boolean
 		Dim area As Rectangle = KnobBounds
 		area.Inflate(0, 2)
 		Return area.Contains(x, y)
@@ -203,8 +203,8 @@ Partial Friend Class MeterPanel
 		MouseY = e.Y
 		' Without a drag, hovering only previews the caption. The knob does not move and nothing
 		' is sent to the player or viewer.
-		If Not IsDirty Then
-			hover = IsPointInBounds(MouseX, MouseY) Or IsPointInTrack(MouseX, MouseY)
+		If Not IsDraggingKnob Then
+			hover = IsPointNearTrack(MouseX, MouseY) Or IsPointOnKnob(MouseX, MouseY)
 			If hover Then
 				UpdateValueFromMouse()
 				UpdateCaption()
@@ -220,7 +220,7 @@ Partial Friend Class MeterPanel
 					Track.Update()
 				End If
 			End If
-		ElseIf IsDirty Then
+		ElseIf IsDraggingKnob Then
 			' During a drag, every move repositions the knob and pushes the value as stage 2.
 			UpdateValueFromMouse()
 			UpdateCaption()
@@ -252,7 +252,7 @@ Partial Friend Class MeterPanel
 	''' The hover zone is the track grown 3 px sideways and 5 px vertically. For example, a track at
 	''' (10,20) sized 100x4 becomes (7,15) sized 106x14.
 	''' </summary>
-	Friend Function IsPointInBounds(ByVal x As Integer, ByVal y As Integer) As Boolean
+	Friend Function IsPointNearTrack(ByVal x As Integer, ByVal y As Integer) As Boolean
 		Dim area As Rectangle = TrackBounds
 		area.Inflate(3, 5)
 		Return area.Contains(x, y)
@@ -361,11 +361,11 @@ Partial Friend Class MeterPanel
 			SliderState.IsDragging = False
 			PaletteBuffers.IsPlaybackHeld = False
 		End If
-		' IsDirty is cleared before the commit calls, so a re-entrant mouse-up cannot commit
+		' IsDraggingKnob is cleared before the commit calls, so a re-entrant mouse-up cannot commit
 		' twice. Only the page and position meters commit here, because the other kinds apply
 		' every change as it is dragged.
-		If IsDirty Then
-			IsDirty = False
+		If IsDraggingKnob Then
+			IsDraggingKnob = False
 			If Track.MeterKind = 23 Then
 				ProjectInfo.Viewer.CommitPage()
 			End If
@@ -559,7 +559,7 @@ Partial Friend Class MeterPanel
 				BufferGraphics.FillRectangle(fillBrush, New Rectangle(TrackBounds.Left, TrackBounds.Top, KnobBounds.Left - TrackBounds.Left, TrackBounds.Height))
 			End Using
 		End If
-		hot = IsPointInTrack(MouseX, MouseY) Or IsDirty
+		hot = IsPointOnKnob(MouseX, MouseY) Or IsDraggingKnob
 		If kind = 22 Then
 			If Not hot Then
 				knobImage = PrintLayout.ActivePrinterSetup.VolumeKnob.Image
