@@ -50,7 +50,7 @@ Friend Module ChartHelpers
         GridLayout.ColumnWidth = CInt(Fix(values(0) / DisplaySettings.ZoomFactor))
         TimingSettings.ScaledSize = CInt(Fix(values(1) / DisplaySettings.ZoomFactor))
         ItemSizing.ItemHeight = CInt(Fix(values(2) / DisplaySettings.ZoomFactor))
-        MapDocumentSettings.LoadedCount = CInt(Fix(values(3) / DisplaySettings.ZoomFactor))
+        MapDocumentSettings.ShadowHeight = CInt(Fix(values(3) / DisplaySettings.ZoomFactor))
     End Sub
 
     Friend Sub ApplyTransparency(ByVal code As Integer, ByVal kind As Integer, ByRef itemColor As Color)

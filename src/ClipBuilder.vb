@@ -1,6 +1,6 @@
 Module ClipBuilder
     ''' <summary>
-    ''' The marker area added last (PageClipper.AddPageArea keeps it), so the next move can
+    ''' The marker area added last (PageClipper.AddMarkerArea keeps it), so the next move can
     ''' repaint where the marker was.
     ''' </summary>
     Friend LastArea As Region

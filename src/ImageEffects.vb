@@ -11,7 +11,7 @@ Friend Module ImageEffects
         Writer.FillRegionWithColor(fillColor, targetRegion)
 
         If ClipRegionHelpers.clipEnabled Then
-            NameUtils.ApplyMatches(1, index, 2)
+            NameUtils.AddHitArea(1, index, 2)
         End If
     End Sub
 

@@ -206,7 +206,7 @@ Module LSD_Module1
             If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
                 DrawFrame(cellRect)
                 If ClipRegionHelpers.clipEnabled Then
-                    NameUtils.ApplyMatches(3, item, 1)
+                    NameUtils.AddHitArea(3, item, 1)
                 End If
             End If
             ClipRegionHelpers.Graphics2.SetClip(clip, CombineMode.Replace)

@@ -1,4 +1,4 @@
 Module MapDocumentSettings
     Friend DisabledButtonColor As Color
-    Friend LoadedCount As Integer
+    Friend ShadowHeight As Integer
 End Module

@@ -3,6 +3,6 @@ Module MeasurementSet
     Friend CancelButtonColor As Color
     Friend GuideColor As Color
     Friend Labels As TextRenderModule.LabelStyle()
-    Friend SampleIndex As Integer
-    Friend SampleTotal As Short
+    Friend LastPage As Integer
+    Friend StyleRecordCount As Short
 End Module

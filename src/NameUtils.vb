@@ -19,7 +19,7 @@ Module NameUtils
     ''' hit area of item index of layer kind (ClipRegionHelpers.AreaTypes, AreaIds, AreaRegions);
     ''' part 1 is its frame and part 2 its fill, both count as the item.
     ''' </summary>
-    Friend Sub ApplyMatches(ByVal kind As Integer, ByVal index As Integer, ByVal part As Integer)
+    Friend Sub AddHitArea(ByVal kind As Integer, ByVal index As Integer, ByVal part As Integer)
         Dim count As Integer
         If ClipRegionHelpers.AreaIds IsNot Nothing Then count = UBound(ClipRegionHelpers.AreaIds)
         For i As Integer = 1 To count

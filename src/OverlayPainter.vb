@@ -14,7 +14,7 @@ Module OverlayPainter
     ''' Draws the grid lines (ClipRegionHelpers.ColumnPositions and RowPositions) over the painted
     ''' cells inside region, when the grid is shown.
     ''' </summary>
-    Friend Sub PaintOverlay(ByVal region As Region)
+    Friend Sub DrawGridLines(ByVal region As Region)
         If Not ClipRegionHelpers.GridVisible Then Exit Sub
         Dim savedClip As Region = ClipRegionHelpers.Graphics2.Clip
         ClipRegionHelpers.Graphics2.SetClip(region, Drawing2D.CombineMode.Replace)

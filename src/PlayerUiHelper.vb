@@ -100,7 +100,7 @@ Friend Module PlayerUiHelper
 				partRegion = Nothing
 			Next regionIndex
 			Dim fullRegion As New System.Drawing.Region(visibleArea)
-			OverlayPainter.PaintOverlay(fullRegion)
+			OverlayPainter.DrawGridLines(fullRegion)
 			fullRegion.Dispose()
 			fullRegion = Nothing
 		End If

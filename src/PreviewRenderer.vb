@@ -206,7 +206,7 @@ Module PreviewRenderer
         CornerMath.ComputeCorners(layerImage, layerWidth, layerHeight, 1.0F, 0.0F, 0, 0, markerBase)
         layerImage = ShadowLayer.Image
         layerWidth = ItemSizing.ShadowWidth
-        layerHeight = MapDocumentSettings.LoadedCount
+        layerHeight = MapDocumentSettings.ShadowHeight
         CornerMath.ComputeCorners(layerImage, layerWidth, layerHeight, Transform.Zoom, AudioFileFilters.ShadowAngle, ShadowOffset.X, PreviewSettings.ShadowOffsetY, shadowCorners)
         CornerMath.ComputeCorners(layerImage, layerWidth, layerHeight, 1.0F, 0.0F, 0, 0, shadowBase)
         layerImage = Nothing

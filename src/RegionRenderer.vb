@@ -32,7 +32,7 @@ Module RegionRenderer
                 If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
                     ItemPainter.DrawColoredRect(itemIndex, cellBounds, cellRect)
                     If ClipRegionHelpers.clipEnabled Then
-                        NameUtils.ApplyMatches(2, itemIndex, 1)
+                        NameUtils.AddHitArea(2, itemIndex, 1)
                     End If
                 End If
                 ' The full region clip is restored before intersecting with the cell.
@@ -48,7 +48,7 @@ Module RegionRenderer
             End If
         End If
         CellFiller.FillCell(itemIndex, cellRect)
-        RenderUtilities.DrawBorderStyled(itemIndex, cellRect)
+        RenderUtilities.DrawRuledLines(itemIndex, cellRect)
         ' The copy is disposed right after queueing, so the queue must not hold on to it after
         ' the call.
         Dim clipCopy As Region = ClipRegionHelpers.Graphics2.Clip

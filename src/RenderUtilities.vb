@@ -93,7 +93,7 @@ Friend Module RenderUtilities
             offsetY = sngPosY / DisplaySettings.ZoomFactor
         End If
     End Sub
-    Friend Sub DrawBorderStyled(ByVal columnIndex As Integer, ByVal bounds As Rectangle)
+    Friend Sub DrawRuledLines(ByVal columnIndex As Integer, ByVal bounds As Rectangle)
         Dim sngColPerM, sngRowPerM As Single
         Dim intColor As System.Drawing.Color
         Dim intLineWidth As Integer

@@ -73,7 +73,7 @@ Friend Module ScreenUtilities
         End If
         If direction = 28 Then
             startRow = ChartDefaults.Pages(CellValue.CurrentPageNumber + 1).FirstRow
-            endRow = ChartDefaults.Pages(MeasurementSet.SampleIndex).LastRow
+            endRow = ChartDefaults.Pages(MeasurementSet.LastPage).LastRow
             stepValue = 1
         End If
         Dim kind As Integer, cell As Integer, row As Integer
@@ -83,7 +83,7 @@ Friend Module ScreenUtilities
                 For cell = RowTable.Rows(row).FirstCell To RowTable.Rows(row).LastCell
                     kind = CellTypes.Kinds(cell)
                     If kind = 5 OrElse kind = 6 OrElse kind = 7 Then
-                        NavigationHelpers.SelectTarget(1, row, target)
+                        NavigationHelpers.FindPageOfRow(1, row, target)
                         Return
                     End If
                 Next

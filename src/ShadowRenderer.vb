@@ -5,7 +5,7 @@ Module ShadowRenderer
     ''' </summary>
     Friend Sub Rebuild()
         Dim corners(3) As Point
-        CornerMath.ComputeCorners(ShadowLayer.Image, ItemSizing.ShadowWidth, MapDocumentSettings.LoadedCount, Transform.Zoom, AudioFileFilters.ShadowAngle, ShadowOffset.X, PreviewSettings.ShadowOffsetY, corners)
+        CornerMath.ComputeCorners(ShadowLayer.Image, ItemSizing.ShadowWidth, MapDocumentSettings.ShadowHeight, Transform.Zoom, AudioFileFilters.ShadowAngle, ShadowOffset.X, PreviewSettings.ShadowOffsetY, corners)
         FontDefaults.ShadowPoints(0) = corners(0)
         FontDefaults.ShadowPoints(1) = corners(1)
         FontDefaults.ShadowPoints(2) = corners(2)

@@ -156,7 +156,7 @@ Friend Module TextDrawing
         TransformHelpers.BuildTransform(picture, width, height, scale, angle, shiftX, shiftY, TransformState.FirstMatrix)
         picture = OverlayImages.SecondBitmap
         width = ItemSizing.FrameOffset
-        height = MapDocumentSettings.LoadedCount
+        height = MapDocumentSettings.ShadowHeight
         ' The second picture uses the same MaxZoom as the first but its own angle and shifts.
         scale = 1.0F + (ZoomSettings.MaxZoom - 1.0F) * progress
         angle = AudioFileFilters.TargetAngle * progress

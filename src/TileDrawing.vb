@@ -44,7 +44,7 @@ Module TileDrawing
             If Not ClipRegionHelpers.Graphics2.IsVisibleClipEmpty Then
                 LSD_Module1.DrawFrame(frameRectangle)
                 If ClipRegionHelpers.clipEnabled Then
-                    NameUtils.ApplyMatches(1, styleIndex, 1)
+                    NameUtils.AddHitArea(1, styleIndex, 1)
                 End If
             End If
             ' Undo the Exclude so the later Intersect starts from the full tile region again.

@@ -249,17 +249,17 @@ ErrorHandler:
         Dim style As TextRenderModule.HatchStyle
         Dim first As Integer
         If recordIndex = -1 Then
-            MeasurementSet.SampleTotal = reader.ReadInt16
+            MeasurementSet.StyleRecordCount = reader.ReadInt16
             ' Counts outside 0..1000 raise error 4008 before anything is allocated. A count of 0
             ' reads no records.
-            If (MeasurementSet.SampleTotal < 0) OrElse (MeasurementSet.SampleTotal > 1000) Then
+            If (MeasurementSet.StyleRecordCount < 0) OrElse (MeasurementSet.StyleRecordCount > 1000) Then
                 Err.Raise(4008)
             End If
-            StyleStorage.Allocate(MeasurementSet.SampleTotal)
+            StyleStorage.Allocate(MeasurementSet.StyleRecordCount)
         End If
         If recordIndex = -1 Then
             first = 1
-            last = MeasurementSet.SampleTotal
+            last = MeasurementSet.StyleRecordCount
         Else
             first = recordIndex
             last = recordIndex
@@ -324,7 +324,7 @@ ErrorHandler:
         ' The region starts empty, so only the base area and the page area are invalidated.
         region.MakeEmpty()
         ClipBuilder.AddBaseArea(region)
-        PageClipper.AddPageArea(x, y, region)
+        PageClipper.AddMarkerArea(x, y, region)
         FrameLayout.RefreshRegion(region)
         region.Dispose()
         region = Nothing

@@ -123,7 +123,7 @@ Public Class RegionDrawTests
         MarkerMetrics.Width = 10 : TimingSettings.MarkerHeight = 20
         PathSeparators.MarkerOffsetX = 5 : TimerState2.MarkerOffsetY = 6
         MarkerTransform.Angle = 0 : AudioFileFilters.ShadowAngle = 0 : Transform.Zoom = 1
-        ItemSizing.ShadowWidth = 30 : MapDocumentSettings.LoadedCount = 4
+        ItemSizing.ShadowWidth = 30 : MapDocumentSettings.ShadowHeight = 4
         ShadowOffset.X = 0 : PreviewSettings.ShadowOffsetY = 0
         DocumentState.Version = 7
         LayoutEngine.Recalculate()
