@@ -390,7 +390,7 @@ Partial Friend Class MainForm
                 ExpandToRow(controla_new_size)
             End If
 
-            MediaPlaybackHelpers.SizeFormToClient(Me, minimum_size)
+            MediaPlaybackHelpers.GetMinimumWindowSize(Me, minimum_size)
             MinimumSize = minimum_size
 
             DesktopBounds = controla_new_size

@@ -235,14 +235,14 @@ Module MediaPlaybackHelpers
 
 	End Function
 
-	Sub SizeFormToClient(ByVal form As System.Windows.Forms.Form, ByRef clientSize As System.Drawing.Size)
+	Sub GetMinimumWindowSize(ByVal form As System.Windows.Forms.Form, ByRef windowSize As System.Drawing.Size)
 		Dim borderWidth, borderHeight As Integer
 
 		With form
 			borderWidth = form.Width - form.ClientRectangle.Width
 			borderHeight = form.Height - form.ClientRectangle.Height
 
-			WindowSizing.AddBorders(borderWidth, borderHeight, New System.Drawing.Size(500, 400), clientSize)
+			WindowSizing.AddBorders(borderWidth, borderHeight, New System.Drawing.Size(500, 400), windowSize)
 		End With
 	End Sub
 

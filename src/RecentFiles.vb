@@ -16,13 +16,13 @@ Module RecentFiles
             ProjectInfo.ProjectList(i) = ProjectInfo.ProjectList(i - 1)
         Next
         ProjectInfo.ProjectList(1) = path
-        Refresh()
+        Save()
     End Sub
 
     ''' <summary>
     ''' Stores the list with the user's settings.
     ''' </summary>
-    Friend Sub Refresh()
+    Friend Sub Save()
         UserSettings.Save()
     End Sub
 End Module

@@ -255,7 +255,7 @@ Friend Module TextDrawing
         ' Only OK saves the title. The archive writer is optional and is skipped when absent.
         If result = DialogResult.OK Then
             ReportStore.SaveTitle(enteredText)
-            RecentFiles.Refresh()
+            RecentFiles.Save()
             If ArchiveState.Writer IsNot Nothing Then
                 With ArchiveState.Writer
                     .Reset()
