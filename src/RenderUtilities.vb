@@ -95,12 +95,12 @@ Friend Module RenderUtilities
     End Sub
     Friend Sub DrawRuledLines(ByVal columnIndex As Integer, ByVal bounds As Rectangle)
         Dim sngColPerM, sngRowPerM As Single
-        Dim intColor As System.Drawing.Color
+        Dim gridColor As System.Drawing.Color
         Dim intLineWidth As Integer
         Dim intLineStyle As Integer
         Dim sngGridSize As Single
         Dim iINDEXROW, intLeft, intTop, intRight, intBottom As Integer
-        Dim iasp As Boolean
+        Dim noBorder As Boolean
         Dim float4(3) As Single
         Dim iL_Y As Single
         Dim mypen As Pen
@@ -109,12 +109,12 @@ Friend Module RenderUtilities
         Dim intDashIndex As Integer
 
         intLineStyle = TableDefaults.Columns(columnIndex).LabelSpacing
-        intColor = TableDefaults.Columns(columnIndex).GridColor
+        gridColor = TableDefaults.Columns(columnIndex).GridColor
         ' Returning before the pen exists means there is nothing to dispose on this path. Every
         ' later path, including the GoTo, reaches Dispose.
-        If intLineStyle = 0 OrElse intColor.A = 0 Then Return
+        If intLineStyle = 0 OrElse gridColor.A = 0 Then Return
 
-        mypen = New Pen(intColor)
+        mypen = New Pen(gridColor)
 
 
         sngColPerM = TableDefaults.Columns(columnIndex).Multiplier / DisplaySettings.ZoomFactor
@@ -126,8 +126,8 @@ Friend Module RenderUtilities
         intRight = bounds.Right - 1
         intBottom = bounds.Bottom - 1
 
-        iasp = TableDefaults.Columns(columnIndex).NoBorder
-        If iasp Then
+        noBorder = TableDefaults.Columns(columnIndex).NoBorder
+        If noBorder Then
             intLineWidth = 0
         Else
             LineSettings.GetLineWidth(2, intLineWidth)
@@ -144,7 +144,7 @@ Friend Module RenderUtilities
         End Select
         ' Without a border the first rule is placed one spacing below the top. With a border it
         ' sits just inside the line width.
-        If iasp Then
+        If noBorder Then
             iL_Y = intTop + sngRowPerM - 1
         Else
             iL_Y = intTop + intLineWidth - 1
@@ -171,7 +171,7 @@ exitsub:
                 float4(2) = 3 * sngRowPerM / 17
                 float4(3) = float4(1)
             End If
-            If iasp Then
+            If noBorder Then
                 iL_Y = intTop + float4(1) - 1
             Else
                 iL_Y = intTop + intLineWidth - 1
@@ -180,7 +180,7 @@ exitsub:
             sngIndex = iL_Y
             ' With NoBorder the first step is already taken, so the cycle resumes at the second
             ' part.
-            If iasp Then
+            If noBorder Then
                 intDashIndex = 2
             Else
                 intDashIndex = 1
@@ -201,7 +201,7 @@ exitsub:
             If intLineStyle = 5 Then
                 fLine = sngColPerM
             End If
-            If iasp Then
+            If noBorder Then
                 iL_Y = intLeft + fLine - 1
             Else
                 iL_Y = intLeft + intLineWidth - 1
@@ -223,22 +223,22 @@ exitsub:
 
     Friend Sub ApplyQualityPreset(ByVal qualityLevel As Integer)
         ClipRegionHelpers.QualityLevel = qualityLevel
-        Dim sng_temp As Single
+        Dim weight As Single
 
         ' Level 1 maps to 0 and level 21 maps to 1. The weight below runs the opposite way, so the
         ' buffer grows with level while the other limits fall.
-        sng_temp = (ClipRegionHelpers.QualityLevel - 1) / 20
+        weight = (ClipRegionHelpers.QualityLevel - 1) / 20
 
-        BufferSettings.BufferSize = GeometryHelper.ComputeLogScaledValue(128, 10240, sng_temp)
+        BufferSettings.BufferSize = GeometryHelper.ComputeLogScaledValue(128, 10240, weight)
 
 
-        sng_temp = (21 - ClipRegionHelpers.QualityLevel) / 20
+        weight = (21 - ClipRegionHelpers.QualityLevel) / 20
 
-        CallCounter.Threshold = GeometryHelper.ComputeLogScaledValue(100, 1000, sng_temp)
-        VolumeInterop.SampleCount = GeometryHelper.ComputeLogScaledValue(12, 600, sng_temp)
-        CacheSettings.MaxItems = GeometryHelper.ComputeLogScaledValue(12, 600, sng_temp)
-        ProjectFileMetadata.MaxEntries = GeometryHelper.ComputeLogScaledValue(12, 240, sng_temp)
-        EffectDefaults.MaxEffects = GeometryHelper.ComputeLogScaledValue(8, 400, sng_temp)
+        CallCounter.Threshold = GeometryHelper.ComputeLogScaledValue(100, 1000, weight)
+        VolumeInterop.SampleCount = GeometryHelper.ComputeLogScaledValue(12, 600, weight)
+        CacheSettings.MaxItems = GeometryHelper.ComputeLogScaledValue(12, 600, weight)
+        ProjectFileMetadata.MaxEntries = GeometryHelper.ComputeLogScaledValue(12, 240, weight)
+        EffectDefaults.MaxEffects = GeometryHelper.ComputeLogScaledValue(8, 400, weight)
 
         ' QualityLevel and all the limits are set before Apply runs.
         LSD_Module1.RebuildAll()
