@@ -155,7 +155,7 @@ endsub:
 		TimingState.Panel1.SetStage(4)
 	End Sub
 	
-	Friend Sub LoadCellValue(ByVal fontIndex As Integer, ByVal slot As Integer, ByVal reserved As Integer)
+	Friend Sub LoadSlotImage(ByVal fontIndex As Integer, ByVal slot As Integer, ByVal reserved As Integer)
 		Dim isValid As Boolean
 		Dim fileFound As Boolean
 		Dim zoom As Integer = PreviewSettings.Zoom
@@ -167,28 +167,28 @@ endsub:
 		Call OverlayController.TryLoadImage(fileName, fileFound, isValid, ClipRegionHelpers.Images(slot))
 		' Error codes are 0 for ok, -1 for missing, -2 for invalid and -3 for a size mismatch.
 		' Missing is tested first, then validity, then size.
-		If Not fileFound Then GoTo scoreboarderr
+		If Not fileFound Then GoTo MissingFile
 		
 		If Not isValid Then
-			GoTo scoreboarderr2
+			GoTo InvalidImage
 		End If
 		
-		If ClipRegionHelpers.Images(slot).Width <> FontCatalog.Fonts(fontIndex).ImageWidth Or ClipRegionHelpers.Images(slot).Height <> FontCatalog.Fonts(fontIndex).ImageHeight Then GoTo scoreboarderr1
+		If ClipRegionHelpers.Images(slot).Width <> FontCatalog.Fonts(fontIndex).ImageWidth Or ClipRegionHelpers.Images(slot).Height <> FontCatalog.Fonts(fontIndex).ImageHeight Then GoTo SizeMismatch
 		ClipRegionHelpers.ErrorCodes(slot) = 0
 		ClipRegionHelpers.ErrorMessages(slot) = ""
 		Exit Sub
 		
-scoreboarderr: 
+MissingFile: 
 		ClipRegionHelpers.ErrorCodes(slot) = -1
 		ClipRegionHelpers.ErrorMessages(slot) = TextMeasurer.FormatMessage(MessageTexts.FileMissing, fileName, False)
 		Exit Sub
 		
-scoreboarderr1: 
+SizeMismatch: 
 		ClipRegionHelpers.ErrorCodes(slot) = -3
 		ClipRegionHelpers.ErrorMessages(slot) = TextMeasurer.FormatMessage(VolumeInterop.DeviceLabel, fileName, False)
 		Exit Sub
 		
-scoreboarderr2: 
+InvalidImage: 
 		ClipRegionHelpers.ErrorCodes(slot) = -2
 		ClipRegionHelpers.ErrorMessages(slot) = TextMeasurer.FormatMessage(ErrorTexts.InvalidFile, fileName, True)
 		Exit Sub
