@@ -56,7 +56,7 @@ Partial Friend Class PagedToolbarForm
         layReg = layerOrder(lay)
         sLayer = ClipRegionHelpers.LayerNames(layReg)
         layPy = SizeTable.FontSizes(zoomIndex)
-        TextDrawing.DrawStyledText(pageGraphics, sLayer, 1, layPy, 0, idx, bounds, StringAlignment.Near, StringAlignment.Center, 4096, 3)
+        TextDrawing.DrawStyledText(pageGraphics, sLayer, 1, layPy, 0, idx, bounds, StringAlignment.Near, StringAlignment.Center, StringFormatFlags.NoWrap, StringTrimming.EllipsisCharacter)
     End Sub
 
     Friend Sub PrimaryScrollBar_KeyDown(ByVal Sender As Object, ByVal e As KeyEventArgs) Handles PrimaryScrollBar.KeyDown
@@ -336,7 +336,7 @@ Partial Friend Class PagedToolbarForm
         ThreadHelper.Pause(5)
         SecureStreamState.HostForm = Nothing
         LoadLayers()
-        BuildPages()
+        BuildRows()
         InitGraphics()
         ReplacePrimaryButton()
         ApplyFonts()
@@ -573,7 +573,7 @@ Partial Friend Class PagedToolbarForm
     ''' <summary>
     ''' The page has a row for each entry of LayerOrder; a row's item id is its layer.
     ''' </summary>
-    Friend Sub BuildPages()
+    Friend Sub BuildRows()
         Dim row As Integer
         pageCount = UBound(LayerOrder)
         ReDim ClipRegionHelpers.ItemIds(pageCount)
@@ -690,7 +690,7 @@ Partial Friend Class PagedToolbarForm
         If fromRow < SelectedRow Then Array.Copy(LayerOrder, fromRow + 1, LayerOrder, fromRow, SelectedRow - fromRow)
         If fromRow > SelectedRow Then Array.Copy(LayerOrder, SelectedRow, LayerOrder, SelectedRow + 1, fromRow - SelectedRow)
         LayerOrder(SelectedRow) = movedLayer
-        BuildPages()
+        BuildRows()
         DrawPage()
     End Sub
 

@@ -47,7 +47,7 @@ Public Class PagedToolbarFormTests
         Try
             Using palette As New PagedToolbarForm()
                 palette.LoadLayers()
-                palette.BuildPages()
+                palette.BuildRows()
                 palette.InitGraphics()
                 palette.ComputeItemHeight()
                 palette.ResizeControls()
