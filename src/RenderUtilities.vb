@@ -99,7 +99,7 @@ Friend Module RenderUtilities
         Dim intLineWidth As Integer
         Dim intLineStyle As Integer
         Dim sngGridSize As Single
-        Dim iINDEXROW, intLeft, intTop, intRight, intBottom As Integer
+        Dim linePos, intLeft, intTop, intRight, intBottom As Integer
         Dim noBorder As Boolean
         Dim float4(3) As Single
         Dim iL_Y As Single
@@ -152,8 +152,8 @@ Friend Module RenderUtilities
 
         sngGridSize = intBottom - 1
         For sngIndex = iL_Y To sngGridSize Step sngRowPerM
-            iINDEXROW = CInt(Fix(sngIndex))
-            ClipRegionHelpers.Graphics2.DrawLine(mypen, intLeft, iINDEXROW, intRight, iINDEXROW)
+            linePos = CInt(Fix(sngIndex))
+            ClipRegionHelpers.Graphics2.DrawLine(mypen, intLeft, linePos, intRight, linePos)
         Next
 exitsub:
 
@@ -186,8 +186,8 @@ exitsub:
                 intDashIndex = 1
             End If
             Do
-                iINDEXROW = CInt(Fix(sngIndex))
-                ClipRegionHelpers.Graphics2.DrawLine(mypen, intLeft, iINDEXROW, intRight, iINDEXROW)
+                linePos = CInt(Fix(sngIndex))
+                ClipRegionHelpers.Graphics2.DrawLine(mypen, intLeft, linePos, intRight, linePos)
                 sngIndex = sngIndex + float4(intDashIndex)
                 intDashIndex = intDashIndex + 1
                 If intDashIndex > 3 Then intDashIndex = 1
@@ -208,8 +208,8 @@ exitsub:
             End If
             sngGridSize = intRight - 1
             For sngIndex = iL_Y To sngGridSize Step fLine
-                iINDEXROW = CInt(Fix(sngIndex))
-                ClipRegionHelpers.Graphics2.DrawLine(mypen, iINDEXROW, intTop, iINDEXROW, intBottom)
+                linePos = CInt(Fix(sngIndex))
+                ClipRegionHelpers.Graphics2.DrawLine(mypen, linePos, intTop, linePos, intBottom)
             Next
         End If
         mypen.Dispose()
