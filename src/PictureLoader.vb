@@ -264,7 +264,7 @@ Module PictureLoader
                 End If
             End If
 
-            RenderUtilities.CloneIntArrays(FontCatalog.Pens(i), pen)
+            RenderUtilities.CopyPenStyle(FontCatalog.Pens(i), pen)
         Next
 
         ' This runs only after every record is stored, because a linked record may point to a slot
@@ -273,12 +273,12 @@ Module PictureLoader
         If linkedCount > 0 Then
             For i = firstIndex To lastIndex
                 If FontCatalog.Pens(i).StartY = 2 Then
-                    RenderUtilities.CloneIntArrays(pen, FontCatalog.Pens(i))
+                    RenderUtilities.CopyPenStyle(pen, FontCatalog.Pens(i))
                     sourceIndex = pen.EndX
                     If sourceIndex < LBound(FontCatalog.Pens) OrElse sourceIndex > UBound(FontCatalog.Pens) Then
                         Err.Raise(4008)
                     End If
-                    RenderUtilities.CloneIntArrays(linked, FontCatalog.Pens(sourceIndex))
+                    RenderUtilities.CopyPenStyle(linked, FontCatalog.Pens(sourceIndex))
                     pen.X = linked.X
                     pen.Y = linked.Y
                     pen.Width = linked.Width
@@ -292,7 +292,7 @@ Module PictureLoader
                     pen.Repeat = linked.Repeat
                     pen.Label = linked.Label
                     pen.Format = linked.Format
-                    RenderUtilities.CloneIntArrays(FontCatalog.Pens(i), pen)
+                    RenderUtilities.CopyPenStyle(FontCatalog.Pens(i), pen)
                 End If
             Next
         End If

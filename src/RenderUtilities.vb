@@ -12,7 +12,7 @@ Friend Module RenderUtilities
     Friend Sub AdvanceTimer(ByVal timerId As Integer, ByRef handled As Boolean)
         TimerScheduler.RunTimer(1, timerId, handled)
     End Sub
-    Friend Sub CloneIntArrays(ByRef target As TextRenderModule.PenStyle, ByRef source As TextRenderModule.PenStyle)
+    Friend Sub CopyPenStyle(ByRef target As TextRenderModule.PenStyle, ByRef source As TextRenderModule.PenStyle)
         target = source
         If source.Frame = 46 AndAlso source.LineSpacing = 2 Then
             ' Clone makes new arrays with the same values. Only type 46 subtype 2 gets them.
