@@ -44,7 +44,7 @@ Partial Friend Class MainForm
 	Friend LoopSlot As Integer
 #End Region
 
-	Friend Sub RebuildPanels(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+	Friend Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 		Dim pageCount As Integer
 		Dim factor As Single
@@ -355,7 +355,7 @@ Partial Friend Class MainForm
 	End Sub
 
 
-	Friend Sub OnTimerTick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles DefaultSize.Click
+	Friend Sub ReplayGroupButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DefaultSize.Click
 
 		Dim counter As Integer = DocumentExportOptions.ExportedPages
 		Dim factor As Single = StatusFormat.Weight

@@ -94,7 +94,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub OnUpdateTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NameTextBox.LostFocus, EmailTextBox.LostFocus, PhoneTextBox.LostFocus, AddressTextBox.LostFocus, CityTextBox.LostFocus, ZipTextBox.LostFocus, CommentTextBox.LostFocus, SearchTextBox2.LostFocus, InputTextBox.LostFocus, SearchTextBox.LostFocus
+    Friend Sub SectionTextBox_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NameTextBox.LostFocus, EmailTextBox.LostFocus, PhoneTextBox.LostFocus, AddressTextBox.LostFocus, CityTextBox.LostFocus, ZipTextBox.LostFocus, CommentTextBox.LostFocus, SearchTextBox2.LostFocus, InputTextBox.LostFocus, SearchTextBox.LostFocus
 
         If BufferConfig.IsLocked = True Then Exit Sub
         RefreshControls()
@@ -138,7 +138,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub OnTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageScrollBar.ValueChanged
+    Friend Sub PageScrollBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageScrollBar.ValueChanged
 
         If IsRebuilding Then
             SyncPlayers()

@@ -308,7 +308,7 @@ Partial Friend Class MainForm
 		Next
 	End Sub
 	
-	Friend Sub OnTimerTick3(ByVal Sender As Object, ByVal e As System.EventArgs) Handles statusTimer.Tick
+	Friend Sub StatusTimer_Tick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles statusTimer.Tick
 		
 		Dim canAdvance As Boolean
 		Dim singleVideo As Boolean = TrackData.PlaybackMode = 0 And RichTextDefaults.Styles(TrackData.VideoPaneStyle).DividerY = 1
@@ -455,7 +455,7 @@ Partial Friend Class MainForm
 		
 	End Sub
 	
-	Friend Sub OnFormResize(ByVal Sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.GotFocus, NameTextBox.GotFocus, EmailTextBox.GotFocus, PhoneTextBox.GotFocus, AddressTextBox.GotFocus, CityTextBox.GotFocus, InputTextBox.GotFocus, SearchTextBox2.GotFocus, CommentTextBox.GotFocus, ZipTextBox.GotFocus, ButtonNine.GotFocus, SubmitButton2.GotFocus, ButtonOne.GotFocus, ButtonTwo.GotFocus, ButtonEight.GotFocus, ButtonSeven.GotFocus, ButtonSix.GotFocus, ButtonFive.GotFocus, ButtonFour.GotFocus, ButtonThree.GotFocus
+	Friend Sub SectionControl_GotFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.GotFocus, NameTextBox.GotFocus, EmailTextBox.GotFocus, PhoneTextBox.GotFocus, AddressTextBox.GotFocus, CityTextBox.GotFocus, InputTextBox.GotFocus, SearchTextBox2.GotFocus, CommentTextBox.GotFocus, ZipTextBox.GotFocus, ButtonNine.GotFocus, SubmitButton2.GotFocus, ButtonOne.GotFocus, ButtonTwo.GotFocus, ButtonEight.GotFocus, ButtonSeven.GotFocus, ButtonSix.GotFocus, ButtonFive.GotFocus, ButtonFour.GotFocus, ButtonThree.GotFocus
 		
 		If BufferConfig.IsLocked Then Exit Sub
 		

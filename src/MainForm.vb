@@ -77,7 +77,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         DrawAll(e.Graphics)
     End Sub
 
-    Friend Sub HandleIdleCheck(ByVal sender As Object, _
+    Friend Sub ResumeButton_Click(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles StatusPane.Click
         If IsAnyPlaying() Then Exit Sub
         IdleHandler.Run()
