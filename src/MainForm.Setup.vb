@@ -265,20 +265,20 @@ Partial Friend Class MainForm
         Dim allowed As Boolean
         allowed = True
 
-        Dim ctr_state As Long
-        Dim ctr_qkl As Integer
+        Dim currentTicks As Long
+        Dim slot As Integer
 
-        For ctr_qkl = 1 To 4
-            If ClipRegionHelpers.SlotTypes(ctr_qkl) <> -1 AndAlso SlotActive(ctr_qkl) Then
+        For slot = 1 To 4
+            If ClipRegionHelpers.SlotTypes(slot) <> -1 AndAlso SlotActive(slot) Then
 
-                If Not SectionEnabled(ctr_qkl) Then
-                    HighResTimer.QueryCounter(ctr_state)
-                    If ctr_state - LastActionTime < 2000 Then
+                If Not SectionEnabled(slot) Then
+                    HighResTimer.QueryCounter(currentTicks)
+                    If currentTicks - LastActionTime < 2000 Then
                         allowed = False
                     End If
                 End If
 
-                If SectionEnabled(ctr_qkl) AndAlso Not TrackStarted(ctr_qkl) Then
+                If SectionEnabled(slot) AndAlso Not TrackStarted(slot) Then
                     allowed = False
                 End If
 
@@ -313,30 +313,30 @@ Partial Friend Class MainForm
         Dim minimum_size As System.Drawing.Size
         Dim y_decrease As Integer
         Dim client_size As System.Drawing.Size
-        Dim textbox_width_calculated As Integer
+        Dim windowWidth As Integer
         Dim offset_x As Integer
         Dim form_offset As System.Drawing.Point
-        Dim defaultsize As System.Drawing.Size
-        Dim controla_new_size As System.Drawing.Rectangle
+        Dim windowSize As System.Drawing.Size
+        Dim newBounds As System.Drawing.Rectangle
         Dim x_decrease As Integer
         Dim NewControlSize As System.Drawing.Size
         Dim Screenwindowsize As System.Drawing.Rectangle
-        Dim controla_new_location As System.Drawing.Point
-        Dim Looplimit, border_difference_y As Integer
+        Dim newLocation As System.Drawing.Point
+        Dim newBorderY, border_difference_y As Integer
         Dim new_window_location As System.Drawing.Point
-        Dim textbox_height_calculated As Integer
+        Dim windowHeight As Integer
         Dim offset_y As Integer
 
-        TextMetrics.Measure(WindowBounds.SavedBounds, textbox_width_calculated, textbox_height_calculated)
+        TextMetrics.Measure(WindowBounds.SavedBounds, windowWidth, windowHeight)
 
         Screenwindowsize = PreviewSettings.ScreenArea
 
-        If textbox_width_calculated > Screenwindowsize.Width Then
-            textbox_width_calculated = Screenwindowsize.Width
+        If windowWidth > Screenwindowsize.Width Then
+            windowWidth = Screenwindowsize.Width
         End If
 
-        If textbox_height_calculated > Screenwindowsize.Height Then
-            textbox_height_calculated = Screenwindowsize.Height
+        If windowHeight > Screenwindowsize.Height Then
+            windowHeight = Screenwindowsize.Height
         End If
 
         If LayoutOptions.Arrangement = 3 Then
@@ -348,57 +348,57 @@ Partial Friend Class MainForm
 
         Do
 
-            x_decrease = textbox_width_calculated - border_difference_x
-            y_decrease = textbox_height_calculated - border_difference_y
+            x_decrease = windowWidth - border_difference_x
+            y_decrease = windowHeight - border_difference_y
 
             ScreenUtilities.ApplyScaledSize(x_decrease, y_decrease, NewControlSize)
 
             LayoutState.ClientArea = NewControlSize
 
-            WindowSizing.AddBorders(border_difference_x, border_difference_y, NewControlSize, defaultsize)
+            WindowSizing.AddBorders(border_difference_x, border_difference_y, NewControlSize, windowSize)
 
             form_offset = ClipboardState.SavedLocation
 
-            client_size = New System.Drawing.Size(defaultsize.Width - border_difference_x, defaultsize.Height - border_difference_y)
+            client_size = New System.Drawing.Size(windowSize.Width - border_difference_x, windowSize.Height - border_difference_y)
             LayoutHelper.CenterInClient(client_size, NewControlSize, new_window_location)
 
             offset_x = new_window_location.X - form_offset.X
             offset_y = new_window_location.Y - form_offset.Y
 
-            controla_new_location = WindowBounds.SavedBounds.Location
-            controla_new_location.Offset(-offset_x, -offset_y)
+            newLocation = WindowBounds.SavedBounds.Location
+            newLocation.Offset(-offset_x, -offset_y)
 
-            If controla_new_location.X < Screenwindowsize.Left Then
-                controla_new_location.X = Screenwindowsize.Left
+            If newLocation.X < Screenwindowsize.Left Then
+                newLocation.X = Screenwindowsize.Left
             End If
 
-            If controla_new_location.Y < Screenwindowsize.Top Then
-                controla_new_location.Y = Screenwindowsize.Top
+            If newLocation.Y < Screenwindowsize.Top Then
+                newLocation.Y = Screenwindowsize.Top
             End If
 
-            If controla_new_location.X + defaultsize.Width > Screenwindowsize.Right Then
-                controla_new_location.X = Screenwindowsize.Right - defaultsize.Width
+            If newLocation.X + windowSize.Width > Screenwindowsize.Right Then
+                newLocation.X = Screenwindowsize.Right - windowSize.Width
             End If
 
-            If controla_new_location.Y + defaultsize.Height > Screenwindowsize.Bottom Then
-                controla_new_location.Y = Screenwindowsize.Bottom - defaultsize.Height
+            If newLocation.Y + windowSize.Height > Screenwindowsize.Bottom Then
+                newLocation.Y = Screenwindowsize.Bottom - windowSize.Height
             End If
 
-            controla_new_size = New System.Drawing.Rectangle(controla_new_location, defaultsize)
+            newBounds = New System.Drawing.Rectangle(newLocation, windowSize)
 
             If LayoutOptions.Arrangement = 3 Then
-                ExpandToRow(controla_new_size)
+                ExpandToRow(newBounds)
             End If
 
             MediaPlaybackHelpers.GetMinimumWindowSize(Me, minimum_size)
             MinimumSize = minimum_size
 
-            DesktopBounds = controla_new_size
+            DesktopBounds = newBounds
 
-            Looplimit = Me.Height - Me.ClientRectangle.Height
+            newBorderY = Me.Height - Me.ClientRectangle.Height
 
-            If Looplimit = border_difference_y Then Exit Do
-            border_difference_y = Looplimit
+            If newBorderY = border_difference_y Then Exit Do
+            border_difference_y = newBorderY
 
         Loop
 
