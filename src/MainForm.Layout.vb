@@ -250,7 +250,7 @@ Partial Friend Class MainForm
         For i = 1 To 6
             ' Checks sections 1 to 6 in order, and only the first containing section is switched
             ' to.
-            If ClipRegionHelpers.SectionBounds(i).Contains(ActiveSection, ClickCount) Then
+            If ClipRegionHelpers.SectionBounds(i).Contains(ClickX, ClickY) Then
                 SelectionTools.HideAll()
                 SwitchRegion(i)
                 Exit For
@@ -354,7 +354,7 @@ Partial Friend Class MainForm
                         SlotEnds(slot) = MediaLibrary.Items(source).EndTime
                         ' A newly loaded slot starts disabled, not looping, not paused, at speed
                         ' 1.0.
-                        SectionEnabled(slot) = False
+                        PlayerLoaded(slot) = False
                         SlotLooping(slot) = False
                         SlotPaused(slot) = False
                         SlotSpeed(slot) = 1.0

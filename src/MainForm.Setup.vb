@@ -78,7 +78,7 @@ Partial Friend Class MainForm
 
     Friend Sub EvaluateState(ByRef state As Boolean)
 
-        state = HoldTime = 5 And ColumnIndex = ClipRegionHelpers.ActiveColumn
+        state = HitKind = 5 And HitTarget = ClipRegionHelpers.ActiveColumn
 
     End Sub
 
@@ -271,14 +271,14 @@ Partial Friend Class MainForm
         For slot = 1 To 4
             If ClipRegionHelpers.SlotTypes(slot) <> -1 AndAlso SlotActive(slot) Then
 
-                If Not SectionEnabled(slot) Then
+                If Not PlayerLoaded(slot) Then
                     HighResTimer.QueryCounter(currentTicks)
                     If currentTicks - LastActionTime < 2000 Then
                         allowed = False
                     End If
                 End If
 
-                If SectionEnabled(slot) AndAlso Not TrackStarted(slot) Then
+                If PlayerLoaded(slot) AndAlso Not PlayerStopped(slot) Then
                     allowed = False
                 End If
 

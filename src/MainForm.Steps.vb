@@ -3,18 +3,18 @@ Option Explicit On
 Partial Friend Class MainForm
 	Inherits System.Windows.Forms.Form
 	
-	Friend ActiveSection As Integer
-	Friend ClickCount As Integer
-	Friend SectionEnabled(4) As Boolean
-	Friend HoldTime As Integer
-	Friend TrackStarted(4) As Boolean
+	Friend ClickX As Integer
+	Friend ClickY As Integer
+	Friend PlayerLoaded(4) As Boolean
+	Friend HitKind As Integer
+	Friend PlayerStopped(4) As Boolean
 	Friend Const MaxSection As Integer = 10
 	Friend PausedFlags(4) As Boolean
 	Friend PlaybackRates(4) As Double
 	Friend PlayingLoop As Boolean
 	Friend PaddingSize As Integer
 	Friend BottomMargin As Integer
-	Friend ColumnIndex As Integer
+	Friend HitTarget As Integer
 	Friend HoverControl As System.Windows.Forms.Control 'control found under the mouse
 	Friend SectionTextBoxes() As System.Windows.Forms.TextBox
 	Friend Buttons() As System.Windows.Forms.Button
@@ -22,7 +22,7 @@ Partial Friend Class MainForm
 	Private PendingFlags As Integer
 	
 	
-	Friend Const MaxTracks As Integer = 32
+	Friend Const TrackMarkerType As Integer = 32
 	
 	Friend Sub ArrangeControls()
 		
@@ -143,10 +143,10 @@ Partial Friend Class MainForm
 			If Sender Is Players(index) Then Exit For
 		Next
 		
-		If Not SectionEnabled(index) AndAlso Players(index).playState = WMPLib.WMPPlayState.wmppsPlaying Then
+		If Not PlayerLoaded(index) AndAlso Players(index).playState = WMPLib.WMPPlayState.wmppsPlaying Then
 			
 			'set the player loaded flag to avoid processing this again
-			SectionEnabled(index) = True
+			PlayerLoaded(index) = True
 			
 			If BackupSettings.IsDirty Then
 				ScalePlayer(index)
@@ -154,8 +154,8 @@ Partial Friend Class MainForm
 			
 		End If
 		
-		If SectionEnabled(index) AndAlso Players(index).playState = WMPLib.WMPPlayState.wmppsStopped Then
-			TrackStarted(index) = True
+		If PlayerLoaded(index) AndAlso Players(index).playState = WMPLib.WMPPlayState.wmppsStopped Then
+			PlayerStopped(index) = True
 		End If
 		
 	End Sub
@@ -165,12 +165,12 @@ Partial Friend Class MainForm
 		Dim comment As String
 		Dim y As Integer
 		Dim entryIndex As Integer
-		Dim x As Integer = ActiveSection
-		y = ClickCount
+		Dim x As Integer = ClickX
+		y = ClickY
 		
 		HitTest(x, y)
 		
-		EntryHelpers.FindEntry(HoldTime, ColumnIndex, entryIndex)
+		EntryHelpers.FindEntry(HitKind, HitTarget, entryIndex)
 		
 		If entryIndex = -1 Then
 			comment = ""
@@ -365,7 +365,7 @@ Partial Friend Class MainForm
 	Friend Sub GetValue(ByRef value As Integer)
 		
 		Dim result As Integer
-		EntryLookup.GetValue(HoldTime, ColumnIndex, result)
+		EntryLookup.GetValue(HitKind, HitTarget, result)
 		value = result
 		
 	End Sub
@@ -374,7 +374,7 @@ Partial Friend Class MainForm
 		
 		Dim marker As Integer
 		For marker = TrackData.MarkerCount To 1 Step -1
-			If TrackData.MarkerSections(marker) = section AndAlso TrackData.MarkerTypes(marker) = MaxTracks AndAlso TrackData.MarkerRegions(marker).IsVisible(CSng(x), CSng(y)) Then
+			If TrackData.MarkerSections(marker) = section AndAlso TrackData.MarkerTypes(marker) = TrackMarkerType AndAlso TrackData.MarkerRegions(marker).IsVisible(CSng(x), CSng(y)) Then
 				kind = TrackData.MarkerTypes(marker)
 				index = TrackData.MarkerIndexes(marker)
 				Exit Sub
@@ -403,33 +403,33 @@ Partial Friend Class MainForm
 				zoneIndex = TrackData.ZoneIndexes(zone)
 				Select Case zoneKind
 					Case 1
-						ClampPosition(zoneIndex, zone, x, y, HoldTime, ColumnIndex)
+						ClampPosition(zoneIndex, zone, x, y, HitKind, HitTarget)
 						Exit For
 					Case 2
-						SnapPosition(zoneIndex, zone, x, y, HoldTime, ColumnIndex)
+						SnapPosition(zoneIndex, zone, x, y, HitKind, HitTarget)
 						Exit For
 					Case 3
-						HoldTime = zoneKind
-						ColumnIndex = zoneIndex
+						HitKind = zoneKind
+						HitTarget = zoneIndex
 						Exit For
 					Case 5
-						HoldTime = zoneKind
-						ColumnIndex = zoneIndex
+						HitKind = zoneKind
+						HitTarget = zoneIndex
 						Exit For
 					Case 6
-						HoldTime = zoneKind
-						ColumnIndex = zoneIndex
+						HitKind = zoneKind
+						HitTarget = zoneIndex
 						Exit For
 					Case 7
-						HoldTime = zoneKind
-						ColumnIndex = zoneIndex
+						HitKind = zoneKind
+						HitTarget = zoneIndex
 						Exit For
 				End Select
 			End If
 		Next
 		
 		If VideoOptions.ShowVideoPane Then
-			HitTestSplitter(HoldTime, ColumnIndex, x, y)
+			HitTestSplitter(HitKind, HitTarget, x, y)
 		End If
 		
 	End Sub

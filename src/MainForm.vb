@@ -266,7 +266,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
             Players(slot).Ctlcontrols.stop()
             PausedFlags(slot) = False
             SlotPaused(slot) = False
-            TrackStarted(slot) = False
+            PlayerStopped(slot) = False
             If restart Then Groups(slot).ResetDisplay()
             Groups(slot).SetPlaying(False)
         Next
@@ -563,8 +563,8 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' </summary>
     Friend Sub OnMouseUpPane(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
         If button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
-        ActiveSection = x
-        ClickCount = y
+        ClickX = x
+        ClickY = y
         SelectRegionAtPoint()
         ApplySelection(False)
     End Sub

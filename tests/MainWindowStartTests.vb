@@ -44,11 +44,11 @@ Public Class MainWindowStartTests
         ClipRegionHelpers.EntryValues = New Integer() {0, 11, 22}
         Using main As New MainForm
             Dim value As Integer
-            main.HoldTime = 5
-            main.ColumnIndex = 9
+            main.HitKind = 5
+            main.HitTarget = 9
             main.GetValue(value)
             Assert.Equal(22, value)
-            main.ColumnIndex = 8
+            main.HitTarget = 8
             main.GetValue(value)
             Assert.Equal(-1, value)
         End Using
