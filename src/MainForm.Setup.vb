@@ -499,26 +499,26 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub ClampPosition(ByVal regionIndex As Integer, ByVal typeFilter As Integer, ByVal x As Integer, ByVal y As Integer, ByRef result As Integer, ByRef target As Integer)
+    Friend Sub HitTestSectionZone(ByVal regionIndex As Integer, ByVal section As Integer, ByVal x As Integer, ByVal y As Integer, ByRef result As Integer, ByRef target As Integer)
 
         Dim bounds As System.Drawing.Rectangle
 
         RegionLookup.GetRegion(1, regionIndex, bounds)
         If bounds.Contains(x, y) Then
-            FindTrackAt(typeFilter, x, y, result, target)
+            FindTrackAt(section, x, y, result, target)
             If result <> 0 Then Exit Sub
 
-            FindIndexByType(typeFilter, x, y, result, target)
+            FindIndexByType(section, x, y, result, target)
             If result <> 0 Then Exit Sub
 
-            HitTestRegion(typeFilter, x, y, result, target)
+            HitTestRegion(section, x, y, result, target)
             If result <> 0 Then
                 If result <> 11 Then Exit Sub
-                FindPanelAt(typeFilter, x, y, result, target)
+                FindPanelAt(section, x, y, result, target)
                 Exit Sub
             End If
 
-            FindPanelAt(typeFilter, x, y, result, target)
+            FindPanelAt(section, x, y, result, target)
             If result <> 0 Then Exit Sub
         End If
 

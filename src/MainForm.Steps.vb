@@ -403,10 +403,10 @@ Partial Friend Class MainForm
 				zoneIndex = TrackData.ZoneIndexes(zone)
 				Select Case zoneKind
 					Case 1
-						ClampPosition(zoneIndex, zone, x, y, HitKind, HitTarget)
+						HitTestSectionZone(zoneIndex, zone, x, y, HitKind, HitTarget)
 						Exit For
 					Case 2
-						SnapPosition(zoneIndex, zone, x, y, HitKind, HitTarget)
+						HitTestRegionZone(zoneIndex, zone, x, y, HitKind, HitTarget)
 						Exit For
 					Case 3
 						HitKind = zoneKind
@@ -429,7 +429,7 @@ Partial Friend Class MainForm
 		Next
 		
 		If VideoOptions.ShowVideoPane Then
-			HitTestSplitter(HitKind, HitTarget, x, y)
+			HitTestCommandBars(HitKind, HitTarget, x, y)
 		End If
 		
 	End Sub

@@ -355,7 +355,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     End Sub
 
     ''' <summary>
-    ''' The zones are the six sections, each tested through ClampPosition.
+    ''' The zones are the six sections, each tested through HitTestSectionZone.
     ''' </summary>
     Friend Sub RebuildZones()
         Dim zone As Integer
@@ -370,7 +370,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Next
     End Sub
 
-    Friend Sub SnapPosition(ByVal regionIndex As Integer, ByVal zone As Integer, ByVal x As Integer, ByVal y As Integer, ByRef result As Integer, ByRef target As Integer)
+    Friend Sub HitTestRegionZone(ByVal regionIndex As Integer, ByVal zone As Integer, ByVal x As Integer, ByVal y As Integer, ByRef result As Integer, ByRef target As Integer)
         result = 2
         target = regionIndex
         HitTestRegion(regionIndex, x, y, result, target)
@@ -393,7 +393,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' <summary>
     ''' A point on the command bar under an enabled video panel gives kind 4 and the slot.
     ''' </summary>
-    Friend Sub HitTestSplitter(ByRef result As Integer, ByRef target As Integer, ByVal x As Integer, ByVal y As Integer)
+    Friend Sub HitTestCommandBars(ByRef result As Integer, ByRef target As Integer, ByVal x As Integer, ByVal y As Integer)
         Dim slot As Integer
         For slot = 1 To 4
             If SlotEnabled(slot) AndAlso Groups(slot).Bounds.Contains(x, y) Then
