@@ -362,11 +362,9 @@ Partial Friend Class MainForm
 		
 	End Sub
 	
-	Friend Sub GetValue(ByRef value As Integer)
+	Friend Sub GetHitValue(ByRef value As Integer)
 		
-		Dim result As Integer
-		EntryLookup.GetValue(HitKind, HitTarget, result)
-		value = result
+		EntryLookup.GetValue(HitKind, HitTarget, value)
 		
 	End Sub
 	

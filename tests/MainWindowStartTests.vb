@@ -37,7 +37,7 @@ Public Class MainWindowStartTests
     End Sub
 
     <Fact>
-    Public Sub GetValueGivesTheValueOfTheEntryHitOrMinusOne()
+    Public Sub GetHitValueGivesTheValueOfTheEntryHitOrMinusOne()
         ClipRegionHelpers.EntryCount = 2
         ClipRegionHelpers.EntryKinds = New Integer() {0, 3, 5}
         ClipRegionHelpers.EntryIndexes = New Integer() {0, 7, 9}
@@ -46,10 +46,10 @@ Public Class MainWindowStartTests
             Dim value As Integer
             main.HitKind = 5
             main.HitTarget = 9
-            main.GetValue(value)
+            main.GetHitValue(value)
             Assert.Equal(22, value)
             main.HitTarget = 8
-            main.GetValue(value)
+            main.GetHitValue(value)
             Assert.Equal(-1, value)
         End Using
     End Sub
