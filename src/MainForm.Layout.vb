@@ -206,7 +206,7 @@ Partial Friend Class MainForm
         RightPane.Visible = False
         BottomPane.Top = -10000
         OpenButton.Visible = False
-        StatusPane.Visible = False
+        ResumeButton.Visible = False
         DetailPane.Visible = False
         TagBox.Visible = False
     End Sub
@@ -421,7 +421,7 @@ Partial Friend Class MainForm
     Friend Sub CenterOnButton(ByVal target As System.Windows.Forms.Button)
     End Sub
 
-    Friend Sub Control_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.MouseLeave, NameTextBox.MouseLeave, EmailTextBox.MouseLeave, PhoneTextBox.MouseLeave, AddressTextBox.MouseLeave, ButtonNine.MouseLeave, CityTextBox.MouseLeave, InputTextBox.MouseLeave, SearchTextBox2.MouseLeave, CommentTextBox.MouseLeave, SubmitButton2.MouseLeave, ButtonOne.MouseLeave, ButtonTwo.MouseLeave, ButtonEight.MouseLeave, ButtonSeven.MouseLeave, ButtonSix.MouseLeave, ButtonFive.MouseLeave, ButtonFour.MouseLeave, ZipTextBox.MouseLeave, ButtonThree.MouseLeave, saveButton.MouseLeave, CancelButton2.MouseLeave, OpenButton.MouseLeave, helpButton.MouseLeave, resetButton.MouseLeave, BottomPane.MouseLeave, StatusPane.MouseLeave, footerButton.MouseLeave, submitButton.MouseLeave
+    Friend Sub Control_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchTextBox.MouseLeave, NameTextBox.MouseLeave, EmailTextBox.MouseLeave, PhoneTextBox.MouseLeave, AddressTextBox.MouseLeave, ButtonNine.MouseLeave, CityTextBox.MouseLeave, InputTextBox.MouseLeave, SearchTextBox2.MouseLeave, CommentTextBox.MouseLeave, SubmitButton2.MouseLeave, ButtonOne.MouseLeave, ButtonTwo.MouseLeave, ButtonEight.MouseLeave, ButtonSeven.MouseLeave, ButtonSix.MouseLeave, ButtonFive.MouseLeave, ButtonFour.MouseLeave, ZipTextBox.MouseLeave, ButtonThree.MouseLeave, saveButton.MouseLeave, CancelButton2.MouseLeave, OpenButton.MouseLeave, helpButton.MouseLeave, resetButton.MouseLeave, BottomPane.MouseLeave, ResumeButton.MouseLeave, footerButton.MouseLeave, submitButton.MouseLeave
         ResetHover()
         HighlightControl(CType(sender, System.Windows.Forms.Control))
     End Sub

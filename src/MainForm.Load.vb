@@ -2,7 +2,7 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
 	Friend WithEvents CommandPanel4 As ControlGroup
-	Friend Shadows WithEvents DefaultSize As ActionControl
+	Friend WithEvents ReplayGroupButton As ActionControl
 
 #Region " Riferimenti "
 
@@ -69,21 +69,21 @@ Partial Friend Class MainForm
 		ClearSlots()
 		ResetSlots(1, 1)
 
-		Call AddButtonSlot(DefaultSize, "ButtonRipresentaGruppetto", CancelButton, 3, True)
-		DefaultSize.Visible = True
+		Call AddButtonSlot(ReplayGroupButton, "ButtonRipresentaGruppetto", CancelButton, 3, True)
+		ReplayGroupButton.Visible = True
 		Call AddButtonSlot(ResetButton, "ButtonProseguiPlayAPezzetti", BrowseButton, 3, True)
 		ResetButton.Visible = True
 		CreateSplitter()
 
 		Call AddButtonSlot(SubmitButton, "ButtonDisegnaPerSordi", DrawForDeafButton, 4, True)
-		Call AddButtonSlot(ColumnCount, "ButtonRidisegnaPerSordi", PrimaryButton, 4, True)
-		Call AddButtonSlot(ExitGroupPanel, "ButtonProseguiPlayPerSordi", ResumePlayForDeafButton, 4, True)
+		Call AddButtonSlot(RedrawForDeafButton, "ButtonRidisegnaPerSordi", PrimaryButton, 4, True)
+		Call AddButtonSlot(ResumeForDeafButton, "ButtonProseguiPlayPerSordi", ResumePlayForDeafButton, 4, True)
 		Call AddButtonSlot(CancelButton2, "ButtonEsciDaScusi", ExitButton, 5, True)
 		CancelButton2.Visible = True
 		Call AddButtonSlot(RightPane, "ButtonPausaDietroPPP", RewindPauseButton, 1, False)
 		Call AddButtonSlot(BottomPane, "ButtonPausaProsegui", PauseResumeButton, 2, False)
 		Call AddButtonSlot(OpenButton, "ButtonPausaStampa", PrintPauseButton, 2, False)
-		Call AddButtonSlot(StatusPane, "ButtonPausaRipeti", PauseRepeatButton, 2, False)
+		Call AddButtonSlot(ResumeButton, "ButtonPausaRipeti", PauseRepeatButton, 2, False)
 		Call AddButtonSlot(DetailPane, "ButtonFantasma1", GhostButton1, 2, False)
 		Call AddButtonSlot(TagBox, "ButtonFantasma2", GhostButton2, 2, False)
 
@@ -91,7 +91,7 @@ Partial Friend Class MainForm
 		Call AddCommandPanel(CommandPanel2, "PanelComandiAxWmp2", 2, "i02", "e06")
 		Call AddCommandPanel(CommandPanel3, "PanelComandiAxWmp3", 3, "h03", "d07")
 		Call AddCommandPanel(CommandPanel1, "PanelComandiAxWmp4", 4, "g04", "c08")
-		Call AddPage(Model, "PanelComandiAxWmp5", "b09", "a10")
+		Call AddPage(CommandPage, "PanelComandiAxWmp5", "b09", "a10")
 
 		' The control arrays are filled only after all bars and pages above exist, and before the
 		' layout uses them.
@@ -355,7 +355,7 @@ Partial Friend Class MainForm
 	End Sub
 
 
-	Friend Sub ReplayGroupButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DefaultSize.Click
+	Friend Sub ReplayGroupButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplayGroupButton.Click
 
 		Dim counter As Integer = DocumentExportOptions.ExportedPages
 		Dim factor As Single = StatusFormat.Weight

@@ -220,7 +220,7 @@ Partial Friend Class MainForm
         ConfigurePanels()
 
         ContentPanel.Enabled = False
-        Model.Parent = ContentPanel.Parent
+        CommandPage.Parent = ContentPanel.Parent
 
         For Each ctl As System.Windows.Forms.Control In Me.Controls
             ctl.TabStop = True

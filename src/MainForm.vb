@@ -2,7 +2,7 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents CommandPanel1 As ControlGroup
-    Friend WithEvents ExitGroupPanel As ActionControl
+    Friend WithEvents ResumeForDeafButton As ActionControl
     Friend WithEvents CancelButton2 As ActionControl
     Friend WithEvents RightPane As ActionControl
     Friend WithEvents layout As ControlGroup
@@ -10,9 +10,9 @@ Partial Friend Class MainForm
     Friend WithEvents ResetButton As ActionControl
     Friend WithEvents CommandPanel3 As ControlGroup
     Friend WithEvents BottomPane As ActionControl
-    Friend WithEvents StatusPane As ActionControl
-    Friend WithEvents ColumnCount As ActionControl
-    Friend WithEvents Model As CommandRow
+    Friend WithEvents ResumeButton As ActionControl
+    Friend WithEvents RedrawForDeafButton As ActionControl
+    Friend WithEvents CommandPage As CommandRow
     Friend WithEvents PollTimer As System.Windows.Forms.Timer
     Friend WithEvents DetailPane As ActionControl
     Friend WithEvents SubmitButton As ActionControl
@@ -78,7 +78,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     End Sub
 
     Friend Sub ResumeButton_Click(ByVal sender As Object, _
-        ByVal e As System.EventArgs) Handles StatusPane.Click
+        ByVal e As System.EventArgs) Handles ResumeButton.Click
         If IsAnyPlaying() Then Exit Sub
         IdleHandler.Run()
     End Sub
@@ -316,10 +316,10 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' </summary>
     Friend Sub UpdateButtons()
         Dim idle As Boolean = Not IsAnyPlaying()
-        DefaultSize.Enabled = idle
+        ReplayGroupButton.Enabled = idle
         ResetButton.Enabled = idle
         OpenButton.Enabled = idle
-        StatusPane.Enabled = idle
+        ResumeButton.Enabled = idle
         Dim slot As Integer
         For slot = 1 To 4
             Groups(slot).UpdateState()
@@ -436,7 +436,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         For slot = 1 To 4
             SlotTips.SetToolTip(Groups(slot), SlotTexts(slot))
         Next
-        SlotTips.SetToolTip(Model, SlotTexts(5))
+        SlotTips.SetToolTip(CommandPage, SlotTexts(5))
     End Sub
 
     Friend Sub UpdateSlotButtons()

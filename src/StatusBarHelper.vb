@@ -1,9 +1,9 @@
 Module StatusBarHelper
     ''' <summary>
-    ''' Repaints the main window's status pane and the button icons on it.
+    ''' Repaints the main window's resume button and the icons on it.
     ''' </summary>
     Friend Sub RefreshIcons()
         If TimingState.MainWindow Is Nothing Then Exit Sub
-        TimingState.MainWindow.StatusPane.Invalidate(True)
+        TimingState.MainWindow.ResumeButton.Invalidate(True)
     End Sub
 End Module
