@@ -434,14 +434,14 @@ Partial Friend Class MainForm
 	
 	Friend Sub ValidateState(ByRef isValid As Boolean)
 		
-		If SignalBuffers.SampleCount = Integer.MinValue Then
+		If SignalBuffers.DeviceId = Integer.MinValue Then
 			isValid = True
 			Exit Sub
 		End If
 		
 		Dim deviceState As Integer
-		If SignalBuffers.SampleCount <> Integer.MinValue Then
-			MiscUtilities.GetDeviceStatus(SignalBuffers.SampleCount, deviceState)
+		If SignalBuffers.DeviceId <> Integer.MinValue Then
+			MiscUtilities.GetDeviceStatus(SignalBuffers.DeviceId, deviceState)
 			If deviceState = 526 Then
 				isValid = False
 			End If

@@ -150,7 +150,7 @@ Friend Class SessionInitializer
         For i = 1 To 5
             MarkerEnds.Positions(i) = Integer.MinValue
         Next
-        SignalBuffers.SampleCount = Integer.MinValue
+        SignalBuffers.DeviceId = Integer.MinValue
         SplineSlopesY.FirstSlope = Integer.MinValue
         RichTextDefaults.FirstIndent = Integer.MinValue
         CaretState.Position = Integer.MinValue

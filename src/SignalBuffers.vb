@@ -1,4 +1,4 @@
 Module SignalBuffers
-    Friend SampleCount As Integer
+    Friend DeviceId As Integer
     Friend TempX As Single()
 End Module
