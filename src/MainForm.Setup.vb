@@ -351,7 +351,7 @@ Partial Friend Class MainForm
             x_decrease = windowWidth - border_difference_x
             y_decrease = windowHeight - border_difference_y
 
-            ScreenUtilities.ApplyScaledSize(x_decrease, y_decrease, NewControlSize)
+            ScreenUtilities.MakeSize(x_decrease, y_decrease, NewControlSize)
 
             LayoutState.ClientArea = NewControlSize
 

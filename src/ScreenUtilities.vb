@@ -119,8 +119,8 @@ Friend Module ScreenUtilities
         TimingSettings.MessageDialog = Nothing
     End Sub
 
-    Friend Sub ApplyScaledSize(ByVal width As Integer, ByVal height As Integer, ByRef size As Size)
-        SizeHelpers.ScaleSize(width, height, size)
+    Friend Sub MakeSize(ByVal width As Integer, ByVal height As Integer, ByRef size As Size)
+        SizeHelpers.MakeSize(width, height, size)
     End Sub
 
 End Module

@@ -2,7 +2,7 @@ Module SizeHelpers
     ''' <summary>
     ''' The size of width by height.
     ''' </summary>
-    Friend Sub ScaleSize(ByVal width As Integer, ByVal height As Integer, ByRef size As Size)
+    Friend Sub MakeSize(ByVal width As Integer, ByVal height As Integer, ByRef size As Size)
         size = New Size(width, height)
     End Sub
 End Module
