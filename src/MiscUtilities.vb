@@ -310,7 +310,7 @@ Module MiscUtilities
             bBot = Ys + bH + 4
             If (Not DrawTileImage.IsActive AndAlso ImageRecord.Options = 3) Then
                 captionSize = ColorBuffers.CaptionImage.ImageSize
-                bSep = Ys + bH + 4 + TimingState.Instance.GetOffset() + (26 + captionSize.Height) \ 2
+                bSep = Ys + bH + 4 + TimingState.Clock.GetOffset() + (26 + captionSize.Height) \ 2
 
                 If (bBot + hSb < bSep) Then
                     bBot = bSep - hSb

@@ -209,7 +209,7 @@ Partial Friend Class PagedToolbarForm
             ixStartSelObjMove = -1
         End If
         If HandToolMode.IsActive Then
-            TimingState.Current.AdjustIndex(ixStartSelObjMove)
+            TimingState.Hand.AdjustIndex(ixStartSelObjMove)
         End If
         ixTmp = (ixTop - 1) * rowHeight - PrimaryScrollBar.Value
         RctLyr = New Rectangle(0, 0, listWidth, rowHeight)

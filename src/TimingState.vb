@@ -47,7 +47,6 @@ Module TimingState
     Friend ReadOnly Surface As New LayerSurface
     Friend ReadOnly Handlers As New LayerGroups(Surface)
     Friend ReadOnly Clock As New RegionClock
-    Friend ReadOnly Instance As RegionClock = Clock
     Friend SecondDisplay As PlayerDisplay
-    Friend ReadOnly Current As New HandTool
+    Friend ReadOnly Hand As New HandTool
 End Module
