@@ -60,7 +60,7 @@ Module LSD_Module1
             LayerView.Freeze()
         End If
 
-        ScreenHelper.Main.BeginUpdate()
+        ScreenHelper.ContentTree.BeginUpdate()
         ViewState.SetModes(True, False, False)
 
         ArchiveSettings.Dialog = New ArchiveDialog()
@@ -91,7 +91,7 @@ Module LSD_Module1
 
         ' EndUpdate is skipped while updates are suspended.
         If Not UpdateState.IsSuspended Then
-            ScreenHelper.Main.EndUpdate()
+            ScreenHelper.ContentTree.EndUpdate()
         End If
 
     End Sub

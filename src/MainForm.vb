@@ -138,7 +138,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' One toolbar host serves both names; ViewerUtilities.ApplyLayout attaches it to this window once shown.
         ProjectInfo.ToolBarHost = New ToolBarHostForm
         MediaPlayerNative.PlayerHost = ProjectInfo.ToolBarHost
-        ScreenHelper.Main = ProjectInfo.ToolBarHost.ContentTree
+        ScreenHelper.ContentTree = ProjectInfo.ToolBarHost.ContentTree
         ScreenHelper.Surface = Me
         ' Both players draw in the viewport; only the active one's display is updated.
         ScreenHelper.Display = New PlayerDisplay(viewport)

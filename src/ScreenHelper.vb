@@ -6,6 +6,6 @@ Module ScreenHelper
     Friend ViewerForm As MainForm
     Friend Display As PlayerDisplay
     Friend ReadOnly LevelControl As New VolumeControl(1)
-    Friend Main As TreeView
+    Friend ContentTree As TreeView
     Friend Surface As MainForm
 End Module

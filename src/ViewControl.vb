@@ -7,6 +7,6 @@ Module ViewControl
     Friend Sub Restore(ByVal unchanged As Boolean)
         UpdateState.IsSuspended = False
         ViewState.SetModes(False, Not unchanged, ViewState.IsFullScreen)
-        ScreenHelper.Main.EndUpdate()
+        ScreenHelper.ContentTree.EndUpdate()
     End Sub
 End Module
