@@ -128,7 +128,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub StartTimer()
+    Friend Sub StartStatusTimer()
 
         If StatusTimer Is Nothing Then
             StatusTimer = New System.Windows.Forms.Timer
@@ -527,7 +527,7 @@ Partial Friend Class MainForm
 
     End Sub
 
-    Friend Sub StartSecondaryTimer()
+    Friend Sub StartPollTimer()
 
         If PollTimer Is Nothing Then
             PollTimer = New System.Windows.Forms.Timer

@@ -147,8 +147,8 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         TimingSettings.Player = New PositionPlayer(MediaPlayer)
         ' The page meter (TimingState.Panel1) previews, goes to and commits pages on the viewer.
         ProjectInfo.Viewer = New PreviewForm
-        StartTimer()
-        StartSecondaryTimer()
+        StartStatusTimer()
+        StartPollTimer()
         Show()
         ' The windowed view comes back to the bounds the window is first shown with.
         WindowBounds.SavedBounds = DesktopBounds
