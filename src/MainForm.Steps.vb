@@ -88,7 +88,7 @@ Partial Friend Class MainForm
 		End If
 		
 		If MenuState.IsOpen AndAlso ClickState.JustClicked Then
-			If (Now.Ticks - ClickTiming.LastClickTicks) \ 10000L < 100L Then
+			If (Now.Ticks - ClickTiming.LastClickTicks) \ TimeSpan.TicksPerMillisecond < 100L Then
 				Exit Sub
 			End If
 			ClickState.JustClicked = False
