@@ -460,10 +460,10 @@ Partial Friend Class MainForm
 		'find the section that owns the control
 		Dim index As Integer
 		For index = 1 To TrackData.SectionCount
-			If Sender.GetType() Is GetType(System.Windows.Forms.TextBox) AndAlso SectionTextBoxes(index) Is CType(Sender, System.Windows.Forms.TextBox) Then
+			If Sender.GetType() Is GetType(System.Windows.Forms.TextBox) AndAlso SectionTextBoxes(index) Is Sender Then
 				Exit For
 			End If
-			If Sender.GetType() Is GetType(System.Windows.Forms.Button) AndAlso Buttons(index) Is CType(Sender, System.Windows.Forms.Button) Then
+			If Sender.GetType() Is GetType(System.Windows.Forms.Button) AndAlso Buttons(index) Is Sender Then
 				Exit For
 			End If
 		Next
