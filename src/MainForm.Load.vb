@@ -46,14 +46,10 @@ Partial Friend Class MainForm
 
 	Friend Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-		Dim pageCount As Integer
-		Dim factor As Single
 		Dim child As Control
 
 		ViewerUtilities.AccumulateOffset()
 
-		pageCount = DocumentExportOptions.ExportedPages
-		factor = LayoutMetrics.Factor
 		Me.Enabled = False
 		Cursor.Current = Cursors.WaitCursor
 		IsRebuilding = True
@@ -236,7 +232,6 @@ Partial Friend Class MainForm
 		Dim hasLabel As Boolean
 		Dim counter As Integer = WindowSettings.CaptionIndex
 		Dim captionKind As Integer
-		Dim factor As Single = StatusFormat.Weight
 
 		WindowSettings.CaptionIndex = counter + 1
 
@@ -389,7 +384,6 @@ Partial Friend Class MainForm
 	Friend Sub OnIdleTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PollTimer.Tick
 
 		Dim counter As Integer = DeviceSettings.LastElapsed
-		Dim factor As Single = ResizeTracker.Ratio
 
 		DeviceSettings.LastElapsed = counter + 1
 
