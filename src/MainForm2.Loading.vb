@@ -35,10 +35,10 @@ Partial Class MainForm2
 		Me.RefreshTimer.Enabled = True
 	End Sub
 
-	Friend Sub HandleMouseTick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BottomButton.MouseUp
+	Friend Sub HandleMouseTick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseUp
 		' Update repaints at once instead of waiting for the queued paint.
-		Me.BottomButton.Invalidate()
-		Me.BottomButton.Update()
+		Me.CenterButton.Invalidate()
+		Me.CenterButton.Update()
 	End Sub
 
 	Friend Sub SelectControl(ByVal ctl As Control)
@@ -67,21 +67,21 @@ Partial Class MainForm2
 			index = ValueLabelIcon
 		ElseIf ctl Is CountLabel Then
 			index = TabWidth
-		ElseIf ctl Is TopButton Then
+		ElseIf ctl Is MoveLeftButton Then
 			index = TopButtonIcon
-		ElseIf ctl Is MiddleButton Then
+		ElseIf ctl Is MoveUpButton Then
 			index = MiddleButtonIcon
-		ElseIf ctl Is ChildPanel Then
+		ElseIf ctl Is MoveRightButton Then
 			index = ChildPanelIcon
-		ElseIf ctl Is LeftButton Then
+		ElseIf ctl Is MoveDownButton Then
 			index = LabelSpacing
-		ElseIf ctl Is BottomButton Then
+		ElseIf ctl Is CenterButton Then
 			index = BottomButtonIcon
 		ElseIf ctl Is HintLabel2 Then
 			index = ButtonSpacing
-		ElseIf ctl Is FooterButton Then
+		ElseIf ctl Is ShrinkButton Then
 			index = FooterButtonIcon
-		ElseIf ctl Is RightButton Then
+		ElseIf ctl Is GrowButton Then
 			index = BorderRadius
 		ElseIf ctl Is PageComboBox Then
 			index = PageComboIcon
@@ -181,14 +181,14 @@ Partial Class MainForm2
 		Me.TertiaryRadioButton.Enabled = canEdit And IsChecked
 		Me.SecondaryGroupBox.Enabled = notLocked
 		Me.LayoutGroup.Enabled = canEdit
-		Me.TopButton.Enabled = canEdit And canLeft
-		Me.MiddleButton.Enabled = canEdit And canUp
-		Me.ChildPanel.Enabled = canEdit And canRight
-		Me.LeftButton.Enabled = canEdit And canDown
-		Me.BottomButton.Enabled = canEdit And offCenter
+		Me.MoveLeftButton.Enabled = canEdit And canLeft
+		Me.MoveUpButton.Enabled = canEdit And canUp
+		Me.MoveRightButton.Enabled = canEdit And canRight
+		Me.MoveDownButton.Enabled = canEdit And canDown
+		Me.CenterButton.Enabled = canEdit And offCenter
 		Me.MarginGroup.Enabled = canEdit
-		Me.FooterButton.Enabled = canEdit And canShrink
-		Me.RightButton.Enabled = canEdit And (canLeft Or canRight) And (canUp Or canDown)
+		Me.ShrinkButton.Enabled = canEdit And canShrink
+		Me.GrowButton.Enabled = canEdit And (canLeft Or canRight) And (canUp Or canDown)
 		Me.PageComboBox.Enabled = canEdit And Me.PageComboBox.Items.Count > 0
 		Me.QuaternaryPanel.Enabled = notLocked
 		Me.OverlayPanel.Enabled = notLocked
@@ -287,13 +287,13 @@ Partial Class MainForm2
 		OpenForms.PreviewWindow.SetOwnerForm(Me)
 		RenderPreviewImage2()
 
-		ReplaceControl(TopButton, "ButtonSpostaASinistra", QuaternaryButton)
-		ReplaceControl(MiddleButton, "ButtonSpostaInAlto", TertiaryButton)
-		ReplaceControl(ChildPanel, "ButtonSpostaADestra", SecondaryButton)
-		ReplaceControl(LeftButton, "ButtonSpostaInBasso", PrimaryButton)
-		ReplaceControl(BottomButton, "ButtonMettiAlCentro", CloseButton)
-		ReplaceControl(FooterButton, "ButtonDimensioniMeno", ActionButton)
-		ReplaceControl(RightButton, "ButtonDimensioniPiù", CancelButton)
+		ReplaceControl(MoveLeftButton, "ButtonSpostaASinistra", QuaternaryButton)
+		ReplaceControl(MoveUpButton, "ButtonSpostaInAlto", TertiaryButton)
+		ReplaceControl(MoveRightButton, "ButtonSpostaADestra", SecondaryButton)
+		ReplaceControl(MoveDownButton, "ButtonSpostaInBasso", PrimaryButton)
+		ReplaceControl(CenterButton, "ButtonMettiAlCentro", CloseButton)
+		ReplaceControl(ShrinkButton, "ButtonDimensioniMeno", ActionButton)
+		ReplaceControl(GrowButton, "ButtonDimensioniPiù", CancelButton)
 
 		PreparePrinting(cancelled)
 		If cancelled Then

@@ -245,7 +245,7 @@ Partial Friend Class MainForm2
 
     End Sub
 
-    Friend Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomButton.Click
+    Friend Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles CenterButton.Click
         Call CenterPreview()
         Call ComputeScaledBounds()
 
@@ -290,7 +290,7 @@ Partial Friend Class MainForm2
         y = ScrollOffset + ((BodyHeight - ColumnCount2) \ 2)
     End Sub
 
-    Friend Sub OnPageMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TopButton.MouseDown, MiddleButton.MouseDown, ChildPanel.MouseDown, LeftButton.MouseDown, FooterButton.MouseDown, RightButton.MouseDown
+    Friend Sub OnPageMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseDown, MoveUpButton.MouseDown, MoveRightButton.MouseDown, MoveDownButton.MouseDown, ShrinkButton.MouseDown, GrowButton.MouseDown
         ' CType throws InvalidCastException if a sender is not a Button.
         ToolbarButton = CType(sender, Button)
         SaveButton = CType(sender, Button)

@@ -60,7 +60,7 @@ Partial Friend Class MainForm2
     ''' <summary>
     ''' Runs on GotFocus, not on click, so every focus change among these controls counts.
     ''' </summary>
-    Friend Sub OnButtonClicked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles LeftButton.GotFocus, RightButton.GotFocus, MiddleButton.GotFocus, TopButton.GotFocus, BottomButton.GotFocus, FooterButton.GotFocus, ChildPanel.GotFocus, InputControl1.GotFocus, InputControl2.GotFocus, InputControl3.GotFocus, InputControl4.GotFocus, SizeComboBox.GotFocus, FontComboBox.GotFocus, LeftRadio.GotFocus, RightRadio.GotFocus, TopRadio.GotFocus, BottomRadio.GotFocus, ColorComboBox.GotFocus, StyleComboBox.GotFocus
+    Friend Sub OnButtonClicked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MoveDownButton.GotFocus, GrowButton.GotFocus, MoveUpButton.GotFocus, MoveLeftButton.GotFocus, CenterButton.GotFocus, ShrinkButton.GotFocus, MoveRightButton.GotFocus, InputControl1.GotFocus, InputControl2.GotFocus, InputControl3.GotFocus, InputControl4.GotFocus, SizeComboBox.GotFocus, FontComboBox.GotFocus, LeftRadio.GotFocus, RightRadio.GotFocus, TopRadio.GotFocus, BottomRadio.GotFocus, ColorComboBox.GotFocus, StyleComboBox.GotFocus
         Dim copies As Integer = PrintLayout.CopyCount
         PrintLayout.CopyCount = copies + 1
         ' Throws InvalidCastException if the sender is not a Control.

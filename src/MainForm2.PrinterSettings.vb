@@ -240,35 +240,35 @@ ErrorHandler:
         Resume ErrorPrompt
     End Sub
 
-    Friend Sub PaintButtonImage(ByVal Sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles LeftButton.Paint, RightButton.Paint, MiddleButton.Paint, TopButton.Paint, BottomButton.Paint, FooterButton.Paint, ChildPanel.Paint
+    Friend Sub PaintButtonImage(ByVal Sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MoveDownButton.Paint, GrowButton.Paint, MoveUpButton.Paint, MoveLeftButton.Paint, CenterButton.Paint, ShrinkButton.Paint, MoveRightButton.Paint
         Dim imageIndex As Integer
         Dim images As ImageList = Nothing
         Dim paintedButton As Button = CType(Sender, Button)
-        If paintedButton Is TopButton Then
+        If paintedButton Is MoveLeftButton Then
             images = ThumbnailImageList
             imageIndex = 0
         End If
-        If paintedButton Is MiddleButton Then
+        If paintedButton Is MoveUpButton Then
             images = ToolbarImageList
             imageIndex = 0
         End If
-        If paintedButton Is ChildPanel Then
+        If paintedButton Is MoveRightButton Then
             images = ThumbnailImageList
             imageIndex = 3
         End If
-        If paintedButton Is LeftButton Then
+        If paintedButton Is MoveDownButton Then
             images = ToolbarImageList
             imageIndex = 3
         End If
-        If paintedButton Is BottomButton Then
+        If paintedButton Is CenterButton Then
             images = StateImageList
             imageIndex = 0
         End If
-        If paintedButton Is FooterButton Then
+        If paintedButton Is ShrinkButton Then
             images = IconImageList
             imageIndex = 0
         End If
-        If paintedButton Is RightButton Then
+        If paintedButton Is GrowButton Then
             images = IconImageList
             imageIndex = 3
         End If
@@ -280,7 +280,7 @@ ErrorHandler:
             End If
         End If
         ' Each image list keeps a base image at 0 or 3, and the disabled look is two places on.
-        ' For example, a disabled LeftButton draws ToolbarImageList image 5.
+        ' For example, a disabled MoveDownButton draws ToolbarImageList image 5.
         If Not paintedButton.Enabled Then imageIndex += 2
         e.Graphics.DrawImage(images.Images(imageIndex), 0, 0)
     End Sub
@@ -307,9 +307,9 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' This runs on mouse-up of RightButton and FooterButton and ends the repeating step.
+    ''' This runs on mouse-up of the six pan and size buttons and ends the repeating step.
     ''' </summary>
-    Friend Sub OnCanvasMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TopButton.MouseUp, MiddleButton.MouseUp, ChildPanel.MouseUp, LeftButton.MouseUp, RightButton.MouseUp, FooterButton.MouseUp
+    Friend Sub OnCanvasMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseUp, MoveUpButton.MouseUp, MoveRightButton.MouseUp, MoveDownButton.MouseUp, GrowButton.MouseUp, ShrinkButton.MouseUp
         PreviewSettings.MoveCount += 1
         ScaleTracker.Amount += 1.0F
         ReleaseToolbarButton()
@@ -412,10 +412,10 @@ ErrorHandler:
         Dim stepX As Integer
         Dim activeButton As Button = SaveButton
         If activeButton.Enabled Then
-            If activeButton Is TopButton Then PanPreview(-4, 0)
-            If activeButton Is ChildPanel Then PanPreview(4, 0)
-            If activeButton Is MiddleButton Then PanPreview(0, -4)
-            If activeButton Is LeftButton Then PanPreview(0, 4)
+            If activeButton Is MoveLeftButton Then PanPreview(-4, 0)
+            If activeButton Is MoveRightButton Then PanPreview(4, 0)
+            If activeButton Is MoveUpButton Then PanPreview(0, -4)
+            If activeButton Is MoveDownButton Then PanPreview(0, 4)
             ' A normal step moves 8 by 6. A fast step uses FastStepX and HoverDelay instead. The
             ' four arrow buttons always pan by 4.
             If Not fast Then
@@ -426,8 +426,8 @@ ErrorHandler:
                 stepX = FastStepX
                 stepY = HoverDelay
             End If
-            If activeButton Is FooterButton Then ClampAndMove(-stepX, -stepY)
-            If activeButton Is RightButton Then ClampAndMove(stepX, stepY)
+            If activeButton Is ShrinkButton Then ClampAndMove(-stepX, -stepY)
+            If activeButton Is GrowButton Then ClampAndMove(stepX, stepY)
         End If
     End Sub
 
@@ -523,7 +523,7 @@ ErrorHandler:
         End If
     End Sub
 
-    Friend Sub OnHelpClick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles PageComboBox.LostFocus, OptionsButton.LostFocus, PrintButton.LostFocus, PreviewButton.LostFocus, PrimaryComboBox.LostFocus, SecondaryComboBox.LostFocus, PrimaryRadioButton.LostFocus, SecondaryRadioButton.LostFocus, TertiaryRadioButton.LostFocus, QuaternaryRadioButton.LostFocus, TertiaryComboBox.LostFocus, QuaternaryComboBox.LostFocus, LeftButton.LostFocus, RightButton.LostFocus, MiddleButton.LostFocus, TopButton.LostFocus, BottomButton.LostFocus, FooterButton.LostFocus, ChildPanel.LostFocus
+    Friend Sub OnHelpClick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles PageComboBox.LostFocus, OptionsButton.LostFocus, PrintButton.LostFocus, PreviewButton.LostFocus, PrimaryComboBox.LostFocus, SecondaryComboBox.LostFocus, PrimaryRadioButton.LostFocus, SecondaryRadioButton.LostFocus, TertiaryRadioButton.LostFocus, QuaternaryRadioButton.LostFocus, TertiaryComboBox.LostFocus, QuaternaryComboBox.LostFocus, MoveDownButton.LostFocus, GrowButton.LostFocus, MoveUpButton.LostFocus, MoveLeftButton.LostFocus, CenterButton.LostFocus, ShrinkButton.LostFocus, MoveRightButton.LostFocus
         Dim lostControl As Control = CType(Sender, Control)
         ' CurrentControl is cleared before tracking, so the tracker gets Nothing for it.
         CurrentControl = Nothing
@@ -531,15 +531,15 @@ ErrorHandler:
         FocusHelper.ClearFocus()
     End Sub
 
-    Friend Sub OnCanvasScroll(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BottomButton.MouseDown
+    Friend Sub OnCanvasScroll(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseDown
         Dim count As Integer = Counter.PageCount
         Dim amount As Single = StatusFormat.Amount
         Counter.PageCount = count + 1
         StatusFormat.Amount = amount + 1.0F
         ' The position uses the counter values read before they were incremented.
         ScrollState.Position = count + CInt(amount)
-        BottomButton.Invalidate()
-        BottomButton.Update()
+        CenterButton.Invalidate()
+        CenterButton.Update()
     End Sub
 
     Friend Sub SetBusyState(ByVal state As Integer)

@@ -18,24 +18,24 @@ Partial Friend Class MainForm2
 		' released.
 		MyBase.Dispose(disposing)
 	End Sub
-	Friend WithEvents LeftButton As ButtonControl
-	Friend WithEvents MiddleButton As ButtonControl
-	Friend WithEvents TopButton As ButtonControl
+	Friend WithEvents MoveDownButton As ButtonControl
+	Friend WithEvents MoveUpButton As ButtonControl
+	Friend WithEvents MoveLeftButton As ButtonControl
 	Friend WithEvents OverlayPanel As MediaItem
-	Friend WithEvents BottomButton As ButtonControl
+	Friend WithEvents CenterButton As ButtonControl
 	''' <summary>
 	''' A Windows Forms timer raises Tick on the UI thread, so its handler can update controls
 	''' without Invoke.
 	''' </summary>
 	Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
-	Friend WithEvents ChildPanel As ButtonControl
-	Friend WithEvents FooterButton As ButtonControl
+	Friend WithEvents MoveRightButton As ButtonControl
+	Friend WithEvents ShrinkButton As ButtonControl
 	''' <summary>
 	''' Print raises PrintPage once per page and keeps going while the handler sets e.HasMorePages
 	''' to True.
 	''' </summary>
 	Friend WithEvents Document As System.Drawing.Printing.PrintDocument
-	Friend WithEvents RightButton As ButtonControl
+	Friend WithEvents GrowButton As ButtonControl
 
 	Friend Const PaddingSize As Integer = 10
 	Friend LeftOffset As Integer
