@@ -21,7 +21,7 @@ Partial Class MainForm2
 #End Region
 
 #Region "Droppers"
-	Friend Sub StartRepeatTimer() Handles RefreshTimer.Tick
+	Friend Sub RefreshTimer_Tick() Handles RefreshTimer.Tick
 		' The timer is stopped before panning so no tick can fire mid-step. It is only restarted
 		' while SaveButton stays enabled.
 		Me.RefreshTimer.Enabled = False
@@ -35,7 +35,7 @@ Partial Class MainForm2
 		Me.RefreshTimer.Enabled = True
 	End Sub
 
-	Friend Sub HandleMouseTick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseUp
+	Friend Sub CenterButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseUp
 		' Update repaints at once instead of waiting for the queued paint.
 		Me.CenterButton.Invalidate()
 		Me.CenterButton.Update()
@@ -204,7 +204,7 @@ Partial Class MainForm2
 #End Region
 
 #Region "Printing events"
-	Friend Sub OnPrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles Document.EndPrint
+	Friend Sub Document_EndPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles Document.EndPrint
 	End Sub
 #End Region
 
@@ -225,7 +225,7 @@ Partial Class MainForm2
 		IconOverlay.Instance.HideIcon()
 	End Sub
 
-	Friend Sub HandleGroupBoxMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
+	Friend Sub HandleGroupBoxMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
 		Handles PositionGroup.MouseMove, LayoutGroup.MouseMove, MarginGroup.MouseMove
 		FindControlAtPoint(CType(sender, GroupBox).Controls, e.X, e.Y)
 	End Sub
@@ -265,7 +265,7 @@ Partial Class MainForm2
 #End Region
 
 #Region "Loading"
-	Friend Sub OnLoadButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Friend Sub MainForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		ViewerUtilities.AccumulateOffset()
 		Dim cancelled As Boolean
 		' The form stays disabled with a wait cursor while loading.
@@ -304,7 +304,7 @@ Partial Class MainForm2
 		End If
 
 		IsSelectedTab = True
-		OnFormShown(Nothing, New System.EventArgs)
+		MainForm2_Activated(Nothing, New System.EventArgs)
 	End Sub
 
 	Friend Sub RenderPreviewImage2()
@@ -325,10 +325,10 @@ Partial Class MainForm2
 		PreviewPlaceholder = Nothing
 	End Sub
 
-	Friend Sub OnCancelClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
-		Dim cancelled As Boolean
-		CheckPrinting(cancelled)
-		If cancelled Then
+	Friend Sub OkButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
+		Dim canClose As Boolean
+		CheckPrinting(canClose)
+		If canClose Then
 			ClosePreviewWindow()
 			Me.Close()
 			Exit Sub

@@ -245,14 +245,14 @@ Partial Friend Class MainForm2
 
     End Sub
 
-    Friend Sub OnNextPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles CenterButton.Click
+    Friend Sub OnCenterClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles CenterButton.Click
         Call CenterPreview()
         Call ComputeScaledBounds()
 
         Call RedrawPreview(1)
     End Sub
 
-    Friend Sub OnFirstPageClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SizeComboBox.DropDown, FontComboBox.DropDown, ColorComboBox.DropDown, StyleComboBox.DropDown
+    Friend Sub OnComboDropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles SizeComboBox.DropDown, FontComboBox.DropDown, ColorComboBox.DropDown, StyleComboBox.DropDown
         Call ReleaseToolbarButton()
     End Sub
 
@@ -290,7 +290,7 @@ Partial Friend Class MainForm2
         y = ScrollOffset + ((BodyHeight - ColumnCount2) \ 2)
     End Sub
 
-    Friend Sub OnPageMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseDown, MoveUpButton.MouseDown, MoveRightButton.MouseDown, MoveDownButton.MouseDown, ShrinkButton.MouseDown, GrowButton.MouseDown
+    Friend Sub OnToolbarButtonMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseDown, MoveUpButton.MouseDown, MoveRightButton.MouseDown, MoveDownButton.MouseDown, ShrinkButton.MouseDown, GrowButton.MouseDown
         ' CType throws InvalidCastException if a sender is not a Button.
         ToolbarButton = CType(sender, Button)
         SaveButton = CType(sender, Button)

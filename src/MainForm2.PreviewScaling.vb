@@ -60,16 +60,16 @@ Partial Friend Class MainForm2
     ''' <summary>
     ''' Runs on GotFocus, not on click, so every focus change among these controls counts.
     ''' </summary>
-    Friend Sub OnButtonClicked(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MoveDownButton.GotFocus, GrowButton.GotFocus, MoveUpButton.GotFocus, MoveLeftButton.GotFocus, CenterButton.GotFocus, ShrinkButton.GotFocus, MoveRightButton.GotFocus, InputControl1.GotFocus, InputControl2.GotFocus, InputControl3.GotFocus, InputControl4.GotFocus, SizeComboBox.GotFocus, FontComboBox.GotFocus, LeftRadio.GotFocus, RightRadio.GotFocus, TopRadio.GotFocus, BottomRadio.GotFocus, ColorComboBox.GotFocus, StyleComboBox.GotFocus
+    Friend Sub OnControlGotFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles MoveDownButton.GotFocus, GrowButton.GotFocus, MoveUpButton.GotFocus, MoveLeftButton.GotFocus, CenterButton.GotFocus, ShrinkButton.GotFocus, MoveRightButton.GotFocus, InputControl1.GotFocus, InputControl2.GotFocus, InputControl3.GotFocus, InputControl4.GotFocus, SizeComboBox.GotFocus, FontComboBox.GotFocus, LeftRadio.GotFocus, RightRadio.GotFocus, TopRadio.GotFocus, BottomRadio.GotFocus, ColorComboBox.GotFocus, StyleComboBox.GotFocus
         Dim copies As Integer = PrintLayout.CopyCount
         PrintLayout.CopyCount = copies + 1
         ' Throws InvalidCastException if the sender is not a Control.
-        Dim clicked As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
+        Dim focusedControl As System.Windows.Forms.Control = CType(Sender, System.Windows.Forms.Control)
         ' Set before UpdateHighlight, which receives it as an argument.
-        CurrentControl = clicked
-        HighlightHelper.UpdateHighlight(1, clicked, LastControl, CurrentControl)
+        CurrentControl = focusedControl
+        HighlightHelper.UpdateHighlight(1, focusedControl, LastControl, CurrentControl)
         DeactivateHelper.SetActive(False)
-        StatusHelper.SetContext(Me.Name & "-" & clicked.Name)
+        StatusHelper.SetContext(Me.Name & "-" & focusedControl.Name)
     End Sub
 
     Friend Sub UpdateCounter()

@@ -309,7 +309,7 @@ ErrorHandler:
     ''' <summary>
     ''' This runs on mouse-up of the six pan and size buttons and ends the repeating step.
     ''' </summary>
-    Friend Sub OnCanvasMouseMove(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseUp, MoveUpButton.MouseUp, MoveRightButton.MouseUp, MoveDownButton.MouseUp, GrowButton.MouseUp, ShrinkButton.MouseUp
+    Friend Sub OnToolbarButtonMouseUp(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseUp, MoveUpButton.MouseUp, MoveRightButton.MouseUp, MoveDownButton.MouseUp, GrowButton.MouseUp, ShrinkButton.MouseUp
         PreviewSettings.MoveCount += 1
         ScaleTracker.Amount += 1.0F
         ReleaseToolbarButton()
@@ -508,7 +508,7 @@ ErrorHandler:
         End With
     End Sub
 
-    Friend Sub OnFormShown(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Friend Sub MainForm2_Activated(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         MiscUtilities.TickStatistics()
         FontSettings.Count += 1
         Counters.Scale += 1.0F
@@ -523,7 +523,7 @@ ErrorHandler:
         End If
     End Sub
 
-    Friend Sub OnHelpClick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles PageComboBox.LostFocus, OptionsButton.LostFocus, PrintButton.LostFocus, PreviewButton.LostFocus, PrimaryComboBox.LostFocus, SecondaryComboBox.LostFocus, PrimaryRadioButton.LostFocus, SecondaryRadioButton.LostFocus, TertiaryRadioButton.LostFocus, QuaternaryRadioButton.LostFocus, TertiaryComboBox.LostFocus, QuaternaryComboBox.LostFocus, MoveDownButton.LostFocus, GrowButton.LostFocus, MoveUpButton.LostFocus, MoveLeftButton.LostFocus, CenterButton.LostFocus, ShrinkButton.LostFocus, MoveRightButton.LostFocus
+    Friend Sub OnControlLostFocus(ByVal Sender As Object, ByVal e As System.EventArgs) Handles PageComboBox.LostFocus, OptionsButton.LostFocus, PrintButton.LostFocus, PreviewButton.LostFocus, PrimaryComboBox.LostFocus, SecondaryComboBox.LostFocus, PrimaryRadioButton.LostFocus, SecondaryRadioButton.LostFocus, TertiaryRadioButton.LostFocus, QuaternaryRadioButton.LostFocus, TertiaryComboBox.LostFocus, QuaternaryComboBox.LostFocus, MoveDownButton.LostFocus, GrowButton.LostFocus, MoveUpButton.LostFocus, MoveLeftButton.LostFocus, CenterButton.LostFocus, ShrinkButton.LostFocus, MoveRightButton.LostFocus
         Dim lostControl As Control = CType(Sender, Control)
         ' CurrentControl is cleared before tracking, so the tracker gets Nothing for it.
         CurrentControl = Nothing
@@ -531,7 +531,7 @@ ErrorHandler:
         FocusHelper.ClearFocus()
     End Sub
 
-    Friend Sub OnCanvasScroll(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseDown
+    Friend Sub CenterButton_MouseDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CenterButton.MouseDown
         Dim count As Integer = Counter.PageCount
         Dim amount As Single = StatusFormat.Amount
         Counter.PageCount = count + 1
