@@ -419,9 +419,9 @@ Module DisplayRoutines
         ' data.
         PageCacheTools.ClearCache()
         WindowHelpers.RefreshLayout()
-        ' The preview window is optional and is refreshed only while it exists.
+        ' The preview window is optional, so its help icon is hidden only while it exists.
         If WindowState2.PreviewWindow IsNot Nothing Then
-            WindowState2.PreviewWindow.RefreshPreview()
+            WindowState2.PreviewWindow.HideHelpIcon()
         End If
         Dim selectedIndex As Integer
         SelectionHelpers.GetSelectedIndex(selectedIndex)

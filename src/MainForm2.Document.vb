@@ -284,7 +284,7 @@ Partial Friend Class MainForm2
         OffsetLabel.MouseLeave, ItemPicker.MouseLeave, ShapePicker.MouseLeave, _
         WidgetPicker.MouseLeave, LayoutPicker.MouseLeave, FramePicker.MouseLeave, _
         GridPicker.MouseLeave, OverlayPanel.MouseLeave, EdgePicker.MouseLeave
-        RefreshPreview()
+        HideHelpIcon()
     End Sub
 
     Friend Sub SwapValues(ByRef first As Integer, ByRef second As Integer)

@@ -41,7 +41,7 @@ Partial Class MainForm2
 		Me.CenterButton.Update()
 	End Sub
 
-	Friend Sub SelectControl(ByVal ctl As Control)
+	Friend Sub ShowControlHelp(ByVal ctl As Control)
 		Dim index As Integer
 		If ctl Is TertiaryComboBox Then
 			index = 0
@@ -215,9 +215,9 @@ Partial Class MainForm2
 			If ctl.Visible Then
 				' Bounds are in the group box's client coordinates, the same as the mouse
 				' position, and the first visible hit in collection order wins. With no hit, the
-				' selection is cleared.
+				' help icon is hidden.
 				If ctl.Bounds.Contains(x, y) Then
-					SelectControl(ctl)
+					ShowControlHelp(ctl)
 					Exit Sub
 				End If
 			End If

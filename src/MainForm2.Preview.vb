@@ -260,7 +260,7 @@ Partial Friend Class MainForm2
         Call DrawGrid()
     End Sub
 
-    Friend Sub BeginDrag(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
+    Friend Sub UpdateOverlayCursor(ByVal button As System.Windows.Forms.MouseButtons, ByVal x As Integer, ByVal y As Integer)
         Dim isOverPage As Boolean
 
         ' The cursor changes only while this form is active.
@@ -504,7 +504,7 @@ Partial Friend Class MainForm2
 
         ApplyPrinterMargins()
         ArrangePreview()
-        UpdateCounter()
+        DisposeBackBuffer()
         CreateBackBuffer()
         LayoutPreview()
         LayoutControls()
@@ -624,7 +624,7 @@ ErrorHandler:
 
     Friend Sub OnPageMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles OverlayPanel.MouseMove
         If IsReadOnly = False Then
-            BeginDrag(e.Button, e.X, e.Y)
+            UpdateOverlayCursor(e.Button, e.X, e.Y)
         End If
         ' IsReadOnly is a Boolean, so exactly one branch runs per move.
         If IsReadOnly = True Then

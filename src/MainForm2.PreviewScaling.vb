@@ -72,7 +72,7 @@ Partial Friend Class MainForm2
         StatusHelper.SetContext(Me.Name & "-" & focusedControl.Name)
     End Sub
 
-    Friend Sub UpdateCounter()
+    Friend Sub DisposeBackBuffer()
         Dim index As Integer = WindowSettings.CaptionIndex
         Dim level As Single = PathSeparators.Level
 

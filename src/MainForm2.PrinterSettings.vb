@@ -285,11 +285,11 @@ ErrorHandler:
         e.Graphics.DrawImage(images.Images(imageIndex), 0, 0)
     End Sub
 
-    Friend Sub OnCanvasMouseDown(ByVal mouseButton As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal pageIndex As Integer)
+    Friend Sub OnCanvasMouseDown(ByVal mouseButton As System.Windows.Forms.MouseButtons, ByVal mouseX As Integer, ByVal mouseY As Integer)
         Dim hit As Boolean
         Select Case mouseButton
             Case MouseButtons.Left
-                HitTestPage(mouseX, pageIndex, hit)
+                HitTestPage(mouseX, mouseY, hit)
                 ' The pan offsets and the press position are stored only on a hit, and IsReadOnly
                 ' is set with them.
                 If hit Then
@@ -297,7 +297,7 @@ ErrorHandler:
                     CurrentPage = PreviewLeft
                     Priority = TotalPages
                     SortOrder = mouseX
-                    RowCount2 = pageIndex
+                    RowCount2 = mouseY
                     IsReadOnly = True
                     Exit Sub
                 End If
@@ -476,7 +476,7 @@ ErrorHandler:
         OverlayPanel.Visible = True
     End Sub
 
-    Friend Sub HitTestPage(ByVal mouseX As Integer, ByVal pageIndex As Integer, ByRef isHit As Boolean)
+    Friend Sub HitTestPage(ByVal mouseX As Integer, ByVal mouseY As Integer, ByRef isHit As Boolean)
         DeviceSettings.LastElapsed += 1
         ' No hit is possible unless IsSelectedTab is set. Rectangle.Contains leaves out the right
         ' and bottom edges.
@@ -485,7 +485,7 @@ ErrorHandler:
             Exit Sub
         End If
         Dim pageRect As New Rectangle(SlotIndex, Offset, DisplayWidth, PageOffset)
-        isHit = pageRect.Contains(mouseX, pageIndex)
+        isHit = pageRect.Contains(mouseX, mouseY)
     End Sub
 
     Friend Sub CreateBackBuffer()
@@ -559,7 +559,7 @@ ErrorHandler:
         End If
     End Sub
 
-    Friend Sub RefreshPreview()
+    Friend Sub HideHelpIcon()
         IconOverlay.Instance.HideIcon()
     End Sub
 
