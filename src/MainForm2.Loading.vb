@@ -231,32 +231,32 @@ Partial Class MainForm2
 	End Sub
 
 	Friend Sub ClampAndMove(ByVal dx As Integer, ByVal dy As Integer)
-		Dim nh As Integer
-		Dim mx As Integer = OffsetX
-		Dim nw As Integer
-		Dim my As Integer = ColumnCount2
+		Dim newHeight As Integer
+		Dim oldWidth As Integer = OffsetX
+		Dim newWidth As Integer
+		Dim oldHeight As Integer = ColumnCount2
 
-		ComputeScaledSize(mx + dx, my + dy, nw, nh)
+		ComputeScaledSize(oldWidth + dx, oldHeight + dy, newWidth, newHeight)
 		' Both sides are reset together when either one is out of range, so the stored size is
 		' always one of the computed pairs or a limit pair.
-		If nw < MaximumZoom OrElse nh < MinimumExtent Then
-			nw = MaximumZoom
-			nh = MinimumExtent
+		If newWidth < MaximumZoom OrElse newHeight < MinimumExtent Then
+			newWidth = MaximumZoom
+			newHeight = MinimumExtent
 		End If
 
-		If nw > ScaledWidth OrElse nh > Opacity Then
-			nw = ScaledWidth
-			nh = Opacity
+		If newWidth > ScaledWidth OrElse newHeight > Opacity Then
+			newWidth = ScaledWidth
+			newHeight = Opacity
 		End If
 
-		OffsetX = nw
-		ColumnCount2 = nh
+		OffsetX = newWidth
+		ColumnCount2 = newHeight
 
 		' The position moves by half the size change so the centre stays put. Shrinking from 400
 		' to 380 adds 10. The \ operator truncates toward zero, so a change of -21 moves it by
 		' -10.
-		PreviewLeft += (mx - OffsetX) \ 2
-		TotalPages += (my - ColumnCount2) \ 2
+		PreviewLeft += (oldWidth - OffsetX) \ 2
+		TotalPages += (oldHeight - ColumnCount2) \ 2
 
 		ClampOffsets()
 		ComputeScaledBounds()
@@ -336,9 +336,9 @@ Partial Class MainForm2
 	End Sub
 
 	Friend Sub LoadInstalledPrinters(ByRef cancelled As Boolean)
-		Dim z As String
-		Dim d As MsgBoxStyle
-		Dim m As Integer
+		Dim message As String
+		Dim style As MsgBoxStyle
+		Dim answer As Integer
 TryAgain:
 		' Errors jump to Failed, which logs the error and resumes at Recover. Recover then ignores
 		' any further errors.
@@ -348,14 +348,14 @@ TryAgain:
 			Me.TertiaryComboBox.Items.Add(PrinterSettings.InstalledPrinters(i))
 		Next
 		If Me.TertiaryComboBox.Items.Count = 0 Then
-			d = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
-			m = MsgBox(Me.NoPrinterMessage, d, Nothing)
+			style = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
+			answer = MsgBox(Me.NoPrinterMessage, style, Nothing)
 			' With no printers installed, Retry clears the list and enumerates again. Cancel
 			' reports cancelled to the caller.
-			If m = MsgBoxResult.Retry Then
+			If answer = MsgBoxResult.Retry Then
 				GoTo TryAgain
 			End If
-			If m = MsgBoxResult.Cancel Then
+			If answer = MsgBoxResult.Cancel Then
 				GoTo Cancelled
 			End If
 		End If
@@ -372,16 +372,16 @@ Abandoned:
 Recover:
 		On Error Resume Next
 		Me.TertiaryComboBox.Items.Clear()
-		z = ErrorMessages.Compose(CategoryName, True)
-		d = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
-		m = MsgBox(z, d, Nothing)
+		message = ErrorMessages.Compose(CategoryName, True)
+		style = MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation
+		answer = MsgBox(message, style, Nothing)
 		' Both answers abandon loading with IsPrintReady cleared. PrinterStep records which answer
 		' was given: 2 for Retry, 3 for Cancel.
-		If m = MsgBoxResult.Retry Then
+		If answer = MsgBoxResult.Retry Then
 			PrinterStep = 2
 			GoTo Abandoned
 		End If
-		If m = MsgBoxResult.Cancel Then
+		If answer = MsgBoxResult.Cancel Then
 			PrinterStep = 3
 			GoTo Abandoned
 		End If
