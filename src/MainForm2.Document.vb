@@ -183,13 +183,13 @@ Partial Friend Class MainForm2
     End Sub
 
     ''' <summary>
-    ''' Offsets are computed from CurrentPage and Priority, not from their previous values. For
-    ''' example, CurrentPage 2 with deltaX -1 gives LastPageIndex 1. They are validated before the
+    ''' Offsets are computed from DragOriginLeft and DragOriginTop, not from their previous values. For
+    ''' example, DragOriginLeft 2 with deltaX -1 gives PreviewLeft 1. They are validated before the
     ''' bounds and preview are recomputed.
     ''' </summary>
     Friend Sub MovePage(ByVal deltaX As Integer, ByVal deltaY As Integer)
-        PreviewLeft = CurrentPage + deltaX
-        TotalPages = Priority + deltaY
+        PreviewLeft = DragOriginLeft + deltaX
+        TotalPages = DragOriginTop + deltaY
 
         ClampOffsets()
         ComputeScaledBounds()
@@ -475,7 +475,7 @@ Partial Friend Class MainForm2
             ClearDragFlag()
             Exit Sub
         End If
-        MovePage(CInt((x - SortOrder) * OriginalBounds.Width / OverlayPanel.ClientSize.Width), CInt((y - RowCount2) * OriginalBounds.Height / OverlayPanel.ClientSize.Height))
+        MovePage(CInt((x - MousePressX) * OriginalBounds.Width / OverlayPanel.ClientSize.Width), CInt((y - MousePressY) * OriginalBounds.Height / OverlayPanel.ClientSize.Height))
     End Sub
 
     ''' <summary>

@@ -23,10 +23,10 @@ Partial Class MainForm2
 #Region "Droppers"
 	Friend Sub RefreshTimer_Tick() Handles RefreshTimer.Tick
 		' The timer is stopped before panning so no tick can fire mid-step. It is only restarted
-		' while SaveButton stays enabled.
+		' while PressedButton stays enabled.
 		Me.RefreshTimer.Enabled = False
 		RepeatPan(True)
-		If Not Me.SaveButton.Enabled Then
+		If Not Me.PressedButton.Enabled Then
 			ReleaseToolbarButton()
 			Exit Sub
 		End If

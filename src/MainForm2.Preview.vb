@@ -4,7 +4,7 @@ Partial Friend Class MainForm2
     Inherits System.Windows.Forms.Form
 
     Friend CanvasWidth As Integer
-    Friend PrintColorMode As Integer
+    Friend LoadErrorChoice As Integer
     Friend PluralFormat As String
     Friend AvailableHeight As Integer
     Friend IsMetric As Boolean
@@ -293,7 +293,7 @@ Partial Friend Class MainForm2
     Friend Sub OnToolbarButtonMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MoveLeftButton.MouseDown, MoveUpButton.MouseDown, MoveRightButton.MouseDown, MoveDownButton.MouseDown, ShrinkButton.MouseDown, GrowButton.MouseDown
         ' CType throws InvalidCastException if a sender is not a Button.
         ToolbarButton = CType(sender, Button)
-        SaveButton = CType(sender, Button)
+        PressedButton = CType(sender, Button)
 
         ' The pressed button is repainted at once, before the timer starts.
         ToolbarButton.Invalidate()
@@ -488,8 +488,8 @@ Partial Friend Class MainForm2
 #End Region
 
     Friend Sub ClearDragFlag() Handles OverlayPanel.MouseUp
-        If IsReadOnly = True Then
-            IsReadOnly = False
+        If IsDraggingPage = True Then
+            IsDraggingPage = False
         End If
 
     End Sub
@@ -544,14 +544,14 @@ ReportError:
         Dim answer As Integer
         answer = CInt(MsgBox(message, style))
         If (answer = MsgBoxResult.Retry) Then
-            ' Retry does not rerun the load. The answer is only recorded in PrintColorMode (2 for
+            ' Retry does not rerun the load. The answer is only recorded in LoadErrorChoice (2 for
             ' Retry, 3 for Cancel) before cancelling.
-            PrintColorMode = 2
+            LoadErrorChoice = 2
             GoTo Abort
         End If
 
         If (answer = MsgBoxResult.Cancel) Then
-            PrintColorMode = 3
+            LoadErrorChoice = 3
             GoTo Abort
         End If
 
@@ -623,11 +623,11 @@ ErrorHandler:
 #Region "Handles print setup"
 
     Friend Sub OnPageMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles OverlayPanel.MouseMove
-        If IsReadOnly = False Then
+        If IsDraggingPage = False Then
             UpdateOverlayCursor(e.Button, e.X, e.Y)
         End If
-        ' IsReadOnly is a Boolean, so exactly one branch runs per move.
-        If IsReadOnly = True Then
+        ' IsDraggingPage is a Boolean, so exactly one branch runs per move.
+        If IsDraggingPage = True Then
             DragPage(e.Button, e.X, e.Y)
         End If
     End Sub

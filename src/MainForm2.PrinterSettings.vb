@@ -290,15 +290,15 @@ ErrorHandler:
         Select Case mouseButton
             Case MouseButtons.Left
                 HitTestPage(mouseX, mouseY, hit)
-                ' The pan offsets and the press position are stored only on a hit, and IsReadOnly
+                ' The pan offsets and the press position are stored only on a hit, and IsDraggingPage
                 ' is set with them.
                 If hit Then
                     OverlayPanel.Cursor = Cursors.SizeAll
-                    CurrentPage = PreviewLeft
-                    Priority = TotalPages
-                    SortOrder = mouseX
-                    RowCount2 = mouseY
-                    IsReadOnly = True
+                    DragOriginLeft = PreviewLeft
+                    DragOriginTop = TotalPages
+                    MousePressX = mouseX
+                    MousePressY = mouseY
+                    IsDraggingPage = True
                     Exit Sub
                 End If
             Case MouseButtons.Right
@@ -410,7 +410,7 @@ ErrorHandler:
     Friend Sub RepeatPan(ByVal fast As Boolean)
         Dim stepY As Integer
         Dim stepX As Integer
-        Dim activeButton As Button = SaveButton
+        Dim activeButton As Button = PressedButton
         If activeButton.Enabled Then
             If activeButton Is MoveLeftButton Then PanPreview(-4, 0)
             If activeButton Is MoveRightButton Then PanPreview(4, 0)

@@ -47,7 +47,7 @@ Partial Friend Class MainForm2
 	Friend FileName As String
 	Friend MaxWidth As Integer
 	Friend ThemeName As String
-	Friend RowCount2 As Integer
+	Friend MousePressY As Integer
 	Friend ColumnCount As Integer
 	''' <summary>
 	''' Shadows hides Form.Opacity, which is a Double from 0 to 1. Assigning this Integer never
@@ -73,7 +73,7 @@ Partial Friend Class MainForm2
 	Friend Const TabWidth As Integer = 22
 	Friend Const ShadowSize As Integer = 8
 	Friend TooltipText As String
-	Friend SaveButton As System.Windows.Forms.Button
+	Friend PressedButton As System.Windows.Forms.Button
 	Friend IsModified As Boolean
 	Friend Const VersionMajor As Integer = 1
 	Friend ChildHeightRatio As Integer
@@ -86,7 +86,7 @@ Partial Friend Class MainForm2
 	Friend StatusText As String
 	Friend DescriptionLabelText As String = "76374c60"
 	Friend ClickCount As Integer = 0
-	Friend Priority As Integer
+	Friend DragOriginTop As Integer
 	Friend Const RetryCount As Integer = 3
 	Friend Const HoverDelay As Integer = 18
 	Friend FastStepX As Integer
@@ -95,7 +95,7 @@ Partial Friend Class MainForm2
 	Friend TitleSuffix As String = System.Drawing.Printing.PrinterResolutionKind.Draft.ToString()
 	Friend BorderWidth As Integer
 	Friend ReferenceText As String = "ee642e8d0801"
-	Friend SortOrder As Integer
+	Friend MousePressX As Integer
 	Friend KeyName As String
 	Friend StartTicks As Long
 	Friend EndTicks As Long
@@ -135,8 +135,8 @@ Partial Friend Class MainForm2
 	''' </summary>
 	Friend Shadows BackgroundImage As System.Drawing.Bitmap
 	Friend Const LineWidth As Integer = 2
-	Friend CurrentPage As Integer
-	Friend IsReadOnly As Boolean = False
+	Friend DragOriginLeft As Integer
+	Friend IsDraggingPage As Boolean = False
 	Friend ExtensionName As String = System.Drawing.Printing.PrinterResolutionKind.Medium.ToString()
 	Friend IsExpanded As Boolean
 	Friend SearchText As String = "8f2c6"
