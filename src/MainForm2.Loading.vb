@@ -123,21 +123,21 @@ Partial Class MainForm2
 		' context is held, until ReleaseHdc below.
 		hdc = g.GetHdc()
 		PhysicalWidth = GraphicsApi.GetDeviceCaps(hdc, PhysicalWidthCap)
-		PhysicalHeight = GraphicsApi.GetDeviceCaps(hdc, FooterHeight)
+		PhysicalHeight = GraphicsApi.GetDeviceCaps(hdc, PhysicalHeightCap)
 		PhysicalOffsetX = GraphicsApi.GetDeviceCaps(hdc, PhysicalOffsetXCap)
 		PhysicalOffsetY = GraphicsApi.GetDeviceCaps(hdc, PhysicalOffsetYCap)
 		PrintableWidth = GraphicsApi.GetDeviceCaps(hdc, 8)
 		PrintableHeight = GraphicsApi.GetDeviceCaps(hdc, 10)
 		' The far-side margin is what remains after the printable area and the near offset: a
 		' 5100-wide page with 4800 printable and offset 150 leaves 150 device units.
-		ItemCount = PhysicalWidth - PrintableWidth - PhysicalOffsetX
-		RetryDelay = PhysicalHeight - PrintableHeight - PhysicalOffsetY
+		PhysicalRightMargin = PhysicalWidth - PrintableWidth - PhysicalOffsetX
+		PhysicalBottomMargin = PhysicalHeight - PrintableHeight - PhysicalOffsetY
 		' This converts device units to preview units: 150 units at 600 dpi is a quarter inch, so
 		' a quarter of MaximumZoom.
 		PageScale = PhysicalOffsetX * MaximumZoom / dpiX
 		ScaleFactor = PhysicalOffsetY * MaximumZoom / dpiY
-		MarginTop = ItemCount * MaximumZoom / dpiX
-		MarginBottom = RetryDelay * MaximumZoom / dpiY
+		MarginTop = PhysicalRightMargin * MaximumZoom / dpiX
+		MarginBottom = PhysicalBottomMargin * MaximumZoom / dpiY
 		' Fix truncates toward zero before the fixed 6 is added, so 37.9 gives 43.
 		LeftOffset = CInt(Fix(PageScale)) + 6
 		TopOffset = CInt(Fix(ScaleFactor)) + 6

@@ -94,9 +94,9 @@ Partial Friend Class MainForm2
                 'Print quality
                 SecondaryComboBox.BeginUpdate()
                 SecondaryComboBox.Items.Clear()
-                SecondaryComboBox.Items.Add(BackupPath)
-                SecondaryComboBox.Items.Add(ExtensionName)
-                SecondaryComboBox.Items.Add(TitleSuffix)
+                SecondaryComboBox.Items.Add(HighQualityName)
+                SecondaryComboBox.Items.Add(MediumQualityName)
+                SecondaryComboBox.Items.Add(DraftQualityName)
                 ' Three slots in the same order as the three quality items just added: High,
                 ' Medium, Draft. A kind the printer does not list keeps slot value 0, so the first
                 ' listed resolution is used for it. If a kind appears more than once, the last one

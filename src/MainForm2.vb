@@ -41,7 +41,7 @@ Partial Friend Class MainForm2
 	Friend LeftOffset As Integer
 	Friend PageTitle As String = "997cba"
 	Friend Const ToolbarHeight As Integer = 52
-	Friend ItemCount As Integer
+	Friend PhysicalRightMargin As Integer
 	Friend OriginalBounds As System.Drawing.Rectangle
 	Friend ScrollOffset As Integer
 	Friend FileName As String
@@ -92,14 +92,14 @@ Partial Friend Class MainForm2
 	Friend FastStepX As Integer
 	Friend PageImage As System.Drawing.Bitmap
 	' The quality list shows the resolution kinds by name (no caption text is loaded for them).
-	Friend TitleSuffix As String = System.Drawing.Printing.PrinterResolutionKind.Draft.ToString()
+	Friend DraftQualityName As String = System.Drawing.Printing.PrinterResolutionKind.Draft.ToString()
 	Friend BorderWidth As Integer
 	Friend ReferenceText As String = "ee642e8d0801"
 	Friend MousePressX As Integer
 	Friend KeyName As String
 	Friend StartTicks As Long
 	Friend EndTicks As Long
-	Friend Const FooterHeight As Integer = 111
+	Friend Const PhysicalHeightCap As Integer = 111
 	Friend Const PhysicalWidthCap As Integer = 110
 	Friend Const PhysicalOffsetXCap As Integer = 112
 	Friend Const PhysicalOffsetYCap As Integer = 113
@@ -137,7 +137,7 @@ Partial Friend Class MainForm2
 	Friend Const LineWidth As Integer = 2
 	Friend DragOriginLeft As Integer
 	Friend IsDraggingPage As Boolean = False
-	Friend ExtensionName As String = System.Drawing.Printing.PrinterResolutionKind.Medium.ToString()
+	Friend MediumQualityName As String = System.Drawing.Printing.PrinterResolutionKind.Medium.ToString()
 	Friend IsExpanded As Boolean
 	Friend SearchText As String = "8f2c6"
 	Friend ItemLimit As Integer
@@ -190,9 +190,9 @@ Partial Friend Class MainForm2
 	Friend OffsetX As Integer
 	Friend Const MaxBufferSize As Integer = 1169
 	Friend PresetName As String = "794bc4"
-	Friend BackupPath As String = System.Drawing.Printing.PrinterResolutionKind.High.ToString()
+	Friend HighQualityName As String = System.Drawing.Printing.PrinterResolutionKind.High.ToString()
 	Friend CentimeterUnit As String
-	Friend RetryDelay As Integer
+	Friend PhysicalBottomMargin As Integer
 	Friend Const FontSize As Integer = 14
 	Friend RowHeight As Integer
 	Friend IsSelectedTab As Boolean = False
