@@ -3,5 +3,5 @@ Module CellValue
     Friend CurrentPageNumber As Integer
     Friend Codes As Integer()
     Friend LoadErrorId As Integer
-    Friend OwnerForm As Rectangle
+    Friend PreviewBounds As Rectangle
 End Module

@@ -1,6 +1,6 @@
 Module ListCache
     Friend Count As Integer
-    Friend DefaultZoom As Integer
+    Friend SavedBottomMargin As Integer
     Friend Entries As TextRenderModule.TextEntry()
     Friend ForeColors As Color()
     Friend IsDirty As Boolean

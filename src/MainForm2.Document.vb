@@ -36,13 +36,13 @@ Partial Friend Class MainForm2
             ZoomSettings.ScaleFactor = ScaleFactor
             GraphemeResources.MarginTop = MarginTop
             Counter.MarginBottom = MarginBottom
-            MessageTexts.LeftOffset = LeftOffset
+            MessageTexts.SavedLeftMargin = LeftOffset
             BufferSizes.WriteBufferSize = RowCount
             FileTypeExtensions.ColorIndex = ColorIndex
-            ListCache.DefaultZoom = DefaultZoom
+            ListCache.SavedBottomMargin = DefaultZoom
             Counters2.LastPageIndex = PreviewLeft
             PagingSettings.TotalPages = TotalPages
-            OffsetSettings.OffsetX = OffsetX
+            OffsetSettings.SavedPictureWidth = OffsetX
             DrawingSettings.ColumnCount = ColumnCount2
         End With
     End Sub
@@ -98,13 +98,13 @@ Partial Friend Class MainForm2
                 ScaleFactor = ZoomSettings.ScaleFactor
                 MarginTop = GraphemeResources.MarginTop
                 MarginBottom = Counter.MarginBottom
-                LeftOffset = MessageTexts.LeftOffset
+                LeftOffset = MessageTexts.SavedLeftMargin
                 RowCount = BufferSizes.WriteBufferSize
                 ColorIndex = FileTypeExtensions.ColorIndex
-                DefaultZoom = ListCache.DefaultZoom
+                DefaultZoom = ListCache.SavedBottomMargin
                 PreviewLeft = Counters2.LastPageIndex
                 TotalPages = PagingSettings.TotalPages
-                OffsetX = OffsetSettings.OffsetX
+                OffsetX = OffsetSettings.SavedPictureWidth
                 ColumnCount2 = DrawingSettings.ColumnCount
                 ' UpdateLayout has already run, so the call at the end is skipped.
                 Exit Sub

@@ -169,7 +169,7 @@ Partial Friend Class MainForm2
     Friend Sub OnPreviewMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         ' Only a normal window's position is stored, never a minimized or maximized one.
         If IsSelectedTab AndAlso WindowState = FormWindowState.Normal Then
-            CellValue.OwnerForm.Location = DesktopBounds.Location
+            CellValue.PreviewBounds.Location = DesktopBounds.Location
         End If
     End Sub
 

@@ -519,7 +519,7 @@ ErrorHandler:
             Me.Enabled = True
             System.Windows.Forms.Cursor.Current = Cursors.Default
             PrintButton.Select()
-            DesktopLocation = CellValue.OwnerForm.Location
+            DesktopLocation = CellValue.PreviewBounds.Location
         End If
     End Sub
 

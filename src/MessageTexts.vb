@@ -5,7 +5,7 @@ Module MessageTexts
     Friend PreviousCaption As String
     Friend RepeatCaption As String
     Friend ScreenTooSmall As String
-    Friend LeftOffset As Integer
+    Friend SavedLeftMargin As Integer
     Friend Lengths As Integer()
     ''' <summary>
     ''' Texts by message number (85, 90 and 91 are asked for).

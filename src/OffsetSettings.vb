@@ -1,3 +1,3 @@
 Module OffsetSettings
-    Friend OffsetX As Integer
+    Friend SavedPictureWidth As Integer
 End Module
