@@ -338,7 +338,7 @@ Partial Friend Class MainForm2
             End With
         End With
 
-        MaxWidth = CType(1, Integer)
+        MaxWidth = 1
 
         OriginalBounds = Rectangle.Empty
         SetBusyState(1)

@@ -110,7 +110,7 @@ Partial Friend Class MainForm2
 
         Dim layoutRect As RectangleF
         If Not isLandscape Then
-            layoutRect = New RectangleF(CType(markerLeft, Single), CType(markerTop, Single), CType(markerWidth, Single), CType(markerHeight, Single))
+            layoutRect = New RectangleF(markerLeft, markerTop, markerWidth, markerHeight)
         End If
 
         If isLandscape Then
