@@ -1,7 +1,7 @@
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-	Friend WithEvents CommandPanel4 As ControlGroup
+	Friend WithEvents CommandPanel1 As ControlGroup
 	Friend WithEvents ReplayGroupButton As ActionControl
 
 #Region " Riferimenti "
@@ -83,10 +83,10 @@ Partial Friend Class MainForm
 		Call AddButtonSlot(DetailPane, "ButtonFantasma1", GhostButton1, 2, False)
 		Call AddButtonSlot(TagBox, "ButtonFantasma2", GhostButton2, 2, False)
 
-		Call AddCommandPanel(CommandPanel4, "PanelComandiAxWmp1", 1, "j01", "f05")
+		Call AddCommandPanel(CommandPanel1, "PanelComandiAxWmp1", 1, "j01", "f05")
 		Call AddCommandPanel(CommandPanel2, "PanelComandiAxWmp2", 2, "i02", "e06")
 		Call AddCommandPanel(CommandPanel3, "PanelComandiAxWmp3", 3, "h03", "d07")
-		Call AddCommandPanel(CommandPanel1, "PanelComandiAxWmp4", 4, "g04", "c08")
+		Call AddCommandPanel(CommandPanel4, "PanelComandiAxWmp4", 4, "g04", "c08")
 		Call AddPage(CommandPage, "PanelComandiAxWmp5", "b09", "a10")
 
 		' The control arrays are filled only after all bars and pages above exist, and before the

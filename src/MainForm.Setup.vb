@@ -183,8 +183,8 @@ Partial Friend Class MainForm
         CanvasPanel2.BringToFront()
 
         ' The page meter (MeterPanel kind 23, named Panel1) fills the strip under the page.
-        TimingState.Panel1 = New MeterPanel(23, CanvasPanel2.ClientRectangle)
-        With TimingState.Panel1
+        TimingState.PageMeter = New MeterPanel(23, CanvasPanel2.ClientRectangle)
+        With TimingState.PageMeter
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Track.Dock = System.Windows.Forms.DockStyle.Fill
             .Parent = CanvasPanel2
@@ -460,7 +460,7 @@ Partial Friend Class MainForm
 
         Me.Players = New AxWMPLib.AxWindowsMediaPlayer() {Nothing, PrimaryPlayer, SecondaryPlayer, PreviewPlayer, BackupPlayer}
 
-        Me.Groups = New ControlGroup() {Nothing, CommandPanel4, CommandPanel2, CommandPanel3, CommandPanel1}
+        Me.Groups = New ControlGroup() {Nothing, CommandPanel1, CommandPanel2, CommandPanel3, CommandPanel4}
 
     End Sub
 

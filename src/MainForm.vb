@@ -1,7 +1,7 @@
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents CommandPanel1 As ControlGroup
+    Friend WithEvents CommandPanel4 As ControlGroup
     Friend WithEvents ResumeForDeafButton As ActionControl
     Friend WithEvents CancelButton2 As ActionControl
     Friend WithEvents RightPane As ActionControl
@@ -145,7 +145,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         TimingState.SecondDisplay = New PlayerDisplay(viewport)
         MediaPlayerNative.Mixer = New AudioMixer
         TimingSettings.Player = New PositionPlayer(MediaPlayer)
-        ' The page meter (TimingState.Panel1) previews, goes to and commits pages on the viewer.
+        ' The page meter (TimingState.PageMeter) previews, goes to and commits pages on the viewer.
         ProjectInfo.Viewer = New PreviewForm
         StartStatusTimer()
         StartPollTimer()

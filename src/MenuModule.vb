@@ -52,9 +52,9 @@ Module MenuModule
 			RunFlags.IsCancelled = False
 			LoopState.IsDone = False
 			ImageTileSet.IsBusy = True
-			TimingState.Panel1.Invalidate()
+			TimingState.PageMeter.Invalidate()
 			WindowHelpers.RefreshLayout()
-			TimingState.Panel1.SetStage(2)
+			TimingState.PageMeter.SetStage(2)
 			DeactivateHelper.ApplyState(False, False)
 			' The scan stops at the first item that CheckItem reports as found. If FirstItem is
 			' greater than LastItem, found stays False.
@@ -63,7 +63,7 @@ Module MenuModule
 				If found Then Exit For
 			Next item
 			DeactivateHelper.ApplyState(found, False)
-			TimingState.Panel1.SetStage(3)
+			TimingState.PageMeter.SetStage(3)
 			' A mode of 3 is consumed (set to -1) before entering the loop. Any other value except
 			' -1 returns 4 without looping.
 			If mode <> -1 Then
@@ -147,12 +147,12 @@ endsub:
 			Call MainView.Redraw()
 		End If
 		ImageTileSet.IsBusy = False
-		TimingState.Panel1.Invalidate()
-		TimingState.Panel1.Update()
+		TimingState.PageMeter.Invalidate()
+		TimingState.PageMeter.Update()
 		WindowHelpers.RefreshLayout()
 		' The scan result is passed as the second argument on teardown.
 		DeactivateHelper.ApplyState(False, found)
-		TimingState.Panel1.SetStage(4)
+		TimingState.PageMeter.SetStage(4)
 	End Sub
 	
 	Friend Sub LoadSlotImage(ByVal fontIndex As Integer, ByVal slot As Integer, ByVal reserved As Integer)

@@ -38,7 +38,7 @@ Module TimingState
     Friend Viewer As MainForm
     Friend EditorForm As MainForm
     Friend ScreenGrabForm As MainForm
-    Friend Panel1 As MeterPanel
+    Friend PageMeter As MeterPanel
     ' The window of command 14 (a plain Form).
     Friend SettingsForm As New Form
     Friend TargetForm As Form

@@ -26,7 +26,7 @@ Public Class MainWindowStartPathTests
             Assert.Equal(screen.Width >= 940 AndAlso screen.Height >= 630, ChartLayout.FitsScreen)
             Assert.True(main.IsLoaded)
             Assert.True(main.Enabled)
-            Assert.Same(main.CommandPanel4, main.Groups(1))
+            Assert.Same(main.CommandPanel1, main.Groups(1))
             Assert.Same(main.ZipTextBox, main.SectionTextBoxes(MainForm.MaxSection))
             Assert.Same(main, ScreenHelper.MainWindow)
             Assert.Equal("ButtonPausaStampa", main.OpenButton.Name)

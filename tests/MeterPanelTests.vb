@@ -81,7 +81,7 @@ Public Class MeterPanelTests
             ' The text parts under the page show in the text layout (3).
             TimingState.MainWindow.SetDisplayMode(3, 3)
             TimingState.MainWindow.ArrangeLayout(False)
-            Dim meter As MeterPanel = TimingState.Panel1
+            Dim meter As MeterPanel = TimingState.PageMeter
             Assert.Same(TimingState.MainWindow.CanvasPanel2, meter.Parent)
             ' The track's left end is page 1, its right end (width - 11) page 10.
             Dim rightEnd As Integer = meter.Track.ClientSize.Width - 11
@@ -104,7 +104,7 @@ Public Class MeterPanelTests
         Try
             TimingState.MainWindow.SetDisplayMode(3, 3)
             TimingState.MainWindow.ArrangeLayout(False)
-            Dim meter As MeterPanel = TimingState.Panel1
+            Dim meter As MeterPanel = TimingState.PageMeter
             ' A stopped medium, with auto-play off, ends the wait at once (result 4).
             AutoPlay.IsEnabled = False
             TimingState.MainWindow.MediaPlayer.URL = media
