@@ -28,9 +28,8 @@ Partial Friend Class MainForm2
 
             WidthSettings.MaxWidth = MaxWidth
 
-            ' The layout values below are copied only after UpdateLayout has run, so any change it
-            ' makes to them is saved too.
-            UpdateLayout()
+            ' The copies choice goes to the document and the Print button before the layout values below are copied.
+            ApplyCopies()
 
             ScaleSettings.PageScale = PageScale
             ZoomSettings.ScaleFactor = ScaleFactor
@@ -61,7 +60,7 @@ Partial Friend Class MainForm2
             .PrinterSettings.PrinterName = TimingState.PrinterName
 
             ' If the saved printer name is not valid, none of the saved choices or layout values
-            ' are applied, and only UpdateLayout runs.
+            ' are applied, and only ApplyCopies runs.
             If .PrinterSettings.IsValid Then
                 For Each paperSize In .PrinterSettings.PaperSizes
                     If paperSize.ToString = TimerState.PaperSizeName Then
@@ -88,11 +87,11 @@ Partial Friend Class MainForm2
                 .DefaultPageSettings.Color = .PrinterSettings.SupportsColor And FlagHolder.UseColor
                 .DefaultPageSettings.Landscape = FileExtensions.Landscape
 
-                ' MaxWidth is restored before UpdateLayout, and the saved layout values are
-                ' assigned after it, so they replace anything UpdateLayout computes.
+                ' MaxWidth (the copies) is restored before ApplyCopies, and the saved layout values are
+                ' assigned after it.
                 MaxWidth = WidthSettings.MaxWidth
 
-                UpdateLayout()
+                ApplyCopies()
 
                 PageScale = ScaleSettings.PageScale
                 ScaleFactor = ZoomSettings.ScaleFactor
@@ -106,12 +105,12 @@ Partial Friend Class MainForm2
                 TotalPages = PagingSettings.TotalPages
                 OffsetX = OffsetSettings.SavedPictureWidth
                 ColumnCount2 = DrawingSettings.ColumnCount
-                ' UpdateLayout has already run, so the call at the end is skipped.
+                ' ApplyCopies has already run, so the call at the end is skipped.
                 Exit Sub
             End If
         End With
 
-        UpdateLayout()
+        ApplyCopies()
     End Sub
 
     Friend Sub Document_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) _
@@ -224,7 +223,7 @@ Partial Friend Class MainForm2
             If IsAutoSized = True Then
                 MaxWidth = CType(.Items(.SelectedIndex), Integer)
 
-                UpdateLayout()
+                ApplyCopies()
             End If
         End With
     End Sub
@@ -431,7 +430,7 @@ Partial Friend Class MainForm2
     ''' <summary>
     ''' The copies choice goes to the document and to the caption of the Print button.
     ''' </summary>
-    Friend Sub UpdateLayout()
+    Friend Sub ApplyCopies()
         If MaxWidth > 0 Then Document.PrinterSettings.Copies = CShort(MaxWidth)
         UpdatePrintButtonText()
     End Sub

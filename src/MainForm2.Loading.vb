@@ -66,33 +66,33 @@ Partial Class MainForm2
 		ElseIf ctl Is ValueLabel Then
 			index = ValueLabelIcon
 		ElseIf ctl Is CountLabel Then
-			index = TabWidth
+			index = CountLabelIcon
 		ElseIf ctl Is MoveLeftButton Then
-			index = TopButtonIcon
+			index = MoveLeftButtonIcon
 		ElseIf ctl Is MoveUpButton Then
-			index = MiddleButtonIcon
+			index = MoveUpButtonIcon
 		ElseIf ctl Is MoveRightButton Then
-			index = ChildPanelIcon
+			index = MoveRightButtonIcon
 		ElseIf ctl Is MoveDownButton Then
 			index = LabelSpacing
 		ElseIf ctl Is CenterButton Then
-			index = BottomButtonIcon
+			index = CenterButtonIcon
 		ElseIf ctl Is HintLabel2 Then
-			index = ButtonSpacing
+			index = HintLabel2Icon
 		ElseIf ctl Is ShrinkButton Then
-			index = FooterButtonIcon
+			index = ShrinkButtonIcon
 		ElseIf ctl Is GrowButton Then
-			index = BorderRadius
+			index = GrowButtonIcon
 		ElseIf ctl Is PageComboBox Then
 			index = PageComboIcon
 		ElseIf ctl Is PagePanel Then
-			index = AnimationDelay
+			index = PagePanelIcon
 		ElseIf ctl Is RulerPanel Then
-			index = MinimumHeight
+			index = RulerPanelIcon
 		ElseIf ctl Is OverlayPanel Then
 			index = OverlayPanelIcon
 		ElseIf ctl Is ApplyButton Then
-			index = ToolbarHeight
+			index = ApplyButtonIcon
 		ElseIf ctl Is PrintButton Then
 			index = PrintButtonIcon
 		ElseIf ctl Is OkButton Then

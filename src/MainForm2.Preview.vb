@@ -25,7 +25,7 @@ Partial Friend Class MainForm2
 
         ' Geometry is picked by which Graphics object is passed in. Any other Graphics leaves
         ' every value at zero, and the width check below exits.
-        If canvas Is Graphics Then
+        If canvas Is BackBufferGraphics Then
             markerLeft = ChildXOffset
             markerTop = ChildYOffsetBottom
             markerWidth = ChildXOffsetRight
@@ -59,7 +59,7 @@ Partial Friend Class MainForm2
         Dim lineOffset As Integer
         ' On screen the line is 2 px shorter at each end. On the canvas it reaches MaximumZoom
         ' past each end.
-        If canvas Is Graphics Then
+        If canvas Is BackBufferGraphics Then
             lineOffset = -2
         End If
 
@@ -96,7 +96,7 @@ Partial Friend Class MainForm2
         caption = System.IO.Path.GetFileNameWithoutExtension(ScaleTracker.CurrentFile) & vbCrLf &
             ExportState.PageTitle & vbCrLf & TooltipText & Space(1) & CellValue.CurrentPageNumber.ToString()
         Dim fontSize As Single
-        If canvas Is Graphics Then
+        If canvas Is BackBufferGraphics Then
             fontSize = 7
         End If
 
@@ -129,7 +129,7 @@ Partial Friend Class MainForm2
         caption = vbCrLf & vbCrLf & PageLabel & BorderWidth.ToString & "/" & PageTotal.ToString
         captionFormat.Alignment = StringAlignment.Far
 
-        If canvas Is Graphics Then
+        If canvas Is BackBufferGraphics Then
             ' The right-aligned page number is pulled in from the edge, further on the canvas
             ' where the font is larger.
             layoutRect.Inflate(-5, 0)
@@ -437,7 +437,7 @@ Partial Friend Class MainForm2
         isLandscape = Document.DefaultPageSettings.Landscape
         ' Paint order: background, hatched margins, image, dashed outline, and the marker last so
         ' it stays on top.
-        Graphics.Clear(OverlayPanel.BackColor)
+        BackBufferGraphics.Clear(OverlayPanel.BackColor)
 
         ' We need to make some adjustments to the bounding rectangle depending
         ' on if we are printing in landscape or portrait mode
@@ -456,12 +456,12 @@ Partial Friend Class MainForm2
         marginRegion.Exclude(printableArea)
         hatch = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.Percent25, _
             System.Drawing.Color.FromArgb(255, 0, 0, 0), System.Drawing.Color.FromArgb(255, 224, 224, 224))
-        Graphics.FillRegion(hatch, marginRegion)
+        BackBufferGraphics.FillRegion(hatch, marginRegion)
         hatch.Dispose()
         hatch = Nothing
         marginRegion.Dispose()
         marginRegion = Nothing
-        Graphics.DrawImage(BackgroundImage, SlotIndex, Offset)
+        BackBufferGraphics.DrawImage(BackgroundImage, SlotIndex, Offset)
 
         Dim dashPen As Pen
         dashPen = New Pen(Color.Black)
@@ -475,11 +475,11 @@ Partial Friend Class MainForm2
         pageArea = New Rectangle(SlotIndex, Offset, _
             DisplayWidth, PageOffset)
 
-        Graphics.DrawRectangle(dashPen, pageArea)
+        BackBufferGraphics.DrawRectangle(dashPen, pageArea)
         dashPen.Dispose()
         dashPen = Nothing
 
-        Call DrawPageMarker(Graphics)
+        Call DrawPageMarker(BackBufferGraphics)
 
         OverlayPanel.Invalidate()
         OverlayPanel.Update()

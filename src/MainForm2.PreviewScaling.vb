@@ -82,10 +82,10 @@ Partial Friend Class MainForm2
         ' 2.5 adds 2.
         ScrollState.Position = index + CInt(level)
 
-        If Graphics IsNot Nothing Then
-            Graphics.Dispose()
+        If BackBufferGraphics IsNot Nothing Then
+            BackBufferGraphics.Dispose()
             ' Cleared after Dispose so a later call skips it and never disposes twice.
-            Graphics = Nothing
+            BackBufferGraphics = Nothing
         End If
 
         If Canvas IsNot Nothing Then

@@ -492,13 +492,13 @@ ErrorHandler:
         BufferCounter.Count += 1
         With OverlayPanel
             ' The bitmap matches the form's client size and uses the overlay panel's graphics for
-            ' its resolution. Each call replaces Canvas and Graphics.
+            ' its resolution. Each call replaces Canvas and BackBufferGraphics.
             Using overlayGraphics As System.Drawing.Graphics = .CreateGraphics()
                 Me.Canvas = New Bitmap(Me.ClientRectangle.Width, Me.ClientRectangle.Height, overlayGraphics)
             End Using
         End With
-        Graphics = System.Drawing.Graphics.FromImage(Canvas)
-        With Graphics
+        BackBufferGraphics = System.Drawing.Graphics.FromImage(Canvas)
+        With BackBufferGraphics
             ' SourceCopy overwrites pixels, alpha included, instead of blending. NearestNeighbor
             ' scales without smoothing.
             .CompositingMode = CompositingMode.SourceCopy

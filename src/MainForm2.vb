@@ -40,7 +40,7 @@ Partial Friend Class MainForm2
 	Friend Const PaddingSize As Integer = 10
 	Friend LeftOffset As Integer
 	Friend PageTitle As String = "997cba"
-	Friend Const ToolbarHeight As Integer = 52
+	Friend Const ApplyButtonIcon As Integer = 52
 	Friend PhysicalRightMargin As Integer
 	Friend OriginalBounds As System.Drawing.Rectangle
 	Friend ScrollOffset As Integer
@@ -57,11 +57,11 @@ Partial Friend Class MainForm2
 	Friend Shadows Opacity As Integer
 	Friend Const IconSize As Integer = 24
 	Friend IsDirty As Boolean
-	Friend Const MinimumHeight As Integer = 44
+	Friend Const RulerPanelIcon As Integer = 44
 	Friend BorderStyleName As String
 	Friend DefaultZoom As Integer
 	Friend Description As String = "57608de000a2f"
-	Friend Const AnimationDelay As Integer = 42
+	Friend Const PagePanelIcon As Integer = 42
 	Friend Const GridSpacing As Integer = 16
 	Friend ToolbarButton As System.Windows.Forms.Button
 	Friend ChildYOffset As Integer
@@ -70,7 +70,7 @@ Partial Friend Class MainForm2
 	Friend LabelCaption As String = "2ad44"
 	Friend ChildXOffsetRight As Integer
 	Friend SourceUrl As String
-	Friend Const TabWidth As Integer = 22
+	Friend Const CountLabelIcon As Integer = 22
 	Friend Const ShadowSize As Integer = 8
 	Friend TooltipText As String
 	Friend PressedButton As System.Windows.Forms.Button
@@ -123,11 +123,11 @@ Partial Friend Class MainForm2
 	''' </summary>
 	Friend PageGraphics As System.Drawing.Graphics
 	Friend HoverCursor As System.Windows.Forms.Cursor
-	Friend Const ButtonSpacing As Integer = 34
+	Friend Const HintLabel2Icon As Integer = 34
 	Friend Const LabelSpacing As Integer = 30
 	Friend CanvasGraphics As System.Drawing.Graphics
 	Friend Const ZoomLevel As Integer = 2
-	Friend Const BorderRadius As Integer = 38
+	Friend Const GrowButtonIcon As Integer = 38
 	Friend IsChecked As Boolean
 	''' <summary>
 	''' Shadows hides Control.BackgroundImage, so a bitmap stored here is not painted as the form
@@ -149,11 +149,8 @@ Partial Friend Class MainForm2
 	Friend BodyBottomMargin As Integer
 	Friend BodyWidth As Integer
 	Friend BodyHeight As Integer
-	''' <summary>
-	''' Inside this class the bare name Graphics now refers to this field, so the type has to be
-	''' written as System.Drawing.Graphics.
-	''' </summary>
-	Friend Graphics As System.Drawing.Graphics
+	''' <summary>The Graphics of the back buffer, Canvas.</summary>
+	Friend BackBufferGraphics As System.Drawing.Graphics
 	Friend Const MaximumZoom As Integer = 100
 	Friend MinimumExtent As Integer
 	Friend MaxCopies As Integer
@@ -161,16 +158,16 @@ Partial Friend Class MainForm2
 	Friend MaxPreviewHeight As Integer
 	Friend RulerWidth As Integer
 	Friend RulerHeight As Integer
-	Friend MiddleButtonIcon As Integer
+	Friend MoveUpButtonIcon As Integer
 	Friend OkButtonIcon As Integer
 	Friend OverlayPanelIcon As Integer
 	Friend PageComboIcon As Integer
 	Friend PrintButtonIcon As Integer
-	Friend BottomButtonIcon As Integer
-	Friend FooterButtonIcon As Integer
-	Friend ChildPanelIcon As Integer
+	Friend CenterButtonIcon As Integer
+	Friend ShrinkButtonIcon As Integer
+	Friend MoveRightButtonIcon As Integer
 	Friend SecondaryRadioIcon As Integer
-	Friend TopButtonIcon As Integer
+	Friend MoveLeftButtonIcon As Integer
 	Friend ValueLabelIcon As Integer
 	Friend ActivationState As Integer
 	Friend ErrorChoice As Integer
