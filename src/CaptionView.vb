@@ -3,7 +3,7 @@ Module CaptionView
     ''' The picture display modes show the page and redraw it.
     ''' </summary>
     Friend Sub ShowPicture()
-        With TimingState.MainWindow.ConfirmButton
+        With TimingState.MainWindow.PagePanel
             .Visible = True
             .Invalidate(True)
         End With

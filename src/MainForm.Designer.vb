@@ -25,7 +25,7 @@ Partial Friend Class MainForm
     Friend WithEvents SearchTextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents CanvasPanel2 As MediaItem
-    Friend WithEvents ConfirmButton As MediaItem
+    Friend WithEvents PagePanel As MediaItem
     Friend WithEvents AutoSaveTimer As System.Windows.Forms.Timer
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents ButtonPressed As System.Windows.Forms.Button
@@ -95,7 +95,7 @@ Partial Friend Class MainForm
         Me.RightPanel = New System.Windows.Forms.Panel
         Me.BottomPanel = New System.Windows.Forms.Panel
         Me.TopPanel = New System.Windows.Forms.Panel
-        Me.ConfirmButton = New MediaItem
+        Me.PagePanel = New MediaItem
         Me.CanvasPanel2 = New MediaItem
         Me.OverlayBox = New System.Windows.Forms.PictureBox
         Me.PageScrollBar = New System.Windows.Forms.VScrollBar
@@ -164,14 +164,14 @@ Partial Friend Class MainForm
         Me.ContentPanel3.Dock = System.Windows.Forms.DockStyle.Top
         Me.ContentPanel3.Height = 40
         Me.ControlPanel.Height = 40
-        Me.ConfirmButton.Size = New System.Drawing.Size(640, 400)
+        Me.PagePanel.Size = New System.Drawing.Size(640, 400)
         Me.CanvasPanel2.Height = 40
         Me.ContentPanel2.Size = New System.Drawing.Size(24, 24)
         Me.PageScrollBar.Width = 17
         Me.NotesTextBox.Height = 80
         Me.OverlayBox.Dock = System.Windows.Forms.DockStyle.Fill
         Me.OverlayBox.BackColor = System.Drawing.Color.Transparent
-        Me.ConfirmButton.Controls.Add(Me.OverlayBox)
+        Me.PagePanel.Controls.Add(Me.OverlayBox)
         Me.StatusLabel.AutoSize = True
         Me.StatusLabel2.AutoSize = True
         Me.TitleLabel.AutoSize = True
@@ -223,7 +223,7 @@ Partial Friend Class MainForm
         Me.Controls.Add(Me.OptionsPanel)
         Me.Controls.Add(Me.PlaylistPanel)
         Me.Controls.Add(Me.LibraryPanel)
-        Me.Controls.Add(Me.ConfirmButton)
+        Me.Controls.Add(Me.PagePanel)
         Me.Controls.Add(Me.CanvasPanel2)
         Me.Controls.Add(Me.NotesTextBox)
         Me.Controls.Add(Me.ContentPanel2)

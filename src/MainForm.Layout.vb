@@ -39,7 +39,7 @@ Partial Friend Class MainForm
     End Sub
 
     Friend Sub ShowPlayerPanels()
-        ConfirmButton.Visible = True
+        PagePanel.Visible = True
 
         If LayoutState.Mode = 2 Then
             FooterPanel.Visible = DepthCounter.ShowFooter
@@ -121,8 +121,8 @@ Partial Friend Class MainForm
         ' AndAlso binds tighter than OrElse, so this means mode 1, mode 2, or mode 3 in miniature.
         ' The block below covers the rest of mode 3.
         If LayoutState.Mode = 1 OrElse LayoutState.Mode = 2 OrElse LayoutState.Mode = 3 AndAlso ChartLayout.Miniature Then
-            LayoutHelper.CenterInClient(ClientSize, ConfirmButton.Size, position)
-            ConfirmButton.Location = position
+            LayoutHelper.CenterInClient(ClientSize, PagePanel.Size, position)
+            PagePanel.Location = position
             If keepLocation Then
                 ClipboardState.SavedLocation = position
             End If
@@ -130,8 +130,8 @@ Partial Friend Class MainForm
         End If
 
         If LayoutState.Mode = 3 AndAlso Not ChartLayout.Miniature Then
-            LayoutHelper.CenterInClient(ClientSize, ConfirmButton.Size, position)
-            ConfirmButton.Location = position
+            LayoutHelper.CenterInClient(ClientSize, PagePanel.Size, position)
+            PagePanel.Location = position
             If keepLocation Then
                 ClipboardState.SavedLocation = position
             End If
@@ -140,7 +140,7 @@ Partial Friend Class MainForm
             Dim textHeight As Integer
             Dim scrollWidth As Integer
 
-            With ConfirmButton
+            With PagePanel
                 area = New Rectangle(.Left, .Bottom, .Width, CanvasPanel2.Height)
             End With
             CanvasPanel2.Bounds = area
@@ -151,10 +151,10 @@ Partial Friend Class MainForm
                 scrollWidth = .Width + (PaddingSize - .ClientRectangle.Width)
             End With
 
-            textLeft = ConfirmButton.Left
+            textLeft = PagePanel.Left
             ' Leaves a 2-pixel gap on each side of the scroll column. Example: button width 400
             ' and scrollWidth 21 give a text width of 375.
-            textWidth = ConfirmButton.Width - (2 + scrollWidth + 2)
+            textWidth = PagePanel.Width - (2 + scrollWidth + 2)
             textTop = CanvasPanel2.Bottom
             textHeight = Me.ClientRectangle.Height - textTop - BottomMargin
             ' Keeps the text box between 80 and 300 pixels tall, whatever the client height.
@@ -186,7 +186,7 @@ Partial Friend Class MainForm
         End If
 
         If DepthCounter.FloatingEnabled AndAlso DockState.Docked Then
-            RightPane.Bounds = ConfirmButton.Bounds
+            RightPane.Bounds = PagePanel.Bounds
         End If
     End Sub
 
@@ -414,7 +414,7 @@ Partial Friend Class MainForm
 
         If state = 2 Then
             ContentPanel3.Visible = False
-            ConfirmButton.Update()
+            PagePanel.Update()
         End If
     End Sub
 

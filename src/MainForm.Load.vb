@@ -139,7 +139,7 @@ Partial Friend Class MainForm
 				End If
 
 				If kind = 2 Then
-					bounds = ConfirmButton.ClientRectangle
+					bounds = PagePanel.ClientRectangle
 				End If
 
 				' The bottom 55 pixels of each cell hold the command bar. For example, a 400x300
@@ -170,10 +170,10 @@ Partial Friend Class MainForm
 					barRegion = New Region
 				End If
 
-				left = ConfirmButton.Left
-				top = ConfirmButton.Top
+				left = PagePanel.Left
+				top = PagePanel.Top
 
-				' The cell bounds are relative to ConfirmButton, so they are moved into the form's
+				' The cell bounds are relative to PagePanel, so they are moved into the form's
 				' coordinates.
 				videoBounds.Offset(left, top)
 				barBounds.Offset(left, top)
@@ -473,7 +473,7 @@ Partial Friend Class MainForm
 					Me.Invalidate()
 
 					If ViewOptions.IsDocked Then
-						MiscUtilities.ComputeFormBounds(Me, ConfirmButton.Bounds, mainBounds, statusBounds, sideBounds)
+						MiscUtilities.ComputeFormBounds(Me, PagePanel.Bounds, mainBounds, statusBounds, sideBounds)
 						ProjectInfo.Viewer.ApplyBounds(mainBounds)
 						ChartHost.Chart.Redraw()
 						DisplaySettings.Window.Bounds = mainBounds

@@ -35,7 +35,7 @@ Partial Friend Class MainForm
         ' Uses the values read before the increments. Count 3 and threshold 2.0 give 5. CInt
         ' rounds halves to even, so 2.5 counts as 2.
         CallCounter.Total = count + CInt(threshold)
-        oldSize = ConfirmButton.Size
+        oldSize = PagePanel.Size
         Dim newSize As Size
         If mode = 1 Then newSize = SizePresets.Standard
         If mode = 2 Then CellRenderer.ComputeSize(Me, newSize)
@@ -44,7 +44,7 @@ Partial Friend Class MainForm
         If oldSize = newSize Then Exit Sub
         LayoutHelpers.BeginResize()
         PlayfieldLogic.RunStep(1)
-        ConfirmButton.Size = newSize
+        PagePanel.Size = newSize
         ' The overlay is rebuilt after the new size is set, so it matches that size.
         OverlayBox.Dispose()
         RebuildOverlay()
@@ -214,7 +214,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         OverlayBox = New System.Windows.Forms.PictureBox
         OverlayBox.BackColor = Color.Transparent
         OverlayBox.Dock = DockStyle.Fill
-        OverlayBox.Parent = ConfirmButton
+        OverlayBox.Parent = PagePanel
     End Sub
 
     Friend Sub ShowCaption()
@@ -632,7 +632,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' The options panel lies over the page.
     ''' </summary>
     Friend Sub ArrangeOptions()
-        OptionsPanel.Bounds = ConfirmButton.Bounds
+        OptionsPanel.Bounds = PagePanel.Bounds
         OptionsPanel.BringToFront()
     End Sub
 
@@ -642,7 +642,7 @@ ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
     ''' </summary>
     Friend Sub ArrangeMenus()
         For Each menuPanel As System.Windows.Forms.Panel In New System.Windows.Forms.Panel() {OptionsPanel, PlaylistPanel, LibraryPanel}
-            menuPanel.Bounds = ConfirmButton.Bounds
+            menuPanel.Bounds = PagePanel.Bounds
             If menuPanel.Visible Then menuPanel.BringToFront()
         Next
     End Sub

@@ -53,7 +53,7 @@ Module MainFormHelpers
             .Visible = True
         End With
 
-        With TimingState.MainWindow.ConfirmButton
+        With TimingState.MainWindow.PagePanel
             .Bounds = ClipRegionHelpers.SecondaryBounds
             .BackColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).LegendColor
             .ForeColor = RichTextDefaults.Styles(ClipRegionHelpers.StyleIndex).HighlightColor

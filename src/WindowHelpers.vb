@@ -227,7 +227,7 @@ ErrorHandler:
             ToolWindows.PaletteWindow.Owner = TimingState.MainWindow
             ToolWindows.PaletteWindow.Show()
             If ClipRegionHelpers.ActiveMode <> 3 Then
-                TimingState.MainWindow.ConfirmButton.Select()
+                TimingState.MainWindow.PagePanel.Select()
             End If
             If ClipRegionHelpers.ActiveMode = 3 Then
                 TimingState.MainWindow.SectionTextBoxes(ClipRegionHelpers.FocusedFieldIndex).Select()

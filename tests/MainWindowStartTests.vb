@@ -77,7 +77,7 @@ Public Class MainWindowStartTests
             main.Refresh()
             Assert.Equal(main.DesktopBounds, AudioInterop.OverlayForm.Bounds)
             Assert.NotSame(overlay, main.OverlayBox)
-            Assert.Same(main.ConfirmButton, main.OverlayBox.Parent)
+            Assert.Same(main.PagePanel, main.OverlayBox.Parent)
             Assert.True(PaintCounter.Count > paints)
             Assert.Same(main, ToolWindows.PaletteWindow.Owner)
             Assert.True(PreviewSettings.ScreenArea.Contains(ToolWindows.PaletteWindow.Bounds))
