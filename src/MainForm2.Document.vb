@@ -28,7 +28,8 @@ Partial Friend Class MainForm2
 
             WidthSettings.MaxWidth = MaxWidth
 
-            ' The copies choice goes to the document and the Print button before the layout values below are copied.
+            ' The copies choice goes to the document and the Print button before the layout values
+            ' below are copied.
             ApplyCopies()
 
             ScaleSettings.PageScale = PageScale
