@@ -100,7 +100,9 @@ Public Class MeterPanelTests
         Dim media As String = IO.Path.GetTempFileName()
         PageNavigation.PageTotal = 10
         StartedWindows.StartMainWindow()
-        Dim release As New Timer With {.Interval = 100}
+        ' The release comes a second after the press, so it cannot fire in the wait's first message
+        ' pump before the wait has seen the hold (at 100 ms it sometimes did, while code was compiled).
+        Dim release As New Timer With {.Interval = 1000}
         Try
             TimingState.MainWindow.SetDisplayMode(3, 3)
             TimingState.MainWindow.ArrangeLayout(False)

@@ -11,7 +11,8 @@ Public Class TutorialFormTests
             Dim answer As New Timer With {.Interval = 200}
             AddHandler answer.Tick, Sub()
                                         Dim tour As TutorialForm = ProjectFileMetadata.TutorialWindow
-                                        If tour Is Nothing OrElse Not tour.Visible Then Exit Sub
+                                        ' Cancel is clicked once it can be: PerformClick does nothing before.
+                                        If tour Is Nothing OrElse Not tour.Visible OrElse Not tour.CancelButton.CanSelect Then Exit Sub
                                         answer.Stop()
                                         shown = Not main.PlaylistPanel.Visible AndAlso PreviewWindows.Preview.Visible
                                         ' The tour's buttons overlap the view area's top edge by 4 pixels.
